@@ -1,0 +1,414 @@
+Imports System.IO
+Imports System.Data.OleDb
+Imports System.Environment
+Partial Public Class Frm_Genius_Send
+    Dim Prg_Min As Integer = 0
+    Dim Prg_Max As Integer = 1
+    Public Shared Prg_Percent As Integer = 0
+    Public Islem_Tipi As Integer
+    Dim islem_Calisiyor As Boolean = True
+    Private Depo_No As String
+    Private Opa_Path As String
+    Private Kasa_Dosya As String
+    Public HataVerdi As Boolean = False
+    Public GonderilenKayitSayisi As Integer
+    Private _gonderildi As Boolean
+
+    Public Property Gonderildimi() As Boolean
+        Get
+            Return _gonderildi
+        End Get
+        Set(ByVal value As Boolean)
+            _gonderildi = value
+        End Set
+    End Property
+
+    Private _tumBilgi As Boolean
+    Public Property TumBilgi() As Boolean
+        Get
+            Return _tumBilgi
+        End Get
+        Set(ByVal value As Boolean)
+            _tumBilgi = value
+        End Set
+    End Property
+    Private _asenkron As Boolean
+    Public Property Asenkron() As String
+        Get
+            Return _asenkron
+        End Get
+        Set(ByVal value As String)
+            _asenkron = value
+        End Set
+    End Property
+    Private _mesaj As String
+    Public Property Mesaj() As String
+        Get
+            Return _mesaj
+        End Get
+        Set(ByVal value As String)
+            _mesaj = value
+        End Set
+    End Property
+    Public Sub New(ByVal Db_file As String, ByVal kasa_dosyasi As String, ByVal depono As String, ByVal _opafile As String)
+        InitializeComponent()
+        Database_File = Db_file
+        Kasa_Dosya = kasa_dosyasi
+        Depo_No = depono
+        Opa_Path = _opafile
+        Cnn_String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Db_file
+    End Sub
+
+    Private Function Opa_Bul() As String
+        Dim s As String = "c:\genius\office\geniusopa.exe"
+        Dim sonuc As String
+
+        If File.Exists(s) = False Then
+            If System.IO.File.Exists("c:\genius\office\geniusopa.exe") = True Then
+                s = "c:\genius\office\geniusopa.exe"
+                GoTo son
+            End If
+            sonuc = MsgBox("GenisOpa.exe Bulunamadı.Tüm Dizinlerde arama yapmak istermisiniz ?", MsgBoxStyle.YesNo)
+
+            If sonuc = vbYes Then
+                Cursor.Current = Cursors.WaitCursor
+                Dim b As New Cls_File_Search
+                Dim Dt As DataTable = New DataTable
+                Dt = b.Dosya_Bul("geniusopa.exe", True)
+                Dim dosya As String = ""
+                If Dt.Rows.Count > 0 Then
+                    dosya = Dt.Rows(0)(0)
+
+                End If
+                Cursor.Current = Cursors.Default
+
+                sonuc = MsgBox(dosya & "  Bulundu.Kullanmak İstermisiniz ?", MsgBoxStyle.YesNo)
+                If sonuc = vbYes Then
+                    s = dosya
+                End If
+
+
+            End If
+        End If
+son:
+        Return s
+    End Function
+
+    Public Function GeniusOpa_Run() As Boolean
+        Dim sonuc As Boolean = True
+        Try
+            Dim OpaKomut As String = ""
+            Dim kasadosya As String
+            If Opa_Path = "" Then
+                ' The search runs only while no path is known. Its result is kept, so the user is
+                ' asked at most once per form.
+                Opa_Path = Opa_Bul()
+            End If
+
+            kasadosya = Kasa_Dosya
+            If Opa_Path <> "" Then
+                Dim dosyabilgis As New FileInfo(Opa_Path)
+                If Islem_Tipi = 0 Then
+                    ' Each Islem_Tipi selects a section and a GTF file inside the Kasa_Dosya
+                    ' folder. Any value outside 0 to 3 leaves OpaKomut empty, and an empty INI is
+                    ' still written.
+                    OpaKomut = "[Gn:StockCards]" & vbCrLf & _
+                                "FileName=" & kasadosya & "\GNDPLUF.GTF" & vbCrLf & _
+                                "TransferMode = 2"
+                ElseIf Islem_Tipi = 1 Then
+                    OpaKomut = "[Gn:Customers]" & vbCrLf & _
+                                "FileName=" & kasadosya & "\GNDCSTMERS.GTF" & vbCrLf & _
+                                "TransferMode = 2"
+                ElseIf Islem_Tipi = 2 Then
+                    OpaKomut = "[Gn:Departments]" & vbCrLf & _
+                               "FileName=" & kasadosya & "\GNDDEP.GTF" & vbCrLf & _
+                               "TransferMode = 2"
+                ElseIf Islem_Tipi = 3 Then
+                    OpaKomut = "[Gn:Reyons]" & vbCrLf & _
+                               "FileName=" & kasadosya & "\GNDRYN.GTF" & vbCrLf & _
+                               "TransferMode = 2"
+
+                End If
+                ' AKTARIM.INI is written next to the tool's exe, replaced on every run, in the
+                ' system ANSI encoding.
+                Dim SW As StreamWriter = New StreamWriter(dosyabilgis.DirectoryName & "\AKTARIM.INI", False, System.Text.Encoding.Default)
+                SW.Write(OpaKomut)
+                SW.Close()
+
+                ' Shell with Wait=True blocks until the tool exits. It is called from
+                ' RunWorkerCompleted, so the form is unresponsive until then.
+                Shell("""" & Opa_Path & """ /I:" & dosyabilgis.DirectoryName & "\AKTARIM.INI", 1, True)
+
+                GeniusPcn(dosyabilgis.DirectoryName)
+            End If
+        Catch ex As Exception
+            sonuc = False
+        End Try
+        Return sonuc
+    End Function
+
+    ''' <summary>
+    ''' Writes degisenler.ini and runs degisenler.bat from the tool's folder, waiting until the
+    ''' batch file ends.
+    ''' </summary>
+    Private Sub GeniusPcn(ByVal path As String)
+        Dim degis As StreamWriter = New StreamWriter(path & "\degisenler.ini", False, System.Text.Encoding.Default)
+        Dim deger As String = "[Exports]" & NewLine
+        deger &= "StockCards = 2" & NewLine
+        deger &= "StaffDefinitions = 0" & NewLine
+        deger &= "CustomerCards = 0" & NewLine
+        deger &= "PosDefinitions = 0" & NewLine
+        deger &= "StoreDefinitions = 0" & NewLine
+        deger &= "DiscountInformations = 0" & NewLine
+        deger &= "UnitDefinitions = 0" & NewLine
+        deger &= "ReyonDefinitions = 0" & NewLine
+        deger &= "Sellers = 2" & NewLine
+        deger &= "ReturnReasons = 0" & NewLine
+        deger &= "CreditCardTemplates = 0" & NewLine
+        deger &= "Promotion = 1" & NewLine
+
+
+
+        degis.Write(deger)
+        degis.Close()
+        Threading.Thread.Sleep(1000)
+        Dim p As New System.Diagnostics.Process
+
+        p.StartInfo.RedirectStandardError = True
+        p.StartInfo.RedirectStandardOutput = True
+        p.StartInfo.UseShellExecute = False
+        p.StartInfo.UseShellExecute = False
+        p.StartInfo.RedirectStandardOutput = True
+        p.StartInfo.WorkingDirectory = path
+        p.StartInfo.FileName = "degisenler.bat"
+
+        p.Start()
+        p.WaitForExit()
+
+        If Not p.HasExited Then
+            p.Kill()
+        End If
+    End Sub
+
+    Private Function Toplam_Stok() As Integer
+        Dim sayi As Integer = 1
+        Dim cnn As New OleDbConnection(Cnn_String)
+        cnn.Open()
+        Dim cmd As OleDbCommand = New OleDbCommand
+
+        cmd.Connection = cnn
+
+
+        If Rd_Tum.Checked = True Then
+            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim"
+            ' OLE DB passes parameters by position, not by name, so they must be added in the
+            ' order the saved query declares them: depot first, then date.
+            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
+            cmd.Parameters.Add("@tarih", OleDbType.Date)
+            cmd.Parameters("@depoid").Value = Depo_No
+            ' A date of 1900-01-01 makes every product count as changed, which is how "all" is
+            ' expressed. DoWork uses the same date as text.
+            cmd.Parameters("@tarih").Value = New Date(1900, 1, 1, 0, 0, 0)
+
+        ElseIf RadioButton2.Checked = True Then
+            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim"
+            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
+            cmd.Parameters.Add("@tarih", OleDbType.Date)
+            cmd.Parameters("@depoid").Value = Depo_No
+            cmd.Parameters("@tarih").Value = New Date(Dte_Start.Value.Year, Dte_Start.Value.Month, Dte_Start.Value.Day, 0, 0, 0)
+        Else
+            ' The third option reads the first column of the first row of Q_KasaAktarim2 as the
+            ' count, with register number 1.
+            cmd.CommandText = "SELECT * FROM Q_KasaAktarim2"
+            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
+            cmd.Parameters.Add("@kasa", OleDbType.Integer)
+            cmd.Parameters("@depoid").Value = Depo_No
+            cmd.Parameters("@kasa").Value = 1
+        End If
+
+        Dim dr As OleDbDataReader = cmd.ExecuteReader
+        dr.Read()
+        If dr(0) Is DBNull.Value Then
+            sayi = 1
+        Else
+            ' The count is raised by one so the progress bar's Maximum is never zero: no rows or a
+            ' NULL gives 1, and 250 rows give 251. GonderilenKayitSayisi keeps this raised value,
+            ' not the raw count.
+            sayi = dr(0) + 1
+        End If
+        GonderilenKayitSayisi = sayi
+        Return sayi
+    End Function
+
+    Private Sub BgWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BgWorker.DoWork
+        ' Islem_Tipi is reset to 0 on every run, so only the stock card branch runs here.
+        ' GeniusOpa_Run reads the same field to pick the matching transfer section.
+        Islem_Tipi = 0
+
+        Dim tarih As String
+        Dim zaman As Boolean = False
+        Dim geniusurunaktar As Cls_Genius = New Cls_Genius
+        If Rd_Tum.Checked = True Then
+            tarih = "1900-01-01"
+            zaman = False
+        Else
+            ' Month and day are not zero-padded, so single-digit values come out as one character.
+            tarih = Dte_Start.Value.Year & "-" & Dte_Start.Value.Month & "-" & Dte_Start.Value.Day & " 00:00:00"
+            zaman = True
+        End If
+        If BgWorker.CancellationPending = True Then
+            Exit Sub
+        End If
+
+
+        Dim s As String
+
+        If Opa_Path <> "" Then
+            Dim dosyabilgis As New FileInfo(Opa_Path)
+        End If
+        s = Kasa_Dosya
+        If BgWorker.CancellationPending = True Then
+            Exit Sub
+        End If
+
+        Dim stok_tipi As Integer = 0
+
+        ' The three values follow the three radio buttons in the same order as the branches in
+        ' Toplam_Stok.
+        If Rd_Tum.Checked = True Then
+            stok_tipi = 0
+        ElseIf RadioButton2.Checked = True Then
+            stok_tipi = 1
+        Else
+            stok_tipi = 2
+        End If
+        Select Case Islem_Tipi
+            Case 0
+                geniusurunaktar.Stok_Karti(s, tarih, Depo_No, 1, zaman, stok_tipi)
+            Case 1
+                geniusurunaktar.musterikart(s, tarih, Depo_No, zaman)
+            Case 2
+                geniusurunaktar.anagrup_kart(s, tarih, Depo_No, zaman)
+            Case 3
+                geniusurunaktar.altgrup_kart(s, tarih, Depo_No, zaman)
+
+        End Select
+    End Sub
+    Private Sub Frm_Genius_Export_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dte_Start.Value = Now
+
+        ' Asenkron is a String property over a Boolean field, so this comparison goes through
+        ' conversion. In this mode the form starts sending by itself and closes when done.
+        If Asenkron = True Then
+            If TumBilgi = True Then
+                Dte_Start.Value = New Date(1900, 1, 1, 0, 0, 0)
+                Rd_Tum.Checked = True
+            Else
+                Dte_Start.Value = Date.Now.AddDays(-1)
+                RadioButton1.Checked = True
+            End If
+            Gonder_click(Nothing, Nothing)
+        End If
+
+
+    End Sub
+
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+
+    End Sub
+
+    Private Sub BgWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BgWorker.RunWorkerCompleted
+        Timer1.Stop()
+        Timer1.Enabled = False
+        Prg_Status.Value = Prg_Status.Maximum
+        Try
+            If e.Error IsNot Nothing Then
+                HataVerdi = True
+            End If
+            Button1.Text = "Devam"
+            ' CancellationPending can still be read after the worker ends, which tells a stopped
+            ' run apart from a finished one.
+            If Not BgWorker.CancellationPending Then
+                Me.Label1.Text = "Aktarım Tamamlandı"
+            Else
+                Me.Label1.Text = "Aktarım Durduruldu"
+                Me.Mesaj = "Genius Kasa Aktarım Sırasında Durduruldu"
+            End If
+            ' The transfer tool runs whether the worker finished, was stopped or threw. HataVerdi
+            ' only records that an error occurred.
+            Dim basarili As Boolean = GeniusOpa_Run()
+
+            If Asenkron = True Then
+
+
+                If basarili = False Then
+                    Mesaj = "Genius Kasa Aktarım Yapılamadı"
+                End If
+                Me.Close()
+            Else
+                ' Products are marked as sent only when the form is used interactively. In the
+                ' Asenkron path the form closes without marking them.
+                Gonderildi()
+
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+
+        End Try
+
+
+    End Sub
+
+    Public Sub Gonder_click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Try
+
+
+            ' islem_Calisiyor being True means the next click starts a run. While a run is active,
+            ' the same button stops it.
+            If islem_Calisiyor = True Then
+                Button1.Text = "Durdur"
+                If BgWorker.IsBusy <> True Then
+                    ' The count runs on the UI thread before the worker starts. If it fails, the
+                    ' catch below shows the message asking for data to be fetched from the centre.
+                    Dim toplamSayi As Integer = Toplam_Stok()
+                    Prg_Status.Minimum = 0
+                    Prg_Status.Maximum = toplamSayi
+
+
+                    Timer1.Enabled = True
+                    Timer1.Start()
+                    BgWorker.WorkerReportsProgress = True
+                    BgWorker.WorkerSupportsCancellation = True
+                    BgWorker.RunWorkerAsync()
+                End If
+                islem_Calisiyor = False
+            Else
+                Button1.Text = "Gönder"
+                islem_Calisiyor = True
+                BgWorker.CancelAsync()
+                Timer1.Stop()
+                Timer1.Enabled = False
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            MsgBox("Lütfen Merkezden Veri Alma İşlemi Yapın ")
+        End Try
+
+
+    End Sub
+    Public Sub Gonderildi()
+        Dim cnn As New OleDbConnection(Cnn_String)
+        cnn.Open()
+        Dim cmd As OleDbCommand = New OleDbCommand
+
+        cmd.Connection = cnn
+        ' The flag is cleared on every row of TBL_STOK, not only on rows of this depot or rows
+        ' just exported.
+        cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0"
+        cmd.ExecuteNonQuery()
+        cnn.Close()
+        Me.Gonderildimi = True
+    End Sub
+
+End Class
