@@ -546,8 +546,8 @@ Public Class Cls_Database
 
         ' Under On Error Resume Next, a statement that throws is skipped and the next one runs. A
         ' field that fails to convert keeps the value its variable held for the previous record.
-        ' The array has four slots, 0 to 3. Slot 3 is never filled, and when ImportsFile does not
-        ' exist all slots are Nothing.
+        ' The array has four slots, 0 to 3; slot 3 is an empty CARI table, since the file holds no
+        ' customers. When ImportsFile does not exist all slots are Nothing.
         Dim return_type(3) As DataTable
         Dim dt_stok As New DataTable
         dt_stok.Columns.Add("sto_RECno", GetType(Integer))
@@ -694,6 +694,7 @@ Public Class Cls_Database
             ' Slot 1 is a separate copy, so edits to one table do not reach the other.
             return_type(1) = dt_stok.Copy
             return_type(2) = dt_barkod
+            return_type(3) = New DataTable
 
             ' txt dosyasının dublicate olmaması için eski dosya temizleme çünkü otomatik txt yazdırıp diğer projeye import ediyor. Bu proje onu okuyup eski dosyayı siliyor. 
 
@@ -906,7 +907,7 @@ Public Class Cls_Database
                     ' slot 1 gives 121. Beyond record 214748364 the parse overflows Integer.
                     nStokNo = CInt(nRecNo.ToString & CStr(x))
                     nIcerigi = 0
-                    dt_barkod.Rows.Add(sBarkod, nRecNo, nTipi, nBirimPntr, nStokNo, nIcerigi, nFiyatNo)
+                    dt_barkod.Rows.Add(sBarkod, nRecNo, nTipi, nBirimPntr, nStokNo, 0, nIcerigi, nFiyatNo)
 
                     x += 1
                 ElseIf Data_Row(0) = "4" Then
@@ -964,6 +965,7 @@ Public Class Cls_Database
             return_type(0) = dt_stok
             return_type(1) = dt_stok.Copy
             return_type(2) = dt_barkod
+            return_type(3) = New DataTable
 
             If File.Exists(ImportsFile.Remove(ImportsFile.Length - 3) & "old") = True Then
                 File.Delete(ImportsFile.Remove(ImportsFile.Length - 3) & "old")

@@ -8,9 +8,13 @@ Public Class FrmKasaAyarlari
     Dim kasaList As New List(Of KasaTanim)
 
     Sub EkleCikar(ByVal cikar As Boolean)
+        If cmbKasaTipi.SelectedIndex < 0 Then
+            MessageBox.Show("Kasa Tipi Seçiniz")
+            Exit Sub
+        End If
         Dim kasa As New KasaTanim
         ' Stores the list position, not the text, so reordering the combo items changes the
-        ' meaning of saved entries; with nothing selected this is -1.
+        ' meaning of saved entries.
         kasa.KasaTipi = cmbKasaTipi.SelectedIndex
         kasa.KasaNo = txtKasaNo.Text
         kasa.SatisYolu = txtSatisYolu.Text

@@ -138,7 +138,7 @@ Partial Class FrmKasiyerTanim
         Me.cmbTip.Location = New System.Drawing.Point(150, 95)
         Me.cmbTip.Name = "cmbTip"
         Me.cmbTip.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.cmbTip.Properties.Items.AddRange(New Object() {"X", "R", "Z "})
+        Me.cmbTip.Properties.Items.AddRange(New Object() {"X", "R", "Z"})
         Me.cmbTip.Properties.TextEditStyle = DevExpress.XtraEditors.Controls.TextEditStyles.DisableTextEditor
         Me.cmbTip.Size = New System.Drawing.Size(108, 20)
         Me.cmbTip.TabIndex = 4

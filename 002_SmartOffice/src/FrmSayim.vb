@@ -190,12 +190,11 @@ Public Class FrmSayim
                     End If
                 End If
                 If Where <> "" Then
-                    ' This query returns only the name and barcode, so StokKodu keeps its earlier
-                    ' value.
-                    Dim dt As DataTable = UzakServis.ExecuteSql(Sql_Server, Database_Name, String.Format("SELECT  STOKLAR.sto_isim AS [Stok Adı], BARKOD_TANIMLARI.bar_kodu AS Barkodu FROM STOKLAR left JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu WHERE {0} ", Where)).Tables(0)
+                    Dim dt As DataTable = UzakServis.ExecuteSql(Sql_Server, Database_Name, String.Format("SELECT  STOKLAR.sto_isim AS [Stok Adı], BARKOD_TANIMLARI.bar_kodu AS Barkodu, STOKLAR.sto_kod FROM STOKLAR left JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu WHERE {0} ", Where)).Tables(0)
                     If dt.Rows.Count > 0 Then
                         Liste.Item(Me.GridView1.FocusedRowHandle).StokAdi = dt.Rows(0).Item(0)
                         Liste.Item(Me.GridView1.FocusedRowHandle).Barkod = dt.Rows(0).Item(1)
+                        Liste.Item(Me.GridView1.FocusedRowHandle).StokKodu = dt.Rows(0).Item(2)
                         Me.GridControl1.RefreshDataSource()
                         Me.GridView1.FocusedColumn = Me.GridView1.Columns("Miktar")
                     End If

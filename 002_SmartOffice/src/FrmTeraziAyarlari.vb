@@ -3,6 +3,10 @@ Public Class FrmTeraziAyarlari
     Dim teraziList As New List(Of TeraziTanim)
 
     Public Sub EkleCikar(cikar As Boolean)
+        If cmbTeraziTipi.SelectedIndex < 0 Then
+            MessageBox.Show("Terazi Tipi Seçiniz")
+            Exit Sub
+        End If
         Dim yeniTeraziTanim As New TeraziTanim
         ' Tip stores the combo position, not its text, so reordering the combo items changes the
         ' meaning of saved entries.

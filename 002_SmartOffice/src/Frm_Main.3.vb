@@ -279,8 +279,8 @@ Partial Public Class Frm_Main
 
     ''' <summary>
     ''' Shows the send dialog for the configured register type and returns the number of records it
-    ''' reports sent. The result is 0 when the type matches no branch or the Genius dialog is not
-    ''' closed with OK.
+    ''' reports sent. The result is 0 when the type matches no branch, or the dialog is not closed
+    ''' with OK, or the sender reports an error.
     ''' </summary>
     Private Function KasayaBilgiGonder(ByVal yardimciProgramPath As String, ByVal isCreateUrunDat As Boolean) As Integer
 
@@ -320,10 +320,11 @@ Partial Public Class Frm_Main
             newf.Asenkron = True
             newf.StartPosition = FormStartPosition.CenterScreen
             ' Only the Genius sender gets TumBilgi = False. Its result and error flag are read
-            ' only on OK, and ret is not set in this branch.
+            ' only on OK.
             newf.TumBilgi = False
 
-            If newf.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            ret = newf.ShowDialog(Me)
+            If ret = Windows.Forms.DialogResult.OK Then
                 If File.Exists(yardimciProgramPath) Then
                     Process.Start(yardimciProgramPath)
                 End If
@@ -348,18 +349,9 @@ Partial Public Class Frm_Main
 
         End If
 
-        Try
-            If ret = Windows.Forms.DialogResult.OK Then
-
-                If Not hata Then
-
-                End If
-
-            End If
-
-        Catch ex As Exception
-            MsgBox(ex.Message)
-        End Try
+        ' A failed or cancelled send counts nothing, so the caller's log reports only what reached
+        ' the register.
+        If ret <> Windows.Forms.DialogResult.OK OrElse hata Then Return 0
 
         Return islenen_kayitSayisi
 
@@ -399,7 +391,8 @@ Partial Public Class Frm_Main
             newf.StartPosition = FormStartPosition.CenterScreen
             newf.WindowState = FormWindowState.Normal
 
-            If newf.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            ret = newf.ShowDialog(Me)
+            If ret = Windows.Forms.DialogResult.OK Then
                 If File.Exists(yardimciProgramPath) Then
                     Process.Start(yardimciProgramPath)
                 End If
@@ -420,7 +413,6 @@ Partial Public Class Frm_Main
         End If
 
         Try
-            ' The Genius branch never sets ret, so a Genius send is never logged here.
             If ret = Windows.Forms.DialogResult.OK Then
 
                 If Not hata Then

@@ -217,6 +217,8 @@ Partial Public Class Frm_Main
 
         BinarySerialization.DosyaAdi = "Terazi.bin"
         Dim KayitliTeraziler As List(Of SerializeParmss.TeraziTanim) = BinarySerialization.Deserialize()
+        ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+        If KayitliTeraziler Is Nothing Then KayitliTeraziler = New List(Of SerializeParmss.TeraziTanim)
         ' Counts this store's AKTARIM rows still marked as not sent to scales (TeraziyeBilgiGonder
         ' = 0). Nothing is sent or logged unless at least one such row exists.
         Using sqlConnection1 As New Data.SqlClient.SqlConnection(Settings.Instance.GetSqlConnKasa)
@@ -237,8 +239,8 @@ Partial Public Class Frm_Main
                                 TeraziTipi = CInt(KayitliTeraziler.Item(i).Tip)
                                 Terazi_Yolu = KayitliTeraziler.Item(i).DosyaYolu
                                 Dim FrmTerazi As Frm_Scale_Send
-                                ' Only ishida, cas and Zebra are matched here. Every other saved
-                                ' type, including caslp and caslpII, is sent as preBaskul.
+                                ' Mapped as in TeraziyeBilgiGonder: any type not named here is
+                                ' sent as preBaskul.
                                 If TeraziTipi = TeraziTip.ishida Then
                                     FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.ISHIDA, BarkodMaskesi)
 
@@ -246,6 +248,10 @@ Partial Public Class Frm_Main
                                     FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.CAS, BarkodMaskesi)
                                 ElseIf TeraziTipi = TeraziTip.Zebra Then
                                     FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.Zebra, BarkodMaskesi)
+                                ElseIf TeraziTipi = TeraziTip.caslp Then
+                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslp, BarkodMaskesi)
+                                ElseIf TeraziTipi = TeraziTip.caslpII Then
+                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslpII, BarkodMaskesi)
                                 Else
                                     FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.preBaskul, BarkodMaskesi)
                                 End If
@@ -284,7 +290,7 @@ Partial Public Class Frm_Main
 
                     Else
                         ' With no saved scales, the current TeraziTipi and Terazi_Yolu fields are
-                        ' used. Any type other than ishida or cas is sent as preBaskul.
+                        ' used, mapped as above.
                         Dim FrmTerazi As Frm_Scale_Send
 
                         If TeraziTipi = TeraziTip.ishida Then
@@ -292,11 +298,18 @@ Partial Public Class Frm_Main
 
                         ElseIf TeraziTipi = TeraziTip.cas Then
                             FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.CAS, BarkodMaskesi)
+                        ElseIf TeraziTipi = TeraziTip.Zebra Then
+                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.Zebra, BarkodMaskesi)
+                        ElseIf TeraziTipi = TeraziTip.caslp Then
+                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslp, BarkodMaskesi)
+                        ElseIf TeraziTipi = TeraziTip.caslpII Then
+                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslpII, BarkodMaskesi)
                         Else
                             FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.preBaskul, BarkodMaskesi)
                         End If
                         FrmTerazi.StartPosition = FormStartPosition.CenterScreen
                         FrmTerazi.WindowState = FormWindowState.Normal
+                        FrmTerazi.Tarih = tarih
                         FrmTerazi.Asenkron = True
                         FrmTerazi.TumBilgi = tumbilgi
 
@@ -384,12 +397,12 @@ Partial Public Class Frm_Main
                 btnSubeSiparis.Visibility = BarItemVisibility.Never
                 btnDepoSevkIade.Visibility = BarItemVisibility.Never
                 btnBayiSiparis.Visibility = BarItemVisibility.Always
-                btnDepoSevkIade.Visibility = BarItemVisibility.Always
+                btnIadeIrsaliye.Visibility = BarItemVisibility.Always
             ElseIf SubeMenu = "Şube Sipariş" Then
                 btnBayiSiparis.Visibility = BarItemVisibility.Never
-                btnDepoSevkIade.Visibility = BarItemVisibility.Never
+                btnIadeIrsaliye.Visibility = BarItemVisibility.Never
                 btnSubeSiparis.Visibility = BarItemVisibility.Always
-                btnIadeIrsaliye.Visibility = BarItemVisibility.Always
+                btnDepoSevkIade.Visibility = BarItemVisibility.Always
             End If
         Else
             MsgBox("Şifre Hatalı")
@@ -438,6 +451,8 @@ Partial Public Class Frm_Main
         ' call. Scales use "Terazi.bin".
         BinarySerialization.DosyaAdi = "Kasa.bin"
         Dim KayitliKasalar As List(Of SerializeParms.KasaTanim) = BinarySerialization.Deserialize()
+        ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+        If KayitliKasalar Is Nothing Then KayitliKasalar = New List(Of SerializeParms.KasaTanim)
 
         Dim z
         z = True
@@ -509,7 +524,7 @@ Partial Public Class Frm_Main
     End Sub
 
     Private Sub BarButtonItem19_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnAlisIrsaliyeListesi.ItemClick
-        Dim Frmrapor As New frmRapor
+        Dim Frmrapor As New Frm_Rapor1
         Frmrapor.StartPosition = FormStartPosition.CenterScreen
         Frmrapor.WindowState = FormWindowState.Normal
         Frmrapor.ShowDialog(Me)

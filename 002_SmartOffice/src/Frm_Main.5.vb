@@ -70,6 +70,43 @@ Partial Public Class Frm_Main
         End If
     End Sub
 
+    ''' <summary>
+    ''' The unattended run. When this store's AKTARIM row asks for a till update (KasaBilgiGonder
+    ''' = 0), it receives from head office since the row's Tarih, sends to every saved register,
+    ''' marks the row and then sends to the scales.
+    ''' </summary>
+    Private Sub AsenkronKasaBilgiGonder()
+        Dim tumBilgi As Boolean
+        Dim tarih As Date
+        Try
+            Using SqlConn = New SqlClient.SqlConnection(Settings.Instance.GetSqlConnKasa())
+                SqlConn.Open()
+                Using SqlCmd = New SqlClient.SqlCommand("SELECT TumBilgi, Tarih FROM AKTARIM WHERE (MagazaNo = @MagazaNo) AND (KasaBilgiGonder = 0)", SqlConn)
+                    SqlCmd.Parameters.Add("@MagazaNo", SqlDbType.NVarChar).Value = String.Format("{0}", Depo_Kod)
+                    Using dr = SqlCmd.ExecuteReader()
+                        If Not dr.Read() Then Return
+                        tumBilgi = CBool(dr("TumBilgi"))
+                        tarih = CDate(dr("Tarih"))
+                    End Using
+                End Using
+            End Using
+        Catch ex As Exception
+            BarStaticItem1.Caption = "Merkeze bağlantı kurulamadı"
+            Return
+        End Try
+
+        Degisim_Tarihi = tarih
+        asenkronTumBilgiAktar = True
+        devamEt = False
+        bgworker2.WorkerReportsProgress = True
+        BilgiAl(True)
+        If devamEt Then
+            BarButtonItem14_ItemClick(Nothing, Nothing)
+            KasaTeraziDurumGuncelle(1, 0, "")
+            AsenkronTeraziyeBilgiGonder(tumBilgi, tarih)
+        End If
+    End Sub
+
     Private Sub btnDepoSevkIade_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnDepoSevkIade.ItemClick, btnDepoSevkIadeHeader.ItemClick
         Dim frm = New FrmFirmaSiparis()
         ' One order form serves every document type, and FormNo must be set before ShowDialog.
@@ -112,6 +149,8 @@ Partial Public Class Frm_Main
         ' DosyaAdi must be set before Deserialize, because it chooses which file is read.
         BinarySerialization.DosyaAdi = "Kasa.bin"
         Dim arr As List(Of SerializeParms.KasaTanim) = DirectCast(BinarySerialization.Deserialize(), List(Of SerializeParms.KasaTanim))
+        ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+        If arr Is Nothing Then arr = New List(Of SerializeParms.KasaTanim)
         Dim msText As String = ""
         If arr.Count > 0 Then
             Try
@@ -177,6 +216,12 @@ Partial Public Class Frm_Main
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.AlisIadeIrsaliyesi
         frm.ShowDialog()
+    End Sub
+
+    Private Sub BarLargeButtonItem22_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarLargeButtonItem22.ItemClick
+        Using Frm As New Frm_Siparis()
+            Frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub TasarimClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnBayiSiparisDizayn.ItemClick, btnSubeSiparisDizayn.ItemClick, btnDepoSevkIadePrint.ItemClick, btnBayiIadeSiparis.ItemClick, btnSatisIrsaliyesiPrint.ItemClick, btnAlisIrsaliyesiPrint.ItemClick, btnAlisIadeIrsaliyesiPrint.ItemClick

@@ -147,6 +147,7 @@ Public Class Frm_Rapor1
                 End If
 
             Next
+            DataGridView1.DataSource = dt
 
 
         End If

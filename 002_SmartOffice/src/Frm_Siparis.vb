@@ -77,7 +77,7 @@ Public Class Frm_Siparis
             End If
             Kayit = "INSERT INTO SMARTOFFICE_SIPARIS  (tarih,depo, stokkod, miktar, envanter) " & _
                 "VALUES     ('" & TARIH & "'," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
-                miktar & ", " & Envanter & ")"
+                miktar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Envanter & ")"
             UzakServis.ExecuteSql(Sql_Server, Database_Name, Kayit)
         Next
 
@@ -89,7 +89,7 @@ Public Class Frm_Siparis
             End If
             Kayit = "INSERT INTO SMARTOFFICE_SIPARIS  (tarih,depo, stokkod, miktar, envanter) " & _
                 "VALUES     ('" & TARIH & "'," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
-                miktar & ", " & Envanter & ")"
+                miktar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Envanter & ")"
             UzakServis.ExecuteSql(Sql_Server, Database_Name, Kayit)
         Next
         MsgBox("Kaydedildi !")

@@ -58,7 +58,7 @@ Public Class KasaCariSend
                 Dim Adres As String
                 Dim VerginoVD As String
                 Dim Iskonto As String
-                Dim SatisFiyat As Integer
+                Dim SatisFiyat As String
                 Cmd.CommandText = "SELECT CARI.ID, CARI.kod, CARI.adi, CARI.adres, CARI.vergidairesi, CARI.verginumarasi, CARI.indirimorani, CARI.fiyatno FROM CARI ORDER BY CARI.ID;"
 
                 Dim Rd As OleDb.OleDbDataReader

@@ -62,10 +62,10 @@ Public Class SubeSiparisUstBilgi
         ' position: 0 series, 1 number, 2 line, 3 document no, 4 date, 5 responsibility centre, 6
         ' and 7 warehouses, 8 to 16 line fields.
         If Iademi Then
-            strSql = String.Format("SELECT STOK_HAREKETLERI.sth_evrakno_seri, STOK_HAREKETLERI.sth_evrakno_sira, STOK_HAREKETLERI.sth_satirno, ISNULL(STOK_HAREKETLERI.sth_belge_no,''), STOK_HAREKETLERI.sth_belge_tarih, STOK_HAREKETLERI.sth_cari_srm_merkezi, STOK_HAREKETLERI.sth_giris_depo_no, STOK_HAREKETLERI.sth_cikis_depo_no, STOKLAR.sto_kod, STOKLAR.sto_isim, BARKOD_TANIMLARI.bar_kodu,STOK_HAREKETLERI.sth_miktar, dbo.fn_StokBirimi(STOKLAR.sto_kod,BARKOD_TANIMLARI.bar_birimpntr) AS [Birim Adı],BARKOD_TANIMLARI.bar_barkodtipi, 0 AS Envanter, (CASE WHEN BARKOD_TANIMLARI.bar_birimpntr = 1 THEN sto_birim1_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 2 THEN sto_birim2_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 3 THEN sto_birim3_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 4 THEN sto_birim4_katsayi END) AS  katsayi,STOK_HAREKETLERI.sth_aciklama as [Aciklama] FROM STOK_HAREKETLERI INNER JOIN STOKLAR ON STOK_HAREKETLERI.sth_stok_kod = STOKLAR.sto_kod LEFT OUTER JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu AND STOK_HAREKETLERI.sth_birim_pntr = BARKOD_TANIMLARI.bar_birimpntr WHERE STOK_HAREKETLERI.sth_evrakno_seri='{0}' AND STOK_HAREKETLERI.sth_evrakno_sira ={1} AND STOK_HAREKETLERI.sth_tip=2 and STOK_HAREKETLERI.sth_cins=6 and STOK_HAREKETLERI.sth_evraktip=2", SqlMetin(txtSeri.Text), SqlSayi(txtSira.Text))
+            strSql = String.Format("SELECT STOK_HAREKETLERI.sth_evrakno_seri, STOK_HAREKETLERI.sth_evrakno_sira, STOK_HAREKETLERI.sth_satirno, ISNULL(STOK_HAREKETLERI.sth_belge_no,''), STOK_HAREKETLERI.sth_belge_tarih, STOK_HAREKETLERI.sth_cari_srm_merkezi, STOK_HAREKETLERI.sth_giris_depo_no, STOK_HAREKETLERI.sth_cikis_depo_no, STOKLAR.sto_kod, STOKLAR.sto_isim, BARKOD_TANIMLARI.bar_kodu,STOK_HAREKETLERI.sth_miktar, dbo.fn_StokBirimi(STOKLAR.sto_kod,BARKOD_TANIMLARI.bar_birimpntr) AS [Birim Adı],STOK_HAREKETLERI.sth_birim_pntr, 0 AS Envanter, (CASE WHEN BARKOD_TANIMLARI.bar_birimpntr = 1 THEN sto_birim1_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 2 THEN sto_birim2_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 3 THEN sto_birim3_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 4 THEN sto_birim4_katsayi END) AS  katsayi,STOK_HAREKETLERI.sth_aciklama as [Aciklama] FROM STOK_HAREKETLERI INNER JOIN STOKLAR ON STOK_HAREKETLERI.sth_stok_kod = STOKLAR.sto_kod LEFT OUTER JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu AND STOK_HAREKETLERI.sth_birim_pntr = BARKOD_TANIMLARI.bar_birimpntr WHERE STOK_HAREKETLERI.sth_evrakno_seri='{0}' AND STOK_HAREKETLERI.sth_evrakno_sira ={1} AND STOK_HAREKETLERI.sth_tip=2 and STOK_HAREKETLERI.sth_cins=6 and STOK_HAREKETLERI.sth_evraktip=2", SqlMetin(txtSeri.Text), SqlSayi(txtSira.Text))
 
         Else
-            strSql = String.Format("SELECT DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_seri, DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_sira, ssip_satirno,ISNULL(DEPOLAR_ARASI_SIPARISLER.ssip_belgeno,''), DEPOLAR_ARASI_SIPARISLER.ssip_belge_tarih, DEPOLAR_ARASI_SIPARISLER.ssip_sormerkezi, DEPOLAR_ARASI_SIPARISLER.ssip_girdepo, DEPOLAR_ARASI_SIPARISLER.ssip_cikdepo, STOKLAR.sto_kod, STOKLAR.sto_isim, BARKOD_TANIMLARI.bar_kodu ,DEPOLAR_ARASI_SIPARISLER.ssip_miktar, dbo.fn_StokBirimi(STOKLAR.sto_kod, BARKOD_TANIMLARI.bar_birimpntr) AS [Birim Adı],BARKOD_TANIMLARI.bar_barkodtipi, dbo.fn_DepodakiMiktar2(STOKLAR.sto_kod,  DEPOLAR_ARASI_SIPARISLER.ssip_girdepo, '1900-01-01') AS Envanter, (CASE WHEN BARKOD_TANIMLARI.bar_birimpntr = 1 THEN sto_birim1_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 2 THEN sto_birim2_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 3 THEN sto_birim3_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 4 THEN sto_birim4_katsayi END) AS katsayi,DEPOLAR_ARASI_SIPARISLER.ssip_aciklama as Aciklama FROM DEPOLAR_ARASI_SIPARISLER INNER JOIN STOKLAR ON DEPOLAR_ARASI_SIPARISLER.ssip_stok_kod = STOKLAR.sto_kod LEFT OUTER JOIN BARKOD_TANIMLARI ON DEPOLAR_ARASI_SIPARISLER.ssip_birim_pntr = BARKOD_TANIMLARI.bar_birimpntr AND STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu  WHERE  (DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_seri = N'{0}') AND (DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_sira = {1})", SqlMetin(txtSeri.Text), SqlSayi(txtSira.Text))
+            strSql = String.Format("SELECT DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_seri, DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_sira, ssip_satirno,ISNULL(DEPOLAR_ARASI_SIPARISLER.ssip_belgeno,''), DEPOLAR_ARASI_SIPARISLER.ssip_belge_tarih, DEPOLAR_ARASI_SIPARISLER.ssip_sormerkezi, DEPOLAR_ARASI_SIPARISLER.ssip_girdepo, DEPOLAR_ARASI_SIPARISLER.ssip_cikdepo, STOKLAR.sto_kod, STOKLAR.sto_isim, BARKOD_TANIMLARI.bar_kodu ,DEPOLAR_ARASI_SIPARISLER.ssip_miktar, dbo.fn_StokBirimi(STOKLAR.sto_kod, BARKOD_TANIMLARI.bar_birimpntr) AS [Birim Adı],DEPOLAR_ARASI_SIPARISLER.ssip_birim_pntr, dbo.fn_DepodakiMiktar2(STOKLAR.sto_kod,  DEPOLAR_ARASI_SIPARISLER.ssip_girdepo, '1900-01-01') AS Envanter, (CASE WHEN BARKOD_TANIMLARI.bar_birimpntr = 1 THEN sto_birim1_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 2 THEN sto_birim2_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 3 THEN sto_birim3_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 4 THEN sto_birim4_katsayi END) AS katsayi,DEPOLAR_ARASI_SIPARISLER.ssip_aciklama as Aciklama FROM DEPOLAR_ARASI_SIPARISLER INNER JOIN STOKLAR ON DEPOLAR_ARASI_SIPARISLER.ssip_stok_kod = STOKLAR.sto_kod LEFT OUTER JOIN BARKOD_TANIMLARI ON DEPOLAR_ARASI_SIPARISLER.ssip_birim_pntr = BARKOD_TANIMLARI.bar_birimpntr AND STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu  WHERE  (DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_seri = N'{0}') AND (DEPOLAR_ARASI_SIPARISLER.ssip_evrakno_sira = {1})", SqlMetin(txtSeri.Text), SqlSayi(txtSira.Text))
         End If
         dt = UzakServis.ExecuteSql(Sql_Server, Database_Name, strSql).Tables(0)
         ' With no rows, nothing on the screen changes and no event is raised.
@@ -228,8 +228,8 @@ Public Class SubeSiparisUstBilgi
                 txtSeri_Validated(txtSeri, Nothing)
             End If
 
-            ' For returns only the captions swap here. The matching swap of values is in the Case
-            ' 6 and 7 branches of txtSeri_TextChanged.
+            ' For returns the captions swap here, and the SelectedIndexChanged handlers read the
+            ' two combos crosswise to match.
             If Iademi = True Then
                 Dim tempHedefDepo As String = lblKaynakDepo.Text
                 Dim tempKaynakDepo As String = lblHedefDepo.Text
@@ -345,11 +345,19 @@ Public Class SubeSiparisUstBilgi
     End Sub
 
     Private Sub cmbHedefDepo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbHedefDepo.SelectedIndexChanged
-        SiparisHeader.HedefDepo = CType(cmbHedefDepo.SelectedItem, ComboItem).Key
+        If Iademi Then
+            SiparisHeader.DepoNo = CType(cmbHedefDepo.SelectedItem, ComboItem).Key
+        Else
+            SiparisHeader.HedefDepo = CType(cmbHedefDepo.SelectedItem, ComboItem).Key
+        End If
     End Sub
 
     Private Sub cmbKaynakDepo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbKaynakDepo.SelectedIndexChanged
-        SiparisHeader.DepoNo = CType(cmbKaynakDepo.SelectedItem, ComboItem).Key
+        If Iademi Then
+            SiparisHeader.HedefDepo = CType(cmbKaynakDepo.SelectedItem, ComboItem).Key
+        Else
+            SiparisHeader.DepoNo = CType(cmbKaynakDepo.SelectedItem, ComboItem).Key
+        End If
     End Sub
 
     ''' <summary>

@@ -58,7 +58,7 @@ Public Class frmSiparisTahmin
             If Not Dset.Tables(0).Rows(i).Item(2) Is DBNull.Value Then
                 Satis_Miktari = Dset.Tables(0).Rows(i).Item(2) ' Satış Miktarı
                 Eldeki_Miktar = Dset.Tables(0).Rows(i).Item(3) ' Eldeki Miktar
-                If Eldeki_Miktar > 0 Then
+                If Eldeki_Miktar > 0 AndAlso Satis_Miktari > 0 Then
                     Eldeki_Miktar_Satış_Süresi = Math.Ceiling(((Sipariş_Gün_Miktar * Satis_Miktari) / Gun_Cinsinden_Satis) - Eldeki_Miktar)
                     Merkez_Depo_Satis_Suresi = Math.Ceiling((Sipariş_Gün_Miktar * Eldeki_Miktar) / Satis_Miktari)
                 Else
@@ -73,7 +73,8 @@ Public Class frmSiparisTahmin
                 Eldeki_Miktar_Satış_Süresi = 0
             End If
 
-            Sonuc.Rows.Add(Dset.Tables(0).Rows(i).Item(0), Dset.Tables(0).Rows(i).Item(1), Dset.Tables(0).Rows(i).Item(2), Dset.Tables(0).Rows(i).Item(3), Dset.Tables(0).Rows(i).Item(4), Merkez_Depo_Satis_Suresi, Eldeki_Miktar_Satış_Süresi)
+            ' Without a central depot (SatisDepoKod empty) the query has no "Merkez Depo Miktar" column.
+            Sonuc.Rows.Add(Dset.Tables(0).Rows(i).Item(0), Dset.Tables(0).Rows(i).Item(1), Dset.Tables(0).Rows(i).Item(2), Dset.Tables(0).Rows(i).Item(3), If(Dset.Tables(0).Columns.Contains("Merkez Depo Miktar"), Dset.Tables(0).Rows(i).Item(4), DBNull.Value), Merkez_Depo_Satis_Suresi, Eldeki_Miktar_Satış_Süresi)
         Next
 
         Dv = New DataView(Sonuc)

@@ -84,8 +84,8 @@ Public Class Frm_CashSend
         Label1.Text = "Aktarım devam ediyor..."
     End Sub
     ''' <summary>
-    ''' Stock_Exports catches its own exceptions, so its failures are reported through Mesaj rather
-    ''' than e.Error.
+    ''' A failed export reaches here as e.Error: HataVerdi is set and, when Asenkron, the form
+    ''' closes without OK.
     ''' </summary>
     Public Sub worker_complete(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker.RunWorkerCompleted
         If e.Error Is Nothing Then
@@ -96,12 +96,14 @@ Public Class Frm_CashSend
         Else
             HataVerdi = True
             Mesaj = "NCR Kasa için Aktarım Yapılamadı"
+            Label1.Text = "Stoklar Gönderilemedi"
+            If (Asenkron) Then Me.Close()
         End If
     End Sub
 
 #Region "STOKLARI GONDER"
 
-    Private Sub Gonderildi()
+    Private Sub Gonderildi(ByVal Tbl As DataTable)
 
         Dim bagla As New OleDbConnection(Cnn_String)
         Dim komut As OleDbCommand
@@ -109,9 +111,12 @@ Public Class Frm_CashSend
         bagla.Open()
         komut = New OleDbCommand
         komut.Connection = bagla
-        komut.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0"
-
-        komut.ExecuteNonQuery()
+        komut.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokid IN (SELECT stokid FROM TBL_BARKOD WHERE barkod = @barkod)"
+        komut.Parameters.Add("@barkod", OleDbType.VarChar)
+        For Each satir As DataRow In Tbl.Rows
+            komut.Parameters("@barkod").Value = satir("barkod")
+            komut.ExecuteNonQuery()
+        Next
 
         bagla.Close()
 
@@ -221,9 +226,9 @@ Public Class Frm_CashSend
                     kisim1 = 0
                     kisim2 = 0
                 End If
-                ' Only unit names longer than two characters keep their first two letters. Any
-                ' name of two characters or fewer, "KG" included, becomes "AD".
-                If BirimAdString.Length > 2 Then BirimAdString = BirimAdString.Substring(0, 2) Else : BirimAdString = "AD"
+                ' Unit names of two characters or more keep their first two letters, so "KG"
+                ' stays "KG". A shorter name becomes "AD".
+                If BirimAdString.Length >= 2 Then BirimAdString = BirimAdString.Substring(0, 2) Else : BirimAdString = "AD"
                 If BirimKatsayi <= 0 Then BirimKatsayi = 1
                 ' Example: 1 gives "001". Above 999 the text is four digits and the line fails the
                 ' length check.
@@ -258,17 +263,16 @@ Public Class Frm_CashSend
             Next
             ncrDosya.Close()
 
-            ' When not asynchronous, kasaya_gonder is cleared on every row of TBL_STOK, not just
-            ' the rows exported. This runs only after the file has been written without error.
-            If Not CBool(Asenkron) Then Gonderildi()
+            ' When not asynchronous, kasaya_gonder is cleared on the stocks exported. This runs
+            ' only after the file has been written without error.
+            If Not CBool(Asenkron) Then Gonderildi(Tbl)
 
             If IO.File.Exists(YardimciProgram) Then
                 Process.Start(YardimciProgram)
             End If
         Catch ex As Exception
-            MsgBox("Stoklar Gönderilemedi")
-
             Mesaj = "NCR Kasa için Stoklar Gönderilemedi"
+            Throw
         End Try
     End Sub
     ''' <summary>

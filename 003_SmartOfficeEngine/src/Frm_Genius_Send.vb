@@ -13,6 +13,7 @@ Partial Public Class Frm_Genius_Send
     Public HataVerdi As Boolean = False
     Public GonderilenKayitSayisi As Integer
     Private _gonderildi As Boolean
+    Private Gonderilenler As DataTable
 
     Public Property Gonderildimi() As Boolean
         Get
@@ -180,7 +181,8 @@ son:
         p.StartInfo.UseShellExecute = False
         p.StartInfo.RedirectStandardOutput = True
         p.StartInfo.WorkingDirectory = path
-        p.StartInfo.FileName = "degisenler.bat"
+        ' Process.Start does not look in WorkingDirectory, so the batch file is named with its folder.
+        p.StartInfo.FileName = path & "\degisenler.bat"
 
         p.Start()
         p.WaitForExit()
@@ -217,9 +219,8 @@ son:
             cmd.Parameters("@depoid").Value = Depo_No
             cmd.Parameters("@tarih").Value = New Date(Dte_Start.Value.Year, Dte_Start.Value.Month, Dte_Start.Value.Day, 0, 0, 0)
         Else
-            ' The third option reads the first column of the first row of Q_KasaAktarim2 as the
-            ' count, with register number 1.
-            cmd.CommandText = "SELECT * FROM Q_KasaAktarim2"
+            ' The third option counts the rows of Q_KasaAktarim2, with register number 1.
+            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim2"
             cmd.Parameters.Add("@depoid", OleDbType.VarChar)
             cmd.Parameters.Add("@kasa", OleDbType.Integer)
             cmd.Parameters("@depoid").Value = Depo_No
@@ -284,7 +285,7 @@ son:
         End If
         Select Case Islem_Tipi
             Case 0
-                geniusurunaktar.Stok_Karti(s, tarih, Depo_No, 1, zaman, stok_tipi)
+                Gonderilenler = geniusurunaktar.Stok_Karti(s, tarih, Depo_No, 1, zaman, stok_tipi)
             Case 1
                 geniusurunaktar.musterikart(s, tarih, Depo_No, zaman)
             Case 2
@@ -343,6 +344,8 @@ son:
 
                 If basarili = False Then
                     Mesaj = "Genius Kasa Aktarım Yapılamadı"
+                Else
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
                 End If
                 Me.Close()
             Else
@@ -403,10 +406,15 @@ son:
         Dim cmd As OleDbCommand = New OleDbCommand
 
         cmd.Connection = cnn
-        ' The flag is cleared on every row of TBL_STOK, not only on rows of this depot or rows
-        ' just exported.
-        cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0"
-        cmd.ExecuteNonQuery()
+        ' The flag is cleared on the stocks just exported.
+        cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokkod = @stokkod"
+        cmd.Parameters.Add("@stokkod", OleDbType.VarChar)
+        If Gonderilenler IsNot Nothing Then
+            For Each satir As DataRow In Gonderilenler.Rows
+                cmd.Parameters("@stokkod").Value = satir("Stok Kodu")
+                cmd.ExecuteNonQuery()
+            Next
+        End If
         cnn.Close()
         Me.Gonderildimi = True
     End Sub

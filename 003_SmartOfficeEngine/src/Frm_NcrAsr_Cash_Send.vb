@@ -74,8 +74,7 @@ Public Class Frm_NcrAsr_Cash_Send
 
 
     Public Sub worker_complete(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker.RunWorkerCompleted
-        ' Errors in Stock_Exports are caught inside it, so its failures are reported through Mesaj
-        ' and not through e.Error.
+        ' A failed export reaches here as e.Error.
         If e.Error Is Nothing Then
             ProgressBar1.Value = ProgressBar1.Maximum
             Label1.Text = "Aktarım Tamamlandı."
@@ -86,22 +85,28 @@ Public Class Frm_NcrAsr_Cash_Send
         Else
             HataVerdi = True
             Mesaj = "NCR Kasa için Aktarım Yapılamadı"
+            Label1.Text = "Stoklar Gönderilemedi"
+            If Asenkron = True Then Me.Close()
         End If
 
     End Sub
 
     ''' <summary>
-    ''' Resets kasaya_gonder to 0 for the whole TBL_STOK table.
+    ''' Resets kasaya_gonder to 0 for the stocks whose barcodes were exported.
     ''' </summary>
-    Private Sub Gonderildi()
+    Private Sub Gonderildi(ByVal Stoklar As DataTable)
 
         Dim Kasa_C As New OleDbConnection(Cnn_String)
         Kasa_C.Open()
         Dim Kasa_Cmd As New OleDbCommand
         Kasa_Cmd.Connection = Kasa_C
 
-        Kasa_Cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0"
-        Kasa_Cmd.ExecuteNonQuery()
+        Kasa_Cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokid IN (SELECT stokid FROM TBL_BARKOD WHERE barkod = @barkod)"
+        Kasa_Cmd.Parameters.Add("@barkod", OleDbType.VarChar)
+        For Each satir As DataRow In Stoklar.Rows
+            Kasa_Cmd.Parameters("@barkod").Value = satir("barkod")
+            Kasa_Cmd.ExecuteNonQuery()
+        Next
 
         Kasa_C.Close()
 
@@ -320,10 +325,10 @@ Public Class Frm_NcrAsr_Cash_Send
 
             Dosya_Yaz.Close()
 
-            ' Clears the send flag on every stock row, not only the exported ones, and only after
-            ' the file has been fully written.
+            ' Clears the send flag on the exported stocks, only after the file has been fully
+            ' written.
             If Asenkron = False Then 'Asenkron gönderimde veirtabanı değiştirmeyecek.
-                Gonderildi()
+                Gonderildi(Stoklar)
             End If
 
             ' An empty or missing path simply skips the helper program.
@@ -332,8 +337,8 @@ Public Class Frm_NcrAsr_Cash_Send
             End If
 
         Catch ex As Exception
-            MsgBox("Stoklar Gönderilemedi")
             Mesaj = "NCR Kasa için Stoklar Gönderilemedi"
+            Throw
         End Try
 
 

@@ -10,8 +10,7 @@ Public Class Frm_Scale_Send
     Dim terazi_tipi As TeraziTip
 
     ''' <summary>
-    ''' dowork picks the export method from this value. A value not listed here writes no file, and
-    ''' the worker still finishes as a success.
+    ''' dowork picks the export method from this value.
     ''' </summary>
     Public Enum TeraziTip
         ishida = 0
@@ -20,6 +19,9 @@ Public Class Frm_Scale_Send
         Zebra = 3
         caslp = 4
         caslpII = 5
+        ' The type SmartOffice sends for every scale it does not name (DigiSM80 among them); it
+        ' writes the DigiSM80 file.
+        preBaskul = 6
     End Enum
 #End Region
 
@@ -38,8 +40,7 @@ Public Class Frm_Scale_Send
     ' Public aktarım kayıt sayısı 
     Public HataVerdi As Boolean = False
     ''' <summary>
-    ''' Only the Ishida export sets this. It holds the count query's result, not the number of lines
-    ''' written.
+    ''' Set after every export from the count query's result, not the number of lines written.
     ''' </summary>
     Public GonderilenKayitSayisi As Integer
     Public Property Asenkron() As Boolean
@@ -179,13 +180,14 @@ Public Class Frm_Scale_Send
             Cas_Urun_Exp(CDate(paramters(0)), paramters(1), paramters(2))
         ElseIf TeraziTipi = TeraziTip.Zebra Then
             Zebra(CDate(paramters(0)), paramters(1), paramters(2))
-        ElseIf TeraziTipi = TeraziTip.digism80 Then
+        ElseIf TeraziTipi = TeraziTip.digism80 OrElse TeraziTipi = TeraziTip.preBaskul Then
             DigiSM80(CDate(paramters(0)), paramters(1), paramters(2))
         ElseIf TeraziTipi = TeraziTip.caslp Then
             Cas_Lp_Urun_Exp(CDate(paramters(0)), paramters(1), paramters(2))
         ElseIf TeraziTipi = TeraziTip.caslpII Then
             Cas_LpII_Urun_Exp(CDate(paramters(0)), paramters(1), paramters(2))
         End If
+        GonderilenKayitSayisi = Prg_Max
 
     End Sub
 
@@ -349,6 +351,8 @@ Public Class Frm_Scale_Send
                     tmp_fiyat = Mid(Format(Val(Tera("genelfiyat1")), "000000.00"), 1, 10)
                     fiyat_str = Replace(tmp_fiyat, ",", "")
                     fiyat_str = Replace(fiyat_str, ".", "")
+                Else
+                    fiyat_str = "00000000"
                 End If
 
                 rwd = Microsoft.VisualBasic.Right(tarti_barkod, 4)
@@ -832,6 +836,8 @@ Public Class Frm_Scale_Send
 
                 ElseIf Tera("genelfiyat1") IsNot DBNull.Value Then
                     fiyat = Mid(Format(Val(Tera("genelfiyat1")), "000000.00"), 1, 10)
+                Else
+                    fiyat = 0
                 End If
                 fiyatstr = fiyat
                 fiyatstr = fiyatstr.Replace(".", "")
@@ -957,6 +963,8 @@ Public Class Frm_Scale_Send
                     End If
                 ElseIf Tera("genelfiyat1") IsNot DBNull.Value Then
                     fiyat = Tera("genelfiyat1")
+                Else
+                    fiyat = 0
                 End If
                 ' n2 rounds to two decimals, and the string is parsed back into the Decimal with
                 ' the current culture. Separators are then removed and the result is zero-padded

@@ -558,10 +558,10 @@ Public Class Frm_Update
                         End If
 
                         If Not WorkData.Tables("STOK").Rows(s)("sta_kod") Is DBNull.Value Then
-                            db_altgrupad = WorkData.Tables("STOK").Rows(s)("sta_kod")
+                            db_altgrupkod = WorkData.Tables("STOK").Rows(s)("sta_kod")
                         End If
                         If Not WorkData.Tables("STOK").Rows(s)("sta_isim") Is DBNull.Value Then
-                            db_altgrupkod = WorkData.Tables("STOK").Rows(s)("sta_isim")
+                            db_altgrupad = WorkData.Tables("STOK").Rows(s)("sta_isim")
                         End If
 
                         If Not WorkData.Tables("STOK").Rows(s)("ryn_kod") Is DBNull.Value Then

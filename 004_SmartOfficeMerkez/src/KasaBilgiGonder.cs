@@ -109,7 +109,7 @@ namespace SmartOfficeMerkez
 
             while (dbr.Read())
             {
-                if (dbr[0] != null && dbr[1] != null)
+                if (!(dbr[0] is DBNull) && !(dbr[1] is DBNull))
                     DovizListe.Add(Convert.ToInt32(dbr[0]), Convert.ToDecimal(dbr[1]));
             }
             // Closes the reader so that the connection is free for later queries from the data
@@ -121,7 +121,7 @@ namespace SmartOfficeMerkez
         /// with several barcodes therefore yields several rows. The values passed to dt.Rows.Add
         /// must stay in the same order as the columns declared here.
         /// </summary>
-        private DataTable StokBilgi(string tarih)
+        public DataTable StokBilgi(string tarih)
         {
             DataTable dt = new DataTable();
 
@@ -659,18 +659,17 @@ namespace SmartOfficeMerkez
                 {
                     Vergino = (dbr[7].ToString());
                 }
-                DateTime EKSozlesme;
+                object EKSozlesme;
                 if ((dbr[8] == DBNull.Value || dbr[8] == null || dbr[8].ToString() == string.Empty))
                 {
-                    EKSozlesme = DateTime.Parse("");
+                    EKSozlesme = DBNull.Value;
                 }
                 else
                 {
-                    EKSozlesme = DateTime.Parse(dbr[8].ToString());
+                    // Drops the time part by formatting the date and parsing it back, which relies
+                    // on the current culture reading its own short date format.
+                    EKSozlesme = DateTime.Parse(DateTime.Parse(dbr[8].ToString()).ToShortDateString());
                 }
-                // Drops the time part by formatting the date and parsing it back, which relies on
-                // the current culture reading its own short date format.
-                EKSozlesme = DateTime.Parse(EKSozlesme.ToShortDateString());
                 string Adres;
                 if ((dbr[9] == DBNull.Value || dbr[9] == null || dbr[9].ToString() == string.Empty))
                 {
@@ -776,19 +775,19 @@ namespace SmartOfficeMerkez
                 string MTipi = " ";
                 if ((MTipi.Length > 0))
                 {
-                    MTipi = MTipi.PadRight(8 - MTipi.Length);
+                    MTipi = MTipi.PadRight(8);
                 }
 
                 string MSeviye = "1";
                 if ((MSeviye.Length > 0))
                 {
-                    MSeviye = MSeviye.PadRight(8 - MSeviye.Length);
+                    MSeviye = MSeviye.PadRight(8);
                 }
 
-                string M_AgentName = "";
+                string M_AgentName = " ";
                 if ((M_AgentName.Length > 0))
                 {
-                    M_AgentName = M_AgentName.PadRight(6 - M_AgentName.Length);
+                    M_AgentName = M_AgentName.PadRight(6);
                 }
 
                 string M_CreditOrPrepaid = "0";
@@ -801,7 +800,7 @@ namespace SmartOfficeMerkez
                 string m__Password = " ";
                 if ((m__Password.Length > 0))
                 {
-                    m__Password = m__Password.PadRight(10 - m__Password.Length);
+                    m__Password = m__Password.PadRight(10);
                 }
 
                 string[] M_CompanyFax = new string[dt.Rows.Count];
@@ -825,7 +824,7 @@ namespace SmartOfficeMerkez
                 string M_BankAuthorizationNumber = " ";
                 if ((M_BankAuthorizationNumber.Length > 0))
                 {
-                    M_BankAuthorizationNumber = M_BankAuthorizationNumber.PadRight(14 - M_BankAuthorizationNumber.Length);
+                    M_BankAuthorizationNumber = M_BankAuthorizationNumber.PadRight(14);
                 }
 
                 string[] M_StockControlTime = new string[dt.Rows.Count];
@@ -849,7 +848,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        m_htdivno[i] = m_htdivno[i].PadRight(24 - m_htdivno[i].Length);
+                        m_htdivno[i] = m_htdivno[i].PadRight(24);
                     }
                     MKodu[i] = dt.Rows[i][0].ToString();
                     MKodu[i] = MKodu[i].Trim();
@@ -859,7 +858,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MKodu[i] = MKodu[i].PadRight(24 - MKodu[i].Length);
+                        MKodu[i] = MKodu[i].PadRight(24);
                     }
                     MAdi[i] = dt.Rows[i][1].ToString();
                     MAdi[i] = MAdi[i].Trim();
@@ -869,7 +868,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MAdi[i] = MAdi[i].PadRight(30 - MAdi[i].Length);
+                        MAdi[i] = MAdi[i].PadRight(30);
                     }
                     // Column 8 is the customer's creation date, formatted as text by the current
                     // culture.
@@ -881,7 +880,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_ParentInstitutionCode[i] = M_ParentInstitutionCode[i].PadRight(14 - M_ParentInstitutionCode[i].Length);
+                        M_ParentInstitutionCode[i] = M_ParentInstitutionCode[i].PadRight(14);
                     }
                     // These three fields all come from the address (column 9). Line breaks are
                     // removed so that a record cannot split across lines.
@@ -894,7 +893,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MVergilink[i] = MVergilink[i].PadRight(30 - MVergilink[i].Length);
+                        MVergilink[i] = MVergilink[i].PadRight(30);
                     }
                     MIllerLink[i] = dt.Rows[i][9].ToString();
                     MIllerLink[i] = MIllerLink[i].Trim();
@@ -905,7 +904,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MIllerLink[i] = MIllerLink[i].PadRight(30 - MIllerLink[i].Length);
+                        MIllerLink[i] = MIllerLink[i].PadRight(30);
                     }
                     m_Adres[i] = dt.Rows[i][9].ToString();
                     m_Adres[i] = m_Adres[i].Trim();
@@ -916,7 +915,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        m_Adres[i] = m_Adres[i].PadRight(30 - m_Adres[i].Length);
+                        m_Adres[i] = m_Adres[i].PadRight(30);
                     }
                     M_CompanyFax[i] = dt.Rows[i][11].ToString();
                     M_CompanyFax[i] = M_CompanyFax[i].Trim();
@@ -926,7 +925,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyFax[i] = M_CompanyFax[i].PadRight(25 - M_CompanyFax[i].Length);
+                        M_CompanyFax[i] = M_CompanyFax[i].PadRight(25);
                     }
                     M_CompanyCity[i] = dt.Rows[i][10].ToString();
                     M_CompanyCity[i] = M_CompanyCity[i].Trim();
@@ -936,7 +935,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyCity[i] = M_CompanyCity[i].PadRight(20 - M_CompanyCity[i].Length);
+                        M_CompanyCity[i] = M_CompanyCity[i].PadRight(20);
                     }
                     M_CompanyTelephone[i] = dt.Rows[i][12].ToString();
                     M_CompanyTelephone[i] = M_CompanyTelephone[i].Trim();
@@ -946,7 +945,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyTelephone[i] = M_CompanyTelephone[i].PadRight(25 - M_CompanyTelephone[i].Length);
+                        M_CompanyTelephone[i] = M_CompanyTelephone[i].PadRight(25);
                     }
                     m_SollCalManYZ[i] = dt.Rows[i][13].ToString();
                     m_SollCalManYZ[i] = m_SollCalManYZ[i].Trim();
@@ -956,7 +955,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        m_SollCalManYZ[i] = m_SollCalManYZ[i].PadRight(25 - m_SollCalManYZ[i].Length);
+                        m_SollCalManYZ[i] = m_SollCalManYZ[i].PadRight(25);
                     }
                     M_CompanyEmail[i] = dt.Rows[i][5].ToString();
                     M_CompanyEmail[i] = M_CompanyEmail[i].Trim();
@@ -966,7 +965,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyEmail[i] = M_CompanyEmail[i].PadRight(25 - M_CompanyEmail[i].Length);
+                        M_CompanyEmail[i] = M_CompanyEmail[i].PadRight(25);
                     }
                     M_LastStockControlTime[i] = dt.Rows[i][6].ToString();
                     M_LastStockControlTime[i] = M_LastStockControlTime[i].Trim();
@@ -976,7 +975,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_LastStockControlTime[i] = M_LastStockControlTime[i].PadRight(50 - M_LastStockControlTime[i].Length);
+                        M_LastStockControlTime[i] = M_LastStockControlTime[i].PadRight(50);
                     }
                     M_CompanyWebsite[i] = dt.Rows[i][4].ToString();
                     M_CompanyWebsite[i] = M_CompanyWebsite[i].Trim();
@@ -986,7 +985,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyWebsite[i] = M_CompanyWebsite[i].PadRight(20 - M_CompanyWebsite[i].Length);
+                        M_CompanyWebsite[i] = M_CompanyWebsite[i].PadRight(20);
                     }
                     MRegister_no[i] = dt.Rows[i][7].ToString();
                     MRegister_no[i] = MRegister_no[i].Trim();
@@ -996,7 +995,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MRegister_no[i] = MRegister_no[i].PadRight(12 - MRegister_no[i].Length);
+                        MRegister_no[i] = MRegister_no[i].PadRight(12);
                     }
                     M_Registrationpartidno[i] = dt.Rows[i][14].ToString();
                     M_Registrationpartidno[i] = M_Registrationpartidno[i].Trim();
@@ -1006,7 +1005,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_Registrationpartidno[i] = M_Registrationpartidno[i].PadRight(20 - M_Registrationpartidno[i].Length);
+                        M_Registrationpartidno[i] = M_Registrationpartidno[i].PadRight(20);
                     }
                     M_CreditLimit[i] = dt.Rows[i][15].ToString();
                     M_CreditLimit[i] = M_CreditLimit[i].Trim();
@@ -1026,7 +1025,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_DiscountRate[i] = M_DiscountRate[i].PadRight(6 - M_DiscountRate[i].Length);
+                        M_DiscountRate[i] = M_DiscountRate[i].PadRight(6);
                     }
                     // Reparses the field as an integer and formats it with the pattern "0,0.00". A
                     // value of 0 becomes "00.00", with the current culture's decimal separator.
@@ -1043,7 +1042,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        m_Garanti[i] = m_Garanti[i].PadRight(24 - m_Garanti[i].Length);
+                        m_Garanti[i] = m_Garanti[i].PadRight(24);
                     }
                     MGrup[i] = dt.Rows[i][0].ToString();
                     MGrup[i] = MGrup[i].Trim();
@@ -1053,7 +1052,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MGrup[i] = MGrup[i].PadRight(24 - MGrup[i].Length);
+                        MGrup[i] = MGrup[i].PadRight(24);
                     }
                     MVergiDai[i] = dt.Rows[i][0].ToString();
                     MVergiDai[i] = MVergiDai[i].Trim();
@@ -1063,7 +1062,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        MVergiDai[i] = MVergiDai[i].PadRight(24 - MVergiDai[i].Length);
+                        MVergiDai[i] = MVergiDai[i].PadRight(24);
                     }
                     M_CompanyName[i] = dt.Rows[i][1].ToString();
                     M_CompanyName[i] = M_CompanyName[i].Trim();
@@ -1073,7 +1072,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_CompanyName[i] = M_CompanyName[i].PadRight(30 - M_CompanyName[i].Length);
+                        M_CompanyName[i] = M_CompanyName[i].PadRight(30);
                     }
                     M_StockControlTime[i] = (dt.Rows[i][8]).ToString();
                     M_StockControlTime[i] = (M_StockControlTime[i]).Trim();
@@ -1083,7 +1082,7 @@ namespace SmartOfficeMerkez
                     }
                     else
                     {
-                        M_StockControlTime[i] = M_StockControlTime[i].PadRight(14 - M_StockControlTime[i].Length);
+                        M_StockControlTime[i] = M_StockControlTime[i].PadRight(14);
                     }
 
                     // This is the "01" record. The order of concatenation is the field order of

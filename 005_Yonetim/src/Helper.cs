@@ -4,7 +4,7 @@ using Converter;
 using DevExpress.XtraBars;
 using System.Windows.Forms;
 using System.ComponentModel;
-using System.Data.Objects;
+using System.Data.Entity.Core.Objects;
 using System.Linq.Expressions;
 using DevExpress.XtraGrid;
 

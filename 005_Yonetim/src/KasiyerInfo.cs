@@ -1,7 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Yonetim.DATA;
+using Yonetim.MerkezData;
+using KasaAlimEntities = Yonetim.MerkezData.MerkezKasaAlimEntities;
 
 namespace Yonetim
 {
@@ -74,7 +75,7 @@ namespace Yonetim
                     Kasiyer ksy = ety.Kasiyerler.Where(x => x.ID == ID).FirstOrDefault();
                     if (ksy == null)
                     {
-                        ety.AddToKasiyerler(new DATA.Kasiyer()
+                        ety.AddToKasiyerler(new MerkezData.Kasiyer()
                         {
                             Aciklama = Adi,
                             MagazaID = Magaza.ID

@@ -1,6 +1,7 @@
 using System.Collections.Generic;
 using System.Linq;
-using Yonetim.DATA;
+using Yonetim.MerkezData;
+using KasaAlimEntities = Yonetim.MerkezData.MerkezKasaAlimEntities;
 using System.Windows.Forms;
 
 
@@ -84,7 +85,7 @@ namespace Yonetim
                     Magaza mgz = ety.Magazalar.Where(x => x.No == No).FirstOrDefault();
                     if (mgz == null)
                     {
-                        ety.AddToMagazalar(new DATA.Magaza() { Aciklama = Adi, No = No });
+                        ety.AddToMagazalar(new MerkezData.Magaza() { Aciklama = Adi, No = No });
                     }
                     else
                     {
@@ -94,6 +95,7 @@ namespace Yonetim
                 }
                 catch
                 {
+                    sonuc = false;
                 }
             }
             return sonuc;
@@ -146,7 +148,7 @@ namespace Yonetim
         /// </summary>
         public bool MagazaBilgiGonder()
         {
-            bool sonuc = false;
+            bool sonuc = true;
             using (KasaAlimEntities ety = new KasaAlimEntities())
             {
                 foreach (var item in ety.Magazalar.Select(x => x.ID).ToList())

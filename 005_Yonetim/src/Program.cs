@@ -1,7 +1,7 @@
 using System;
 using System.Windows.Forms;
 using System.Security.Cryptography;
-using Yonetim.DATA;
+using Yonetim.MerkezData;
 using Yonetim.SessionMaganager;
 
 namespace Yonetim

@@ -2,7 +2,8 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
-using Yonetim.DATA;
+using Yonetim.MerkezData;
+using KasaAlimEntities = Yonetim.MerkezData.MerkezKasaAlimEntities;
 
 namespace Yonetim
 {
@@ -47,13 +48,13 @@ namespace Yonetim
             {
                 try
                 {
-                    Yonetim.DATA.Tanim temp = ety.Tanimlar.Where(x => x.ID == ID).FirstOrDefault();
+                    Yonetim.MerkezData.Tanim temp = ety.Tanimlar.Where(x => x.ID == ID).FirstOrDefault();
                     if (temp != null)
                     {
                         temp.Aciklama = Aciklama;
                     }
                     else 
-                        ety.AddToTanimlar(new DATA.Tanim() { Aciklama = Aciklama ,Tip = (byte)Tip});
+                        ety.AddToTanimlar(new MerkezData.Tanim() { Aciklama = Aciklama ,Tip = (byte)Tip});
                     ety.SaveChanges();
                 }
                 catch {
@@ -144,7 +145,7 @@ namespace Yonetim
             {
                 try
                 {
-                    Yonetim.DATA.Tanim temp = ety.Tanimlar.Where(x => x.ID == tnm.ID).FirstOrDefault();
+                    Yonetim.MerkezData.Tanim temp = ety.Tanimlar.Where(x => x.ID == tnm.ID).FirstOrDefault();
                     if (temp != null)
                     {
                         ety.DeleteObject(temp);

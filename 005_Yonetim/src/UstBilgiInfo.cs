@@ -1,7 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Yonetim.DATA;
+using Yonetim.MerkezData;
+using KasaAlimEntities = Yonetim.MerkezData.MerkezKasaAlimEntities;
 
 namespace Yonetim
 {
@@ -124,8 +125,8 @@ namespace Yonetim
 
         /// <summary>
         /// Saving replaces the header rather than updating it. A header with the same ID is deleted
-        /// and a new one inserted, so the stored header gets a new ID. This object's ID is not
-        /// changed.
+        /// with its lines and a new one inserted, so the stored header gets a new ID. This object's
+        /// ID is not changed.
         /// </summary>
         public bool KaydetGuncelle()
         {
@@ -143,6 +144,8 @@ namespace Yonetim
                     if (temp != null)
                     {
                         ety.DeleteObject(temp);
+                        foreach (var eski in ety.Hareketler.Where(x => x.EvrakID == ID).ToList())
+                            ety.DeleteObject(eski);
                     }
                     // Kasiyer and Magaza must be set. A null here throws, which rolls back and
                     // returns false. The decimal totals are converted to double for the entity.

@@ -1,8 +1,8 @@
 namespace Yonetim.ClientData
 {
-    using System.Data.EntityClient;
-    using System.Data.Objects.DataClasses;
-    using System.Data.Objects;
+    using System.Data.Entity.Core.EntityClient;
+    using System.Data.Entity.Core.Objects.DataClasses;
+    using System.Data.Entity.Core.Objects;
     
     /// <summary>
     /// Object context over the local compact database holding cashiers, definitions, register

@@ -1,7 +1,7 @@
 namespace Yonetim.MerkezData
 {
-    using System.Data.Objects;
-    using System.Data.EntityClient;
+    using System.Data.Entity.Core.Objects;
+    using System.Data.Entity.Core.EntityClient;
     
     /// <summary>
     /// Object context over the central SQL Server database, including the per-store send flags.
@@ -45,6 +45,19 @@ namespace Yonetim.MerkezData
             }
         }
         private ObjectSet<BilgiAlimi> _BilgiAlimlari;
+    
+        public ObjectSet<Magaza> Magazalar
+        {
+            get
+            {
+                if (_Magazalar == null)
+                {
+                    _Magazalar = base.CreateObjectSet<Magaza>("Magazalar");
+                }
+                return _Magazalar;
+            }
+        }
+        private ObjectSet<Magaza> _Magazalar;
     
         /// <summary>
         /// These sets use the MerkezData entity types, so an object loaded through the local
@@ -105,6 +118,11 @@ namespace Yonetim.MerkezData
         public void AddToBilgiAlimlari(BilgiAlimi bilgiAlimi)
         {
             base.AddObject("BilgiAlimlari", bilgiAlimi);
+        }
+    
+        public void AddToMagazalar(Magaza magaza)
+        {
+            base.AddObject("Magazalar", magaza);
         }
     
         public void AddToKasiyerler(Kasiyer kasiyer)

@@ -1,0 +1,249 @@
+Imports System.ComponentModel
+Imports System.IO
+Imports DevExpress.Utils
+Imports FastReport
+
+''' <summary>
+''' One order or waybill document of the type FormNo: the header control, its lines picked through
+''' FrmListe or typed barcodes, the save through the service call of its type and the print with the
+''' type's layout from FrmDizayn. Orders are depot orders (DEPOLAR_ARASI_SIPARISLER); returns and
+''' waybills are depot movements (STOK_HAREKETLERI), which the header control reads in return mode.
+''' </summary>
+Public Class FrmFirmaSiparis
+
+    Private Shared ReadOnly Basliklar() As String = {"Bayi Sipariş", "Şube Sipariş", "Bayi İade", "Depo Sevk İade", "Alış İrsaliyesi", "Alış İade İrsaliyesi", "Satış İrsaliyesi"}
+    ' The layout names FrmDizayn saves, by EvrakTipi value.
+    Private Shared ReadOnly Raporlar() As String = {"Bayi", "Sube", "BayiIadeSiparis", "DepoSevkIade", "AlisIrsaliyesi", "AlisIadeIrsaliyesi", "SatisIrsaliyesi"}
+
+    Private Liste As New List(Of SiparisHareketBilgi)
+    ' The lines of a loaded document: the service deletes them before it writes the lines again.
+    Private EskiSatirlar As New List(Of SiparisHareketBilgi)
+
+    Private _formNo As EvrakTipi
+    ''' <summary>
+    ''' Set before ShowDialog: it puts the header control in return mode before the control loads.
+    ''' </summary>
+    Public Property FormNo() As EvrakTipi
+        Get
+            Return _formNo
+        End Get
+        Set(ByVal value As EvrakTipi)
+            _formNo = value
+            SubeSiparisUstBilgi1.Iademi = Not (value = EvrakTipi.BayiSiparis Or value = EvrakTipi.SubeSiparis)
+        End Set
+    End Property
+
+    Private Sub FrmFirmaSiparis_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        UzakServis.Url = Servis_Url
+        Me.Text = Basliklar(FormNo)
+        Me.btnUrun.Buttons(0).Shortcut = New KeyShortcut(Keys.F10)
+        Me.GridControl1.DataSource = Liste
+        For i = 0 To Me.GridView1.Columns.Count - 1
+            Dim ad As String = Me.GridView1.Columns(i).FieldName
+            Me.GridView1.Columns(i).Visible = {"Barkod", "StokKodu", "StokAdi", "Miktar", "Birim", "Aciklama"}.Contains(ad) Or (SiparisFiyatGirilsinmi And (ad = "BirimFiyat" Or ad = "Tutar"))
+            Me.GridView1.Columns(i).OptionsColumn.AllowEdit = {"Barkod", "StokKodu", "StokAdi", "Miktar", "Aciklama", "BirimFiyat"}.Contains(ad)
+        Next
+        Me.GridView1.Columns("Barkod").ColumnEdit = btnUrun
+        Me.GridView1.Columns("StokKodu").ColumnEdit = btnUrun
+        Me.GridView1.Columns("StokAdi").ColumnEdit = btnUrun
+        Me.NewLine()
+    End Sub
+
+    Private Sub NewLine()
+        If Liste.Count = 0 OrElse Liste.All(Function(x) x.StokKodu <> "" And x.Miktar > 0) Then
+            Liste.Add(New SiparisHareketBilgi)
+            Me.GridControl1.RefreshDataSource()
+            Me.GridView1.FocusedColumn = Me.GridView1.Columns("Barkod")
+            Me.GridView1.FocusedRowHandle = Liste.Count - 1
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills the line from the stock card found by where; False when nothing is found.
+    ''' </summary>
+    Private Function StokBul(ByVal satir As SiparisHareketBilgi, ByVal where As String) As Boolean
+        Dim dt As DataTable = UzakServis.ExecuteSql(Sql_Server, Database_Name, "SELECT STOKLAR.sto_kod, STOKLAR.sto_isim, BARKOD_TANIMLARI.bar_kodu, dbo.fn_StokBirimi(STOKLAR.sto_kod, BARKOD_TANIMLARI.bar_birimpntr), BARKOD_TANIMLARI.bar_birimpntr, (CASE WHEN BARKOD_TANIMLARI.bar_birimpntr = 2 THEN sto_birim2_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 3 THEN sto_birim3_katsayi WHEN BARKOD_TANIMLARI.bar_birimpntr = 4 THEN sto_birim4_katsayi ELSE sto_birim1_katsayi END) FROM STOKLAR LEFT JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu WHERE " & where).Tables(0)
+        If dt.Rows.Count = 0 Then Return False
+        Dim r As DataRow = dt.Rows(0)
+        satir.StokKodu = r.Item(0)
+        satir.StokAdi = r.Item(1)
+        satir.Barkod = Convert.ToString(r.Item(2))
+        satir.Birim = Convert.ToString(r.Item(3))
+        satir.BirimPntr = If(r.IsNull(4), 1, r.Item(4))
+        satir.Katsayi = If(r.IsNull(5) OrElse r.Item(5) = 0, 1, r.Item(5))
+        Me.GridControl1.RefreshDataSource()
+        Me.GridView1.FocusedColumn = Me.GridView1.Columns("Miktar")
+        Return True
+    End Function
+
+    Private Shared Function Metin(ByVal deger As String) As String
+        Return If(deger, "").Replace("'", "''")
+    End Function
+
+    Private Sub btnUrun_ButtonClick(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles btnUrun.ButtonClick
+        Using listeForm As New FrmListe
+            listeForm.Filtre = Depo_Kod
+            listeForm.ListeTipi = FrmListe.ListeTipleri.SubeUrunListe
+            Me.GridView1.PostEditor()
+            Dim deger As String = Metin(Convert.ToString(Me.GridView1.GetRowCellValue(Me.GridView1.FocusedRowHandle, Me.GridView1.FocusedColumn)))
+            If Me.GridView1.FocusedColumn Is Me.GridView1.Columns("StokKodu") Then
+                listeForm.StartWith = String.Format("WHERE STOKLAR.sto_kod LIKE N'{0}%'", deger)
+            ElseIf Me.GridView1.FocusedColumn Is Me.GridView1.Columns("StokAdi") Then
+                listeForm.StartWith = String.Format("WHERE STOKLAR.sto_isim LIKE N'{0}%'", deger)
+            ElseIf Me.GridView1.FocusedColumn Is Me.GridView1.Columns("Barkod") Then
+                listeForm.StartWith = String.Format("WHERE BARKOD_TANIMLARI.bar_kodu LIKE N'{0}%'", deger)
+            End If
+            If listeForm.ShowDialog() = DialogResult.Yes AndAlso listeForm.Tag <> Nothing Then
+                ' Tag is "codeænameæbarcode"; the barcode picks the unit when there is one.
+                Dim secilen() As String = listeForm.Tag.ToString.Split("æ"c)
+                If secilen(2) <> "" Then
+                    StokBul(Liste(Me.GridView1.FocusedRowHandle), String.Format("BARKOD_TANIMLARI.bar_kodu = N'{0}'", Metin(secilen(2))))
+                Else
+                    StokBul(Liste(Me.GridView1.FocusedRowHandle), String.Format("STOKLAR.sto_kod = N'{0}'", Metin(secilen(0))))
+                End If
+            End If
+        End Using
+    End Sub
+
+    Private Sub GridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridView1.KeyDown
+        If Me.GridView1.FocusedRowHandle < 0 Then Return
+        Me.GridView1.PostEditor()
+        Dim satir As SiparisHareketBilgi = Liste(Me.GridView1.FocusedRowHandle)
+        If e.KeyCode = Keys.Down Or (e.KeyCode = Keys.Enter And Me.GridView1.FocusedColumn Is Me.GridView1.Columns("Miktar")) Then
+            Me.NewLine()
+        ElseIf e.Control And e.KeyCode = Keys.D Then
+            Liste.Remove(satir)
+            Me.GridControl1.RefreshDataSource()
+            Me.NewLine()
+        ElseIf e.KeyCode = Keys.Enter Then
+            If Me.GridView1.FocusedColumn Is Me.GridView1.Columns("Barkod") And satir.Barkod <> "" Then
+                If Not StokBul(satir, String.Format("BARKOD_TANIMLARI.bar_kodu = N'{0}'", Metin(satir.Barkod))) Then MessageBox.Show("Barkod bulunamadı")
+            ElseIf Me.GridView1.FocusedColumn Is Me.GridView1.Columns("StokKodu") And satir.StokKodu <> "" Then
+                StokBul(satir, String.Format("STOKLAR.sto_kod = N'{0}'", Metin(satir.StokKodu)))
+            ElseIf Me.GridView1.FocusedColumn Is Me.GridView1.Columns("StokAdi") And satir.StokAdi <> "" Then
+                StokBul(satir, String.Format("STOKLAR.sto_isim = N'{0}'", Metin(satir.StokAdi)))
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A loaded document replaces the lines; saving it again rewrites it under the same number.
+    ''' </summary>
+    Private Sub SubeSiparisUstBilgi1_KayitVarmi(ByVal sonuc As Boolean, ByVal lines As List(Of SiparisHareketBilgi)) Handles SubeSiparisUstBilgi1.KayitVarmi
+        Liste.Clear()
+        Liste.AddRange(lines)
+        EskiSatirlar = New List(Of SiparisHareketBilgi)(lines)
+        Me.GridControl1.RefreshDataSource()
+        Me.NewLine()
+    End Sub
+
+    Private Function SrmMerkez(ByVal header As SiparisUstBilgi) As String
+        If header.SrmMerkez <> "" Then Return header.SrmMerkez
+        Return If(FormNo = EvrakTipi.BayiSiparis Or FormNo = EvrakTipi.BayiIadeSiparis, BayiSrmKod, SubeSrmKod)
+    End Function
+
+    ''' <summary>
+    ''' The rows of the document in the columns of its ERP table, one row per line.
+    ''' </summary>
+    Private Function Tablo(ByVal header As SiparisUstBilgi, ByVal satirlar As List(Of SiparisHareketBilgi)) As DataTable
+        Dim dt As New DataTable
+        Dim iade As Boolean = SubeSiparisUstBilgi1.Iademi
+        Dim ad() As String
+        If iade Then
+            dt.TableName = "STOK_HAREKETLERI"
+            ad = {"sth_evrakno_seri", "sth_evrakno_sira", "sth_satirno", "sth_belge_no", "sth_belge_tarih", "sth_cari_srm_merkezi", "sth_cikis_depo_no", "sth_giris_depo_no", "sth_stok_kod", "sth_miktar", "sth_birim_pntr", "sth_aciklama", "sth_tip", "sth_cins", "sth_evraktip", "sth_normal_iade"}
+        Else
+            dt.TableName = "DEPOLAR_ARASI_SIPARISLER"
+            ad = {"ssip_evrakno_seri", "ssip_evrakno_sira", "ssip_satirno", "ssip_belgeno", "ssip_belge_tarih", "ssip_sormerkezi", "ssip_girdepo", "ssip_cikdepo", "ssip_stok_kod", "ssip_miktar", "ssip_birim_pntr", "ssip_aciklama"}
+        End If
+        Dim tip() As Type = {GetType(String), GetType(Integer), GetType(Integer), GetType(String), GetType(DateTime), GetType(String), GetType(Integer), GetType(Integer), GetType(String), GetType(Decimal), GetType(Integer), GetType(String), GetType(Integer), GetType(Integer), GetType(Integer), GetType(Integer)}
+        For i = 0 To ad.Length - 1
+            dt.Columns.Add(ad(i), tip(i))
+        Next
+        If SiparisFiyatGirilsinmi Then dt.Columns.Add(If(iade, "sth_tutar", "ssip_tutar"), GetType(Decimal))
+        For Each s In satirlar
+            ' The stored quantity is in the stock's first unit; KayitBul divides it by the factor.
+            Dim degerler As New List(Of Object) From {header.Seri, header.Sira, s.Satir, If(header.BelgeNo, ""), header.EvrakTarihi.Date, SrmMerkez(header), header.DepoNo, header.HedefDepo, s.StokKodu, s.Miktar * If(s.Katsayi = 0, 1, s.Katsayi), s.BirimPntr, If(s.Aciklama, "")}
+            ' Every document kept as a movement is a depot transfer, the kind KayitBul reads back.
+            If iade Then degerler.AddRange({2, 6, 2, If(FormNo = EvrakTipi.BayiIadeSiparis Or FormNo = EvrakTipi.DepoSevkIade Or FormNo = EvrakTipi.AlisIadeIrsaliyesi, 1, 0)})
+            If SiparisFiyatGirilsinmi Then degerler.Add(s.Tutar)
+            dt.Rows.Add(degerler.ToArray())
+        Next
+        Return dt
+    End Function
+
+    Private Sub btnKaydet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKaydet.Click
+        Me.GridView1.PostEditor()
+        Dim header As SiparisUstBilgi = SubeSiparisUstBilgi1.SiparisHeader
+        Dim satirlar As List(Of SiparisHareketBilgi) = Liste.Where(Function(x) x.StokKodu <> "" And x.Miktar > 0).ToList()
+        ' EksikGirisVarmi is True when the header is complete.
+        If header Is Nothing OrElse Not header.EksikGirisVarmi Then
+            MessageBox.Show("Evrak bilgileri eksik: seri, sıra ve iki farklı depo seçilmeli.")
+            Return
+        End If
+        If satirlar.Count = 0 Then
+            MessageBox.Show("Evrakta satır yok.")
+            Return
+        End If
+        ' The old lines go with the line numbers they were stored under, before renumbering.
+        Dim silinen As DataTable = Tablo(header, EskiSatirlar)
+        For i = 0 To satirlar.Count - 1
+            satirlar(i).Satir = i
+        Next
+        Dim dt As DataTable = Tablo(header, satirlar)
+        Try
+            Select Case FormNo
+                Case EvrakTipi.BayiSiparis
+                    UzakServis.ExecuteBayisSiparis(Sql_Server, Database_Name, dt, silinen)
+                Case EvrakTipi.SubeSiparis
+                    UzakServis.ExecuteDepoSiparis(Sql_Server, Database_Name, dt, silinen)
+                Case Else
+                    UzakServis.ExecuteIrsaliye(Sql_Server, Database_Name, dt, silinen)
+            End Select
+        Catch ex As Exception
+            MessageBox.Show("Evrak kaydedilemedi: " & ex.Message)
+            Return
+        End Try
+        EskiSatirlar = satirlar
+        ' A copy of the document (header and lines) is kept in the order folder when one is set.
+        If SiparisSaveFolder <> "" Then
+            BinarySerialization.Path = SiparisSaveFolder
+            BinarySerialization.DosyaAdi = String.Format("{0}{1}_{2}.sip", header.Seri, header.Sira, FormNo)
+            BinarySerialization.Serialization(New Object() {header, satirlar})
+            BinarySerialization.Path = ""
+        End If
+        MessageBox.Show(String.Format("{0} {1}-{2} kaydedildi.", Me.Text, header.Seri, header.Sira))
+    End Sub
+
+    Private Sub btnYazdir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYazdir.Click
+        Me.GridView1.PostEditor()
+        Dim header As SiparisUstBilgi = SubeSiparisUstBilgi1.SiparisHeader
+        Dim item As New PrintItem
+        item.Tarih = header.EvrakTarihi
+        item.Seri = header.Seri
+        item.Sira = header.Sira
+        item.SorumlulukMerkezi = SrmMerkez(header)
+        item.KaynakDepo = SubeSiparisUstBilgi1.cmbKaynakDepo.Text
+        item.HedefDepo = SubeSiparisUstBilgi1.cmbHedefDepo.Text
+        item.CariKodu = Settings.Instance.GetValue(Information.CariKodu)
+        item.CariUnvani = Settings.Instance.GetValue(Information.CariAdi)
+        item.SiparisIsmiYazan = header.SiparisiOlusturaninAdi
+        item.Lines = New BindingList(Of HareketSatiri)
+        For Each s In Liste.Where(Function(x) x.StokKodu <> "")
+            item.Lines.Add(New HareketSatiri With {.Barkodu = s.Barkod, .StokKodu = s.StokKodu, .StokAdi = s.StokAdi, .Aciklama = s.Aciklama, .Birim = s.Birim, .Miktar = s.Miktar, .NetAgirlik = s.NetAgirlik})
+        Next
+        Dim reportPath As String = Application.StartupPath & "\\" & Raporlar(FormNo) & ".repx"
+        Dim rapor As Report = If(File.Exists(reportPath), Report.FromFile(reportPath), New Report())
+        rapor.RegisterData(New BindingSource With {.DataSource = item}, "Invoice", 10)
+        rapor.GetDataSource("Invoice").Enabled = True
+        rapor.Show()
+    End Sub
+
+    Private Sub btnYeni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYeni.Click
+        Liste.Clear()
+        EskiSatirlar.Clear()
+        SubeSiparisUstBilgi1.Enabled = True
+        SubeSiparisUstBilgi1.Yeni()
+        Me.NewLine()
+    End Sub
+End Class

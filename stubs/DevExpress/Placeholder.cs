@@ -1,2 +1,0 @@
-// Stand-in for DevExpress (not served here): filled in by its own issue.
-namespace DevExpress { }

@@ -1,2 +1,0 @@
-// Stand-in for FastReport (not served here): filled in by its own issue.
-namespace FastReport { }
