@@ -143,31 +143,23 @@ Public Class FrmFirmaSiparis
     End Function
 
     ''' <summary>
-    ''' The rows of the document in the columns of its ERP table, one row per line.
+    ''' One row per line, in columns named after the header and line fields; the service writes
+    ''' them into the table of the call.
     ''' </summary>
     Private Function Tablo(ByVal header As SiparisUstBilgi, ByVal satirlar As List(Of SiparisHareketBilgi)) As DataTable
-        Dim dt As New DataTable
-        Dim iade As Boolean = SubeSiparisUstBilgi1.Iademi
-        Dim ad() As String
-        If iade Then
-            dt.TableName = "STOK_HAREKETLERI"
-            ad = {"sth_evrakno_seri", "sth_evrakno_sira", "sth_satirno", "sth_belge_no", "sth_belge_tarih", "sth_cari_srm_merkezi", "sth_cikis_depo_no", "sth_giris_depo_no", "sth_stok_kod", "sth_miktar", "sth_birim_pntr", "sth_aciklama", "sth_tip", "sth_cins", "sth_evraktip", "sth_normal_iade"}
-        Else
-            dt.TableName = "DEPOLAR_ARASI_SIPARISLER"
-            ad = {"ssip_evrakno_seri", "ssip_evrakno_sira", "ssip_satirno", "ssip_belgeno", "ssip_belge_tarih", "ssip_sormerkezi", "ssip_girdepo", "ssip_cikdepo", "ssip_stok_kod", "ssip_miktar", "ssip_birim_pntr", "ssip_aciklama"}
-        End If
-        Dim tip() As Type = {GetType(String), GetType(Integer), GetType(Integer), GetType(String), GetType(DateTime), GetType(String), GetType(Integer), GetType(Integer), GetType(String), GetType(Decimal), GetType(Integer), GetType(String), GetType(Integer), GetType(Integer), GetType(Integer), GetType(Integer)}
-        For i = 0 To ad.Length - 1
-            dt.Columns.Add(ad(i), tip(i))
+        Dim dt As New DataTable("Satirlar")
+        For Each ad In {"Seri", "BelgeNo", "SrmMerkez", "StokKodu", "Aciklama"}
+            dt.Columns.Add(ad, GetType(String))
         Next
-        If SiparisFiyatGirilsinmi Then dt.Columns.Add(If(iade, "sth_tutar", "ssip_tutar"), GetType(Decimal))
+        For Each ad In {"Sira", "Satir", "DepoNo", "HedefDepo", "BirimPntr"}
+            dt.Columns.Add(ad, GetType(Integer))
+        Next
+        For Each ad In {"Miktar", "Katsayi", "BirimFiyat"}
+            dt.Columns.Add(ad, GetType(Decimal))
+        Next
+        dt.Columns.Add("EvrakTarihi", GetType(DateTime))
         For Each s In satirlar
-            ' The stored quantity is in the stock's first unit; KayitBul divides it by the factor.
-            Dim degerler As New List(Of Object) From {header.Seri, header.Sira, s.Satir, If(header.BelgeNo, ""), header.EvrakTarihi.Date, SrmMerkez(header), header.DepoNo, header.HedefDepo, s.StokKodu, s.Miktar * If(s.Katsayi = 0, 1, s.Katsayi), s.BirimPntr, If(s.Aciklama, "")}
-            ' Every document kept as a movement is a depot transfer, the kind KayitBul reads back.
-            If iade Then degerler.AddRange({2, 6, 2, If(FormNo = EvrakTipi.BayiIadeSiparis Or FormNo = EvrakTipi.DepoSevkIade Or FormNo = EvrakTipi.AlisIadeIrsaliyesi, 1, 0)})
-            If SiparisFiyatGirilsinmi Then degerler.Add(s.Tutar)
-            dt.Rows.Add(degerler.ToArray())
+            dt.Rows.Add(header.Seri, If(header.BelgeNo, ""), SrmMerkez(header), s.StokKodu, If(s.Aciklama, ""), header.Sira, s.Satir, header.DepoNo, header.HedefDepo, s.BirimPntr, s.Miktar, s.Katsayi, s.BirimFiyat, header.EvrakTarihi.Date)
         Next
         Return dt
     End Function
@@ -207,6 +199,7 @@ Public Class FrmFirmaSiparis
         EskiSatirlar = satirlar
         ' A copy of the document (header and lines) is kept in the order folder when one is set.
         If SiparisSaveFolder <> "" Then
+            Directory.CreateDirectory(SiparisSaveFolder)
             BinarySerialization.Path = SiparisSaveFolder
             BinarySerialization.DosyaAdi = String.Format("{0}{1}_{2}.sip", header.Seri, header.Sira, FormNo)
             BinarySerialization.Serialization(New Object() {header, satirlar})

@@ -144,13 +144,13 @@ Public Class FrmKasiyerTanim
                         If Kasa_Tipi = KasaTipi.Inter Then
                             Dim kasaNo As String = liste_(i).KasaNo
                             File.Copy(_path, liste_(i).SatisYolu & "\POSGENEL\KASIYER.DAT", True)
-                            MesajYaz(liste_(i).SatisYolu, liste_(i).KasaNo)
+                            If Not MesajYaz(liste_(i).SatisYolu, liste_(i).KasaNo) Then ErrMessageIret &= kasaNo & " No'lu Kasaya Mesaj Yazılamadı" & vbCrLf
                         End If
                     Next
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 Finally
-                    MessageBox.Show(ErrMessageIret)
+                    If ErrMessageIret <> "" Then MessageBox.Show(ErrMessageIret)
                     Me.Cursor = Cursors.Default
                 End Try
             Else

@@ -22,6 +22,7 @@ Partial Class FrmSifre
         Me.txtFirma = New System.Windows.Forms.TextBox
         Me.Label3 = New System.Windows.Forms.Label
         Me.txtLisans = New System.Windows.Forms.TextBox
+        Me.lblDurum = New System.Windows.Forms.Label
         Me.btnTamam = New DevExpress.XtraEditors.SimpleButton
         Me.btnCikis = New DevExpress.XtraEditors.SimpleButton
         Me.SuspendLayout()
@@ -67,6 +68,13 @@ Partial Class FrmSifre
         Me.txtLisans.Size = New System.Drawing.Size(200, 20)
         Me.txtLisans.TabIndex = 1
         '
+        'lblDurum
+        '
+        Me.lblDurum.ForeColor = System.Drawing.Color.Red
+        Me.lblDurum.Location = New System.Drawing.Point(12, 101)
+        Me.lblDurum.Name = "lblDurum"
+        Me.lblDurum.Size = New System.Drawing.Size(144, 13)
+        '
         'btnTamam
         '
         Me.btnTamam.Location = New System.Drawing.Point(162, 96)
@@ -96,6 +104,7 @@ Partial Class FrmSifre
         Me.Controls.Add(Me.txtFirma)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.txtLisans)
+        Me.Controls.Add(Me.lblDurum)
         Me.Controls.Add(Me.btnTamam)
         Me.Controls.Add(Me.btnCikis)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -114,6 +123,7 @@ Partial Class FrmSifre
     Friend WithEvents txtFirma As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtLisans As System.Windows.Forms.TextBox
+    Friend WithEvents lblDurum As System.Windows.Forms.Label
     Friend WithEvents btnTamam As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents btnCikis As DevExpress.XtraEditors.SimpleButton
 End Class

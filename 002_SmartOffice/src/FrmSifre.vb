@@ -18,14 +18,14 @@ Public Class FrmSifre
         Try
             anahtar = KeyGen(txtFirma.Text, Disk_Serial("C:\"), 3)
         Catch ex As Exception
-            MsgBox("Disk seri numarası okunamadı" & vbCrLf & ex.Message)
+            lblDurum.Text = "Disk seri numarası okunamadı"
             Return
         End Try
         If txtFirma.Text.Trim <> "" AndAlso txtLisans.Text.Trim.ToUpper = anahtar Then
             My.Computer.Registry.CurrentUser.CreateSubKey("SmartOffice").SetValue("RegKey", anahtar)
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
-            MsgBox("Lisans Anahtarı Hatalı")
+            lblDurum.Text = "Lisans Anahtarı Hatalı"
         End If
     End Sub
 End Class

@@ -21,8 +21,8 @@ Public Class Frm_Parametre
     End Sub
 
     ''' <summary>
-    ''' Writes both tables to Ayarlar.xml and reads it back, so Mdl_Main's values are current when
-    ''' the dialog closes.
+    ''' Writes both tables to Ayarlar.xml and reads it back, so Mdl_Main's values are current, then
+    ''' closes the dialog.
     ''' </summary>
     Private Sub btnKaydet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKaydet.Click
         dgvAyarlar.EndEdit()
@@ -32,8 +32,7 @@ Public Class Frm_Parametre
         Next
         AyarDs.WriteXml(Application.StartupPath & "\Ayarlar.xml")
         Ayar_Oku()
-        dgvEtiket.DataSource = AyarDs.Tables("ETIKET")
-        MsgBox("Kaydedildi !")
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub btnKasalar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKasalar.Click

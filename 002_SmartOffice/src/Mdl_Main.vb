@@ -357,9 +357,7 @@ Module Mdl_Main
     Sub ImportData()
         Dim dosya As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Imported_Database_Name
         Dim strConnection As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Local_Database_Name
-        ' The existence check uses a fixed path under StartupPath, while the connection opens
-        ' Imported_Database_Name.
-        If File.Exists(System.Windows.Forms.Application.StartupPath & "\DATA\IMPORT.MDB") Then
+        If File.Exists(Imported_Database_Name) Then
             Dim dd As New OleDbConnection(dosya)
             dd.Open()
             Dim cc As New OleDbConnection(strConnection)
@@ -495,27 +493,28 @@ Module Mdl_Main
     End Function
 
     ''' <summary>
-    ''' Unlisted type names map to VarChar.
+    ''' Takes a SQL type name or the name of the .NET type that Generate_insert passes. Unlisted type
+    ''' names map to VarChar.
     ''' </summary>
     Private Function DataType2(ByVal ad As String) As OleDbType
         Select Case ad
-            Case "int"
+            Case "int", "System.Int32"
                 Return OleDbType.Integer
-            Case "smallint"
+            Case "smallint", "System.Int16"
                 Return OleDbType.Integer
-            Case "bit"
+            Case "bit", "System.Boolean"
                 Return OleDbType.Boolean
-            Case "varchar"
+            Case "varchar", "System.String"
                 Return OleDbType.VarChar
-            Case "datetime"
+            Case "datetime", "System.DateTime"
                 Return OleDbType.Date
             Case "binary"
                 Return OleDbType.Integer
-            Case "float"
+            Case "float", "System.Double"
                 Return OleDbType.[Decimal]
-            Case "tinyint"
+            Case "tinyint", "System.Byte"
                 Return OleDbType.Integer
-            Case "decimal"
+            Case "decimal", "System.Decimal"
                 Return OleDbType.[Decimal]
             Case Else
                 Return OleDbType.VarChar

@@ -200,14 +200,14 @@ Public Class Frm_CashSend
                 If Not IsDBNull(Tbl.Rows(i)("genelfiyat2")) Then PeskFiyat2 = Tbl.Rows(i)("genelfiyat2") Else PeskFiyat2 = 0
                 If Not IsDBNull(Tbl.Rows(i)("depofiyat2")) Then SatFiyat2 = Tbl.Rows(i)("depofiyat2") Else SatFiyat2 = 0
                 ' A depot price of zero or less falls back to the general price.
-                If SatFiyat <= 0 Then FiyatFark1 = PeskFiyat Else : FiyatFark1 = SatFiyat
-                If SatFiyat2 <= 0 Then FiyatFark2 = PeskFiyat2 Else : FiyatFark2 = SatFiyat2
+                If SatFiyat <= 0 Then FiyatFark1 = PeskFiyat Else FiyatFark1 = SatFiyat
+                If SatFiyat2 <= 0 Then FiyatFark2 = PeskFiyat2 Else FiyatFark2 = SatFiyat2
 
                 If Not IsDBNull(Tbl.Rows(i)("barkodicerik")) Then barkodicerik = Tbl.Rows(i)("barkodicerik") Else barkodicerik = 0
-                If Not IsDBNull(Tbl.Rows(i)("birim1katsayi")) Then BirimKatsayi = Tbl.Rows(i)("birim1katsayi") Else : BirimKatsayi = 1
-                If Not IsDBNull(Tbl.Rows(i)("birim1ad")) Then BirimAdString = Tbl.Rows(i)("birim1ad") Else : BirimAdString = "AD"
-                If Not IsDBNull(Tbl.Rows(i)("anagrupkod")) Then StokGrup = Tbl.Rows(i)("anagrupkod") Else : StokGrup = "0000"
-                If Not IsDBNull(Tbl.Rows(i)("perakendekdv")) Then KdvOrani = Tbl.Rows(i)("perakendekdv") Else : KdvOrani = 0
+                If Not IsDBNull(Tbl.Rows(i)("birim1katsayi")) Then BirimKatsayi = Tbl.Rows(i)("birim1katsayi") Else BirimKatsayi = 1
+                If Not IsDBNull(Tbl.Rows(i)("birim1ad")) Then BirimAdString = Tbl.Rows(i)("birim1ad") Else BirimAdString = "AD"
+                If Not IsDBNull(Tbl.Rows(i)("anagrupkod")) Then StokGrup = Tbl.Rows(i)("anagrupkod") Else StokGrup = "0000"
+                If Not IsDBNull(Tbl.Rows(i)("perakendekdv")) Then KdvOrani = Tbl.Rows(i)("perakendekdv") Else KdvOrani = 0
 
 
                 barkod = Mid(barkod, 1, 13)
@@ -228,7 +228,7 @@ Public Class Frm_CashSend
                 End If
                 ' Unit names of two characters or more keep their first two letters, so "KG"
                 ' stays "KG". A shorter name becomes "AD".
-                If BirimAdString.Length >= 2 Then BirimAdString = BirimAdString.Substring(0, 2) Else : BirimAdString = "AD"
+                If BirimAdString.Length >= 2 Then BirimAdString = BirimAdString.Substring(0, 2) Else BirimAdString = "AD"
                 If BirimKatsayi <= 0 Then BirimKatsayi = 1
                 ' Example: 1 gives "001". Above 999 the text is four digits and the line fails the
                 ' length check.

@@ -1,5 +1,5 @@
 using System;
-using System.ComponentModel;
+using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Yonetim.SessionMaganager;
@@ -35,7 +35,6 @@ namespace Yonetim
         private readonly DateTimePicker dtpTarih = new DateTimePicker() { Format = DateTimePickerFormat.Short };
         private readonly NumericUpDown numKasaNo = Sayi(0), numFisSayisi = Sayi(0), numZRapor = Sayi(2), numFatura = Sayi(2), numKrediPos = Sayi(2), numNakit = Sayi(2), numGider = Sayi(2), numKasaFarki = Sayi(2);
         private readonly TextBox txtRaporAciklama = new TextBox();
-        private readonly BindingList<HareketInfo> hareketler = new BindingList<HareketInfo>();
         private readonly DataGridView grdHareket = new DataGridView() { Width = 300, Height = 150 };
         private int raporID;
 
@@ -66,7 +65,7 @@ namespace Yonetim
             pnl.SetFlowBreak(lstMagaza, true);
             Alan(pnl, "No", txtMagazaNo);
             Alan(pnl, "Adı", txtMagazaAdi);
-            Dugme(pnl, "Listele", MagazaListele);
+            Dugme(pnl, "Listele", delegate { Sonuc("MagazaInfo.GetListe", MagazaListele()); });
             Dugme(pnl, "Kaydet", delegate { Sonuc("MagazaInfo.KaydetGuncelle", new MagazaInfo() { No = txtMagazaNo.Text, Adi = txtMagazaAdi.Text }.KaydetGuncelle()); MagazaListele(); });
             Dugme(pnl, "Sil", delegate { Sonuc("MagazaInfo.Sil", new MagazaInfo() { No = txtMagazaNo.Text }.Sil()); MagazaListele(); });
             Dugme(pnl, "Mağazalara Bilgi Gönder", delegate { Sonuc("MagazaInfo.MagazaBilgiGonder", new MagazaInfo().MagazaBilgiGonder()); });
@@ -83,7 +82,7 @@ namespace Yonetim
             pnl.SetFlowBreak(lstKasiyer, true);
             Alan(pnl, "Adı", txtKasiyerAdi);
             Alan(pnl, "Mağaza", cmbKasiyerMagaza);
-            Dugme(pnl, "Listele", KasiyerListele);
+            Dugme(pnl, "Listele", delegate { Sonuc("KasiyerInfo.GetListe", KasiyerListele()); });
             Dugme(pnl, "Yeni", delegate { lstKasiyer.ClearSelected(); txtKasiyerAdi.Clear(); });
             Dugme(pnl, "Kaydet", delegate
             {
@@ -114,6 +113,7 @@ namespace Yonetim
             pnl.Controls.Add(lstTanim);
             pnl.SetFlowBreak(lstTanim, true);
             Alan(pnl, "Açıklama", txtTanim);
+            Dugme(pnl, "Listele", delegate { Sonuc("Tanim.GetList", TanimListele()); });
             Dugme(pnl, "Yeni", delegate { lstTanim.ClearSelected(); txtTanim.Clear(); });
             Dugme(pnl, "Kaydet", delegate
             {
@@ -130,7 +130,7 @@ namespace Yonetim
             });
             lstTanim.DisplayMember = "Aciklama";
             lstTanim.SelectedIndexChanged += delegate { Tanim tnm = lstTanim.SelectedItem as Tanim; if (tnm != null) txtTanim.Text = tnm.Aciklama; };
-            cmbTip.SelectedIndexChanged += delegate { TanimListele(); };
+            cmbTip.SelectedIndexChanged += delegate { Sonuc("Tanim.GetList", TanimListele()); };
 
             pnl = Sayfa("Kasa Raporu");
             pnl.Controls.Add(lstRapor);
@@ -146,14 +146,21 @@ namespace Yonetim
             Alan(pnl, "Nakit", numNakit);
             Alan(pnl, "Gider", numGider);
             Alan(pnl, "Kasa farkı", numKasaFarki);
-            grdHareket.DataSource = hareketler;
+            grdHareket.Columns.Add("Tip", "Tip");
+            grdHareket.Columns.Add("Sonuc", "Sonuç");
             pnl.Controls.Add(grdHareket);
             pnl.SetFlowBreak(grdHareket, true);
-            Dugme(pnl, "Listele", RaporListele);
-            Dugme(pnl, "Yeni", delegate { lstRapor.ClearSelected(); raporID = 0; hareketler.Clear(); });
+            Dugme(pnl, "Listele", delegate { Sonuc("UstBilgiler", RaporListele()); });
+            Dugme(pnl, "Yeni", delegate { lstRapor.ClearSelected(); raporID = 0; SatirlariGoster(new List<HareketInfo>()); });
             Dugme(pnl, "Kaydet", RaporKaydet);
             Dugme(pnl, "Sil", delegate { Sonuc("Tanim.EvrakSil", new Tanim().EvrakSil(raporID)); RaporListele(); });
             lstRapor.SelectedIndexChanged += delegate { RaporGoster(lstRapor.SelectedItem as MerkezData.UstBilgi); };
+            lstRapor.FormattingEnabled = true;
+            lstRapor.Format += delegate(object sender, ListControlConvertEventArgs e)
+            {
+                MerkezData.UstBilgi ust = (MerkezData.UstBilgi)e.ListItem;
+                e.Value = ust.ID + "  " + ust.EvrakTarihi.ToShortDateString() + "  Kasa " + ust.KasaNo + "  " + ust.Aciklama;
+            };
         }
 
         private static NumericUpDown Sayi(int basamak)
@@ -199,37 +206,52 @@ namespace Yonetim
             Sonuc("Session", "kaydedildi");
         }
 
-        private void MagazaListele()
+        private int MagazaListele()
         {
             var liste = new MagazaInfo().GetListe();
             lstMagaza.DataSource = liste;
-            Sonuc("MagazaInfo.GetListe", liste.Count);
+            return liste.Count;
         }
 
-        private void KasiyerListele()
+        private int KasiyerListele()
         {
             cmbKasiyerMagaza.DataSource = new MagazaInfo().GetListe();
             var liste = new KasiyerInfo().GetListe();
             lstKasiyer.DataSource = liste;
-            Sonuc("KasiyerInfo.GetListe", liste.Count);
+            return liste.Count;
         }
 
-        private void TanimListele()
+        private int TanimListele()
         {
             var liste = new Tanim().GetList((byte)(EvrakTipi)cmbTip.SelectedItem);
             lstTanim.DataSource = liste;
-            Sonuc("Tanim.GetList", liste.Count);
+            return liste.Count;
         }
 
-        private void RaporListele()
+        private void SatirlariGoster(List<HareketInfo> liste)
+        {
+            grdHareket.Rows.Clear();
+            foreach (HareketInfo item in liste)
+                grdHareket.Rows.Add(item.Tip, item.Sonuc);
+        }
+
+        private List<HareketInfo> SatirlariOku()
+        {
+            List<HareketInfo> liste = new List<HareketInfo>();
+            foreach (DataGridViewRow satir in grdHareket.Rows)
+                if (!satir.IsNewRow)
+                    liste.Add(new HareketInfo() { Tip = Convert.ToByte(satir.Cells[0].Value), Sonuc = Convert.ToDecimal(satir.Cells[1].Value) });
+            return liste;
+        }
+
+        private int RaporListele()
         {
             cmbRaporKasiyer.DataSource = new KasiyerInfo().GetListe();
-            lstRapor.DisplayMember = "Aciklama";
             using (KasaAlimEntities ety = new KasaAlimEntities())
             {
                 lstRapor.DataSource = ety.UstBilgiler.OrderBy(x => x.EvrakTarihi).ToList();
             }
-            Sonuc("UstBilgiler", lstRapor.Items.Count);
+            return lstRapor.Items.Count;
         }
 
         /// <summary>
@@ -239,7 +261,7 @@ namespace Yonetim
         {
             if (ust == null) return;
             raporID = ust.ID;
-            cmbRaporKasiyer.SelectedItem = ((System.Collections.Generic.List<KasiyerInfo>)cmbRaporKasiyer.DataSource).FirstOrDefault(x => x.ID == ust.KasiyerID);
+            cmbRaporKasiyer.SelectedItem = ((List<KasiyerInfo>)cmbRaporKasiyer.DataSource).FirstOrDefault(x => x.ID == ust.KasiyerID);
             dtpTarih.Value = ust.EvrakTarihi;
             numKasaNo.Value = ust.KasaNo;
             numFisSayisi.Value = ust.FisSayisi;
@@ -250,11 +272,9 @@ namespace Yonetim
             numNakit.Value = (decimal)ust.NakitToplami;
             numGider.Value = (decimal)ust.GiderToplami;
             numKasaFarki.Value = (decimal)ust.KasaFarki;
-            hareketler.Clear();
             using (KasaAlimEntities ety = new KasaAlimEntities())
             {
-                foreach (var item in ety.Hareketler.Where(x => x.EvrakID == ust.ID).ToList())
-                    hareketler.Add(new HareketInfo() { Sonuc = (decimal)item.Sonuc });
+                SatirlariGoster(ety.Hareketler.Where(x => x.EvrakID == ust.ID).ToList().Select(x => new HareketInfo() { Sonuc = (decimal)x.Sonuc }).ToList());
             }
         }
 
@@ -276,7 +296,7 @@ namespace Yonetim
                 NakitToplam = numNakit.Value,
                 GiderToplam = numGider.Value,
                 KasaFarki = numKasaFarki.Value,
-                HareketListesi = hareketler.ToList()
+                HareketListesi = SatirlariOku()
             };
             Sonuc("UstBilgiInfo.KaydetGuncelle", rapor.KaydetGuncelle());
             RaporListele();

@@ -8,8 +8,8 @@ using System.Windows.Forms;
 
 namespace DevExpress.XtraBars
 {
-    public enum BarItemVisibility { Always, Never, OnlyInCustomizing, OnlyInRuntime }
-    public enum BarDockStyle { None, Left, Top, Right, Bottom, Standalone }
+    public enum BarItemVisibility { Always, Never }
+    public enum BarDockStyle { Top, Bottom }
 
     public class ItemClickEventArgs : EventArgs
     {
@@ -38,7 +38,7 @@ namespace DevExpress.XtraBars
         public Image Glyph { get => glyph; set { glyph = value; Links.ForEach(l => l.Image = value); } }
         public bool Enabled { get => enabled; set { enabled = value; Links.ForEach(l => l.Enabled = value); } }
         public BarItemVisibility Visibility { get => visibility; set { visibility = value; Links.ForEach(l => l.Visible = Shown); } }
-        internal bool Shown => visibility != BarItemVisibility.Never && visibility != BarItemVisibility.OnlyInCustomizing;
+        internal bool Shown => visibility != BarItemVisibility.Never;
         public int Id { get; set; }
         public string Name { get; set; }
         public object Tag { get; set; }
@@ -105,7 +105,7 @@ namespace DevExpress.XtraBars
         public string Text { get; set; }
         public int DockCol { get; set; }
         public int DockRow { get; set; }
-        public BarDockStyle DockStyle { get; set; } = BarDockStyle.Top;
+        public BarDockStyle DockStyle { get; set; }
         public LinksInfo LinksPersistInfo { get; } = new LinksInfo();
         public BarOptions OptionsBar { get; } = new BarOptions();
         internal ToolStrip Strip;
@@ -149,7 +149,6 @@ namespace DevExpress.XtraBars
                 strip.Dock = bar.DockStyle == BarDockStyle.Bottom ? DockStyle.Bottom : DockStyle.Top;
                 strip.GripStyle = bar.OptionsBar.DrawDragBorder && !inMenu && !(strip is StatusStrip) ? ToolStripGripStyle.Visible : ToolStripGripStyle.Hidden;
                 if (bar.OptionsBar.MultiLine) strip.LayoutStyle = ToolStripLayoutStyle.Flow;
-                if (Images is ImageList il) strip.ImageList = il;
                 AddLinks(strip.Items, bar.LinksPersistInfo, inMenu);
                 bar.Strip = strip;
                 var host = DockControls.FirstOrDefault(d => d.Dock == strip.Dock) ?? Form;
@@ -166,7 +165,11 @@ namespace DevExpress.XtraBars
         {
             foreach (var link in links)
             {
-                if (link.BeginGroup && items.Count > 0) items.Add(new ToolStripSeparator());
+                if (link.BeginGroup && items.Count > 0)
+                {
+                    var sep = new ToolStripSeparator { Visible = link.Item.Shown };
+                    link.Item.Links.Add(sep); items.Add(sep);
+                }
                 items.Add(link.Item.CreateLink(inMenu));
             }
         }

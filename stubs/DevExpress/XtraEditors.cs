@@ -42,7 +42,7 @@ namespace DevExpress.LookAndFeel
 
 namespace DevExpress.XtraEditors.Mask
 {
-    public enum MaskType { None, Numeric, DateTime, RegEx }
+    public enum MaskType { None, Numeric }
 
     public class MaskProperties
     {
@@ -53,7 +53,7 @@ namespace DevExpress.XtraEditors.Mask
 
 namespace DevExpress.XtraEditors.Controls
 {
-    public enum ButtonPredefines { Ellipsis, Combo, Glyph }
+    public enum ButtonPredefines { Ellipsis, Combo }
     public enum TextEditStyles { Standard, DisableTextEditor, HideTextEditor }
 
     public class EditorButton
@@ -167,12 +167,11 @@ namespace DevExpress.XtraEditors
         public static DialogResult Show(string text, string caption) => MessageBox.Show(text, caption);
         public static DialogResult Show(string text, string caption, MessageBoxButtons buttons) => MessageBox.Show(text, caption, buttons);
         public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) => MessageBox.Show(text, caption, buttons, icon);
-        public static DialogResult Show(IWin32Window owner, string text) => MessageBox.Show(owner, text);
-        public static DialogResult Show(IWin32Window owner, string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon) => MessageBox.Show(owner, text, caption, buttons, icon);
     }
 
     public class PanelControl : Panel, ISupportInitialize
     {
+        public PanelControl() { BorderStyle = BorderStyle.FixedSingle; }
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -239,15 +238,26 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemButtonEdit Properties => (RepositoryItemButtonEdit)base.Properties;
         public event ButtonPressedEventHandler ButtonClick;
 
-        void MakeButtons()
+        void MakeButtons() => AddButtons(this, Properties.Buttons, PerformButtonClick);
+        protected override void OnResize(EventArgs e) { base.OnResize(e); Arrange(this, e); }
+
+        // Puts a button for each EditorButton at the right edge of a text box.
+        internal static void AddButtons(TextBox box, System.Collections.Generic.IEnumerable<EditorButton> buttons, Action<EditorButton> click)
         {
-            Controls.Clear();
-            foreach (var b in Properties.Buttons)
+            box.Controls.Clear();
+            foreach (var b in buttons)
             {
-                var btn = new Button { Text = b.Caption, Dock = DockStyle.Right, Width = 18, TabStop = false, Cursor = Cursors.Default };
-                btn.Click += (s, e) => PerformButtonClick(b);
-                Controls.Add(btn);
+                var btn = new Label { Text = b.Caption, Width = 18, Cursor = Cursors.Default, BorderStyle = BorderStyle.FixedSingle, TextAlign = ContentAlignment.MiddleCenter, BackColor = SystemColors.Control };
+                btn.Click += (s, e) => click(b);
+                box.Controls.Add(btn);
             }
+            Arrange(box, EventArgs.Empty);
+        }
+
+        internal static void Arrange(object sender, EventArgs e)
+        {
+            var box = (Control)sender; int x = box.ClientSize.Width;
+            foreach (Control c in box.Controls) { x -= c.Width; c.SetBounds(x, 0, c.Width, box.ClientSize.Height); }
         }
 
         protected internal virtual void PerformButtonClick(EditorButton b)

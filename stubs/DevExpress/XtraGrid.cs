@@ -1,6 +1,8 @@
 // Stand-in for the DevExpress WinForms grid (not served here): a DataGridView with a view object over it.
 using System;
+using System.Collections;
 using System.Collections.Generic;
+using System.Data;
 using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Printing;
@@ -36,19 +38,58 @@ namespace DevExpress.XtraGrid
         public new object DataSource
         {
             get => dataSource;
-            set { dataSource = value; View?.PopulateColumns(value); base.DataSource = value; View?.ApplyFilter(); }
+            set { dataSource = value; View?.PopulateColumns(value); Rebind(); }
         }
 
         // Re-reads the bound list (items added to or removed from it in place).
-        public void RefreshDataSource()
+        public void RefreshDataSource() { Rebind(); Invalidate(); }
+
+        // Shows the rows of DataSource that match every column's FilterInfo: a filtered DataView of a table,
+        // or a filtered copy of a list (the items themselves), so row handles count the rows shown.
+        internal void Rebind()
         {
-            if (dataSource != null && BindingContext?[dataSource] is CurrencyManager cm) cm.Refresh();
-            View?.ApplyFilter(); Invalidate();
+            var shown = dataSource;
+            var filters = View?.Columns.Where(c => c.FilterInfo.Match != null).ToList();
+            if (shown != null && filters?.Count > 0)
+            {
+                var list = ListBindingHelper.GetList(shown);
+                if (list is DataView dv)
+                    shown = new DataView(dv.Table, string.Join(" AND ", filters.Select(c => "(" + c.FilterInfo.FilterString + ")")), dv.Sort, DataViewRowState.CurrentRows);
+                else
+                {
+                    var props = ListBindingHelper.GetListItemProperties(shown);
+                    var copy = (IList)Activator.CreateInstance(typeof(List<>).MakeGenericType(ListBindingHelper.GetListItemType(shown)));
+                    foreach (var item in (IEnumerable)list)
+                        if (filters.All(c => c.FilterInfo.Match(Convert.ToString(props.Find(c.FieldName, false)?.GetValue(item))))) copy.Add(item);
+                    shown = copy;
+                }
+            }
+            if (!ReferenceEquals(base.DataSource, shown)) base.DataSource = shown;
+            else if (shown != null && BindingContext?[shown] is CurrencyManager cm) cm.Refresh();
         }
 
         protected override void OnClick(EventArgs e) { base.OnClick(e); View?.RaiseClick(e); }
         protected override void OnDoubleClick(EventArgs e) { base.OnDoubleClick(e); View?.RaiseDoubleClick(e); }
-        protected override void OnKeyDown(KeyEventArgs e) { View?.RaiseKeyDown(e); if (!e.Handled) base.OnKeyDown(e); }
+
+        // Keys go to the active in-place editor's repository item (its shortcut buttons, KeyDown), then to the
+        // view's KeyDown; Enter then only commits the value being typed (it does not move to the next row).
+        protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+        {
+            var view = View;
+            if (view == null) return base.ProcessCmdKey(ref msg, keyData);
+            var e = new KeyEventArgs(keyData);
+            if (IsCurrentCellInEditMode && EditingControl is TextBox box && view.Columns.FirstOrDefault(c => c.Col.Index == CurrentCell.ColumnIndex)?.ColumnEdit is RepositoryItem ri)
+            {
+                var be = ri as RepositoryItemButtonEdit;
+                var b = be?.Buttons.FirstOrDefault(x => x.Shortcut != null && x.Shortcut.Key == keyData);
+                if (b != null) { be.RaiseButtonClick(InPlace(be, box), b); return true; }
+                ri.RaiseKeyDown(InPlace(be, box), e);
+            }
+            if (!e.Handled) view.RaiseKeyDown(e);
+            if (e.Handled) return true;
+            if (e.KeyCode == Keys.Enter) { view.PostEditor(); return true; }
+            return base.ProcessCmdKey(ref msg, keyData);
+        }
 
         protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
         {
@@ -58,8 +99,6 @@ namespace DevExpress.XtraGrid
             var col = view.Columns.FirstOrDefault(c => c.Col.Index == e.ColumnIndex);
             if (col?.ColumnEdit is RepositoryItemTextEdit te && te.PasswordChar != '\0' && e.Value != null)
             { e.Value = new string(te.PasswordChar, Convert.ToString(e.Value).Length); e.FormattingApplied = true; }
-            else if (col != null && !string.IsNullOrEmpty(col.DisplayFormat.FormatString) && e.Value is IFormattable f)
-            { e.Value = f.ToString(col.DisplayFormat.FormatString, null); e.FormattingApplied = true; }
             var a = view.RaiseRowStyle(e.RowIndex);
             if (a == null) return;
             if (!a.BackColor.IsEmpty) e.CellStyle.BackColor = a.BackColor;
@@ -72,27 +111,11 @@ namespace DevExpress.XtraGrid
             base.OnEditingControlShowing(e);
             if (!(e.Control is TextBox box)) return;
             box.Controls.Clear(); box.PasswordChar = '\0';
-            box.KeyDown -= EditorKeyDown; box.KeyDown += EditorKeyDown;
             var ri = View?.Columns.FirstOrDefault(c => c.Col.Index == CurrentCell.ColumnIndex)?.ColumnEdit as RepositoryItemTextEdit;
             if (ri == null) return;
             box.PasswordChar = ri.PasswordChar;
-            if (ri is RepositoryItemButtonEdit be)
-                foreach (var b in be.Buttons)
-                {
-                    var btn = new Button { Text = b.Caption, Dock = DockStyle.Right, Width = 18, TabStop = false, Cursor = Cursors.Default };
-                    btn.Click += (s, a) => be.RaiseButtonClick(InPlace(be, box), b);
-                    box.Controls.Add(btn);
-                }
-        }
-
-        void EditorKeyDown(object sender, KeyEventArgs e)
-        {
-            var box = (TextBox)sender;
-            var ri = CurrentCell == null ? null : View?.Columns.FirstOrDefault(c => c.Col.Index == CurrentCell.ColumnIndex)?.ColumnEdit;
-            if (ri == null) return;
-            var b = (ri as RepositoryItemButtonEdit)?.Buttons.FirstOrDefault(x => x.Shortcut != null && x.Shortcut.Key == e.KeyData);
-            if (b != null) { ((RepositoryItemButtonEdit)ri).RaiseButtonClick(InPlace((RepositoryItemButtonEdit)ri, box), b); e.Handled = true; }
-            else ri.RaiseKeyDown(InPlace(ri as RepositoryItemButtonEdit, box), e);
+            box.Resize -= ButtonEdit.Arrange; box.Resize += ButtonEdit.Arrange;
+            if (ri is RepositoryItemButtonEdit be) ButtonEdit.AddButtons(box, be.Buttons, b => be.RaiseButtonClick(InPlace(be, box), b));
         }
 
         // The editor handed to in-place editor events: a ButtonEdit whose Tag is its repository item.
@@ -207,18 +230,6 @@ namespace DevExpress.XtraGrid.Views.Grid
                 g.Columns.Add(c);
                 Columns.Add(new GridColumn(this, c));
             }
-        }
-
-        // Shows only the rows matching every column's FilterInfo.
-        internal void ApplyFilter()
-        {
-            var g = Grid; if (g == null) return;
-            var filters = Columns.Where(c => c.FilterInfo.Match != null).ToList();
-            var cm = g.DataSource == null ? null : g.BindingContext?[g.DataSource] as CurrencyManager;
-            cm?.SuspendBinding();
-            foreach (DataGridViewRow r in g.Rows)
-                r.Visible = filters.All(c => c.FilterInfo.Match(Convert.ToString(GetRowCellValue(r.Index, c))));
-            cm?.ResumeBinding();
         }
 
         public int RowCount => Grid?.Rows.Count ?? 0;
@@ -351,11 +362,6 @@ namespace DevExpress.XtraGrid.Columns
         public bool AllowEdit { get => !c.Col.ReadOnly; set => c.Col.ReadOnly = !value; }
     }
 
-    public class FormatInfo
-    {
-        public string FormatString { get; set; }
-    }
-
     // One column of a GridView, over its DataGridView column.
     public class GridColumn
     {
@@ -369,9 +375,8 @@ namespace DevExpress.XtraGrid.Columns
         public int VisibleIndex { get => Col.Visible ? Col.DisplayIndex : -1; set { Col.Visible = value >= 0; if (value >= 0) Col.DisplayIndex = value; } }
         public int Width { get => Col.Width; set => Col.Width = value; }
         public OptionsColumn OptionsColumn { get; }
-        public FormatInfo DisplayFormat { get; } = new FormatInfo();
         public RepositoryItem ColumnEdit { get; set; }
-        public ColumnFilterInfo FilterInfo { get => filter; set { filter = value ?? new ColumnFilterInfo(); view.ApplyFilter(); } }
+        public ColumnFilterInfo FilterInfo { get => filter; set { filter = value ?? new ColumnFilterInfo(); view.GridControl?.Rebind(); } }
         public void ClearFilter() => FilterInfo = null;
     }
 

@@ -19,6 +19,7 @@ namespace DevExpress.XtraTab
     public class XtraTabControl : TabControl, ISupportInitialize
     {
         XtraTabPage last;
+        bool initializing;
         public XtraTabPage SelectedTabPage { get => SelectedTab as XtraTabPage; set => SelectedTab = value; }
         public int SelectedTabPageIndex { get => SelectedIndex; set => SelectedIndex = value; }
         public event TabPageChangedEventHandler SelectedPageChanged;
@@ -27,10 +28,11 @@ namespace DevExpress.XtraTab
         {
             base.OnSelectedIndexChanged(e);
             var prev = last; last = SelectedTabPage;
-            SelectedPageChanged?.Invoke(this, new TabPageChangedEventArgs(prev, last));
+            if (!initializing) SelectedPageChanged?.Invoke(this, new TabPageChangedEventArgs(prev, last));
         }
 
-        public void BeginInit() { }
-        public void EndInit() { }
+        // No SelectedPageChanged while the designer sets the control up.
+        public void BeginInit() => initializing = true;
+        public void EndInit() { initializing = false; last = SelectedTabPage; }
     }
 }

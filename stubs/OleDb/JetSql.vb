@@ -14,7 +14,8 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
     Friend Class JetSql
-        Private ReadOnly Cnn As OleDbConnection
+        Friend ReadOnly Cnn As OleDbConnection
+        Friend Sql As String
         Friend ReadOnly Slots As New List(Of String)
         Friend ReadOnly SlotTypes As New List(Of String)
         Private Shared ReadOnly Fonksiyonlar As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
@@ -37,7 +38,7 @@ Namespace Global.System.Data.OleDb
             Dim i As Integer = 0
             While i < t.Count
                 Dim s As String = t(i)
-                Dim sonraki As String = Sonraki(t, i)
+                Dim sonraki As String = SonrakiParca(t, i)
                 Dim ad As String = If(s.StartsWith("["), s.Trim("["c, "]"c), s)
                 If s = "(" Then
                     derinlik += 1
@@ -134,7 +135,7 @@ Namespace Global.System.Data.OleDb
             Return tip
         End Function
 
-        Private Shared Function Sonraki(t As List(Of String), i As Integer) As String
+        Private Shared Function SonrakiParca(t As List(Of String), i As Integer) As String
             For j As Integer = i + 1 To t.Count - 1
                 If t(j).Trim() <> "" Then Return t(j)
             Next

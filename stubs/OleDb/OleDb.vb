@@ -163,13 +163,21 @@ Namespace Global.System.Data.OleDb
             Connection = cnn
         End Sub
 
+        Private Ceviri As JetSql
+        Private CeviriMetni As String
+
         ' The SQLite command for CommandText, its parameters bound by position as Jet binds them.
         Private Function Hazirla() As SqliteCommand
             If Connection Is Nothing OrElse Connection.Db Is Nothing Then Throw New InvalidOperationException("The connection is not open.")
             Dim sql As String = If(CommandType = CommandType.StoredProcedure, "SELECT * FROM [" & CommandText & "]", CommandText)
-            Dim j As New JetSql(Connection)
+            If Ceviri Is Nothing OrElse sql <> CeviriMetni OrElse Ceviri.Cnn IsNot Connection Then
+                Ceviri = New JetSql(Connection)
+                Ceviri.Sql = Ceviri.Translate(sql)
+                CeviriMetni = sql
+            End If
+            Dim j As JetSql = Ceviri
             Dim c As SqliteCommand = Connection.Db.CreateCommand()
-            c.CommandText = j.Translate(sql)
+            c.CommandText = j.Sql
             If j.Slots.Count > Parameters.Count Then Throw New InvalidOperationException("No value given for one or more required parameters.")
             For k As Integer = 0 To j.Slots.Count - 1
                 c.Parameters.Add(New SqliteParameter("@p" & (k + 1), JetSql.ToDb(Parameters(k), j.SlotTypes(k))))

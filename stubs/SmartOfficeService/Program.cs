@@ -33,17 +33,17 @@ static class Program
     static readonly (string Kol, string Alan, object Sabit)[] Siparis =
     {
         ("ssip_evrakno_seri", "Seri", null), ("ssip_evrakno_sira", "Sira", null), ("ssip_satirno", "Satir", null),
-        ("ssip_belgeno", "BelgeNo", null), ("ssip_belge_tarih", "EvrakTarihi", null), ("ssip_sormerkezi", "SrmMerkez", null),
-        ("ssip_girdepo", "DepoNo", null), ("ssip_cikdepo", "HedefDepo", null), ("ssip_stok_kod", "StokKodu", null),
-        ("ssip_miktar", "Miktar", null), ("ssip_birim_pntr", "BirimPntr", null), ("ssip_aciklama", "Aciklama", null),
+        ("ssip_belgeno", "BelgeNo", null), ("ssip_tarih", "EvrakTarihi", null), ("ssip_belge_tarih", "EvrakTarihi", null),
+        ("ssip_sormerkezi", "SrmMerkez", null), ("ssip_girdepo", "DepoNo", null), ("ssip_cikdepo", "HedefDepo", null),
+        ("ssip_stok_kod", "StokKodu", null), ("ssip_miktar", "Miktar", null), ("ssip_birim_pntr", "BirimPntr", null), ("ssip_aciklama", "Aciklama", null),
     };
     static readonly (string Kol, string Alan, object Sabit)[] Hareket =
     {
         ("sth_evrakno_seri", "Seri", null), ("sth_evrakno_sira", "Sira", null), ("sth_satirno", "Satir", null),
         ("sth_tip", null, 2), ("sth_cins", null, 6), ("sth_evraktip", null, 2),
-        ("sth_belge_no", "BelgeNo", null), ("sth_belge_tarih", "EvrakTarihi", null), ("sth_cari_srm_merkezi", "SrmMerkez", null),
-        ("sth_cikis_depo_no", "DepoNo", null), ("sth_giris_depo_no", "HedefDepo", null), ("sth_stok_kod", "StokKodu", null),
-        ("sth_miktar", "Miktar", null), ("sth_birim_pntr", "BirimPntr", null), ("sth_aciklama", "Aciklama", null),
+        ("sth_belge_no", "BelgeNo", null), ("sth_tarih", "EvrakTarihi", null), ("sth_belge_tarih", "EvrakTarihi", null),
+        ("sth_cari_srm_merkezi", "SrmMerkez", null), ("sth_cikis_depo_no", "DepoNo", null), ("sth_giris_depo_no", "HedefDepo", null),
+        ("sth_stok_kod", "StokKodu", null), ("sth_miktar", "Miktar", null), ("sth_birim_pntr", "BirimPntr", null), ("sth_aciklama", "Aciklama", null),
     };
 
     static void Main(string[] args)

@@ -361,7 +361,7 @@ class TdsWriter
     public void Done(byte token, ushort status, ushort curCmd, long count)
     {
         var buf = ms.GetBuffer();
-        if (lastDone >= 0 && buf[lastDone] != 0xFE) buf[lastDone + 1] |= 1;
+        if (lastDone >= 0) buf[lastDone + 1] |= 1;
         lastDone = (int)ms.Length;
         Byte(token); UShort(status); UShort(curCmd); ms.Write(BitConverter.GetBytes(count));
     }

@@ -1,0 +1,84 @@
+Imports System.IO
+Imports Mono.Data.Sqlite
+
+' Start-up maintenance of the local database (Mdl_Main.CompactDB and ImportData) on DATA\SmartOffice.mdb,
+' made from the shipped schema on its first open, with DATA\IMPORT.mdb as head office sends it.
+Public Class LocalDatabaseTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "localdb-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly EskiYerel As String = Local_Database_Name
+    Private ReadOnly EskiImport As String = Imported_Database_Name
+    ' CompactDB keeps its backup and its work file under the program's own DATA folder.
+    Private ReadOnly Yedek As String = Path.Combine(Application.StartupPath, "DATA", "yedek.mdb")
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DATA", "SmartOffice.sql"), Path.Combine(Dir, "SmartOffice.sql"))
+        Local_Database_Name = Dir & "\SmartOffice.mdb"
+        Imported_Database_Name = Dir & "\IMPORT.mdb"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Local_Database_Name = EskiYerel
+        Imported_Database_Name = EskiImport
+        Directory.Delete(Dir, True)
+        File.Delete(Yedek)
+    End Sub
+
+    Private Function Sql(ByVal dosya As String, ByVal komut As String) As DataTable
+        Using cnn As New SqliteConnection("Data Source=" & Path.Combine(Dir, dosya) & ";Version=3")
+            cnn.Open()
+            Dim cmd As SqliteCommand = cnn.CreateCommand()
+            cmd.CommandText = komut
+            Dim dt As New DataTable
+            dt.Load(cmd.ExecuteReader())
+            Return dt
+        End Using
+    End Function
+
+    ' An import file holding the three stock tables, with a price and a date in their own column types.
+    Private Sub ImportDosyasi()
+        Sql("IMPORT.mdb", "CREATE TABLE TBL_STOK (stokid INT, tarih DATETIME, stokkod TEXT(50), stokad TEXT(255), genelfiyat1 CURRENCY, SatisDursun YESNO);" &
+            "CREATE TABLE TBL_BARKOD (stokid INT, barkod TEXT(50));" &
+            "CREATE TABLE TBL_STOKDEPO (stokid INT, depoid INT, depofiyat1 CURRENCY);" &
+            "INSERT INTO TBL_STOK VALUES (10, '2026-12-01 08:30:00', 'STK10', 'ÇİLEK', 42.75, -1), (11, '2026-12-02 00:00:00', 'STK11', 'ELMA', 9.5, 0);" &
+            "INSERT INTO TBL_BARKOD VALUES (10, '0027010'), (11, '8690000000111');" &
+            "INSERT INTO TBL_STOKDEPO VALUES (10, 1, 39.9)")
+    End Sub
+
+    <Fact>
+    Public Sub ImportData_ReplacesTheStockTablesWithTheImportFile()
+        ImportDosyasi()
+        ImportData()
+        Sql("SmartOffice.mdb", "INSERT INTO TBL_BARKOD (stokid, barkod) VALUES (99, 'ESKI')")
+
+        ImportData()
+
+        Dim stok As DataTable = Sql("SmartOffice.mdb", "SELECT stokid, tarih, stokad, genelfiyat1, SatisDursun FROM TBL_STOK ORDER BY stokid")
+        Assert.Equal(2, stok.Rows.Count)
+        Assert.Equal(New Date(2026, 12, 1, 8, 30, 0), stok.Rows(0)("tarih"))
+        Assert.Equal("ÇİLEK", stok.Rows(0)("stokad"))
+        Assert.Equal(42.75D, stok.Rows(0)("genelfiyat1"))
+        Assert.Equal(True, stok.Rows(0)("SatisDursun"))
+        Assert.Equal(False, stok.Rows(1)("SatisDursun"))
+        Dim barkod As DataTable = Sql("SmartOffice.mdb", "SELECT barkod FROM TBL_BARKOD ORDER BY stokid")
+        Assert.Equal(2, barkod.Rows.Count)
+        Assert.Equal("0027010", barkod.Rows(0)(0))
+        Assert.Equal(39.9D, Sql("SmartOffice.mdb", "SELECT depofiyat1 FROM TBL_STOKDEPO WHERE stokid = 10 AND depoid = 1").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub CompactDB_KeepsABackupAndTheDataAndImports()
+        ImportDosyasi()
+        ImportData()
+        Sql("SmartOffice.mdb", "INSERT INTO CARI (ID, kod, adi) VALUES (7, 'C007', 'ÇAĞLAR GIDA')")
+
+        CompactDB()
+
+        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "DATA", "tmp.mdb")))
+        Assert.Equal("ÇAĞLAR GIDA", Sql("SmartOffice.mdb", "SELECT adi FROM CARI WHERE ID = 7").Rows(0)(0))
+        Assert.Equal("ÇAĞLAR GIDA", Sql(Yedek, "SELECT adi FROM CARI WHERE ID = 7").Rows(0)(0))
+        Assert.Equal(2L, Sql("SmartOffice.mdb", "SELECT COUNT(*) FROM TBL_STOK").Rows(0)(0))
+    End Sub
+End Class

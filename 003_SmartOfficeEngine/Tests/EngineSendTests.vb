@@ -1,0 +1,216 @@
+Imports System.IO
+Imports System.Text
+Imports System.Text.RegularExpressions
+Imports Mono.Data.Sqlite
+Imports SmartOfficeEngine
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The engine's senders as SmartOffice's Frm_Main opens them, on a local database made from the
+''' shipped schema (DATA\SmartOffice.sql) and filled through Frm_Update.
+''' </summary>
+Public Class EngineSendTests
+    Implements IDisposable
+    Private ReadOnly Klasor As String = Path.Combine(Path.GetTempPath(), "engine_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Db As String
+
+    Private Shared Function Tablo(ad As String, kolonlar As String, ParamArray satirlar()() As Object) As DataTable
+        Dim dt As New DataTable(ad)
+        For Each k As String In kolonlar.Split(","c)
+            dt.Columns.Add(k.Trim(), GetType(Object))
+        Next
+        For Each r As Object() In satirlar
+            dt.Rows.Add(r)
+        Next
+        Return dt
+    End Function
+
+    Private Shared Function Stok(id As Integer, kod As String, ad As String, grup As String, birim As String, fiyat As Decimal, tarih As Date) As Object()
+        Return New Object() {tarih, id, kod, ad, grup, "GRUP " & grup, grup & "1", "ALT GRUP " & grup, "R1", "REYON", fiyat, fiyat + 1, 0, 0, 0,
+                             birim, 1, 1, "", 0, 0, "", 0, 0, 8, 8, "", 0, 0, 0, 0, 0, False, "Menşei Türkiye", 7}
+    End Function
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Klasor, "DATA"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DATA", "SmartOffice.sql"), Path.Combine(Klasor, "DATA", "SmartOffice.sql"))
+        Db = Path.Combine(Klasor, "DATA", "SmartOffice.mdb")
+        Dim yeni As New Date(2026, 1, 10), eski As New Date(2020, 1, 1)
+        Dim ds As New DataSet
+        ds.Tables.Add(Tablo("STOK", "sto_lastup_date, sto_RECno, sto_kod, sto_isim, san_kod, san_isim, sta_kod, sta_isim, ryn_kod, ryn_ismi, f1, f2, f3, f4, f5, " &
+                            "sto_birim1_ad, b1a, b1k, sto_birim2_ad, b2a, b2k, sto_birim3_ad, b3a, b3k, sto_toptan_vergi, sto_perakende_vergi, sto_sat_cari_kod, " &
+                            "f1doviz, f2doviz, f3doviz, f4doviz, f5doviz, SatisDursun, muhteviyat, rafOmru",
+                            Stok(101, "S101", "Çay Şekerli", "01", "KG", 12.5D, yeni), Stok(102, "S102", "Domates", "02", "ADET", 7.25D, yeni),
+                            Stok(103, "S103", "Eski Ürün", "03", "AD", 3D, eski), Stok(104, "S104", "Biber", "02", "KG", 9D, yeni)))
+        ds.Tables.Add(Tablo("BARKOD", "bar_kodu, bar_barkodtipi, bar_birimpntr, sto_RECno, bar_icerigi",
+                            New Object() {"8680000000011", 0, 1, 101, 0}, New Object() {"2700123", 0, 1, 102, 1},
+                            New Object() {"8690000000012", 0, 1, 103, 0}, New Object() {"2700456", 0, 1, 104, 2}))
+        ds.Tables.Add(Tablo("STOKDEPO", "sto_RECno, sdp_lastup_date, sdp_depo_no, f1, f2, f3, f4, f5, f1doviz, f2doviz, f3doviz, f4doviz, f5doviz",
+                            New Object() {101, yeni, 1, 11.75D, 0, 0, 0, 0, 0, 0, 0, 0, 0}))
+        ds.Tables.Add(Tablo("CARI", "id, kod, adi, grup, adres, vergidairesi, vergino, indirim, fiyatno",
+                            New Object() {1, "C001", "Müşteri", "G1", "Adres", "VD", "123", 0, 1}))
+        Dim f As New Frm_Update(ds, Db, "1", "1", False)
+        f.Asenkron = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+    End Sub
+
+    Private Function Sorgu(sql As String) As Object
+        Using cnn As New SqliteConnection("Data Source=" & Db & ";Version=3")
+            cnn.Open()
+            Using cmd As New SqliteCommand(sql, cnn)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Klasor, True)
+    End Sub
+
+    Private Function Klasor_(ad As String) As String
+        Dim yol As String = Path.Combine(Klasor, ad)
+        Directory.CreateDirectory(yol)
+        Return yol
+    End Function
+
+    <Fact>
+    Public Sub Update_KeepsSubGroupCodeAndNameApart()
+        Assert.Equal(4L, Sorgu("SELECT COUNT(*) FROM TBL_STOK WHERE kasaya_gonder = 1"))
+        Assert.Equal("011", Sorgu("SELECT altgrupkod FROM TBL_STOK WHERE stokid = 101"))
+        Assert.Equal("ALT GRUP 01", Sorgu("SELECT altgrupad FROM TBL_STOK WHERE stokid = 101"))
+    End Sub
+
+    ' 78-character NCR records: barcode 4-16 (weighable ones padded to 12 with an EAN check digit),
+    ' group 17-20, unit 27-28 ("KG" kept), price in cents 70-78 (the depot price when positive).
+    <Fact>
+    Public Sub Ncr_WritesTheStockFile()
+        Dim dosya As String = Path.Combine(Klasor_("ncr"), "PLU.DAT")
+        Dim f As New Frm_CashSend(Db, dosya, "1")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Dim satirlar() As String = File.ReadAllLines(dosya, Encoding.GetEncoding("ibm857"))
+        Assert.Equal(4, f.GonderilenKayitSayisi)
+        Assert.All(satirlar, Sub(s) Assert.Equal(78, s.Length))
+        Dim cay As String = satirlar.Single(Function(s) s.Substring(3, 13) = "8680000000011")
+        Assert.Equal("KG", cay.Substring(26, 2))
+        Assert.Equal("000001175", cay.Substring(69, 9))
+        Assert.Equal("0100", cay.Substring(16, 4))
+        Assert.Equal("000000725", satirlar.Single(Function(s) s.Contains("Domates")).Substring(69, 9))
+        Assert.Equal("Çay Şekerli".PadRight(20), cay.Substring(36, 20))
+        Assert.Contains(satirlar, Function(s) s.Substring(3, 13) = "2700123000007" AndAlso s.Substring(20, 2) = "21")
+    End Sub
+
+    <Fact>
+    Public Sub Ncr_ReportsAFailedExport()
+        Dim f As New Frm_CashSend(Db, Path.Combine(Klasor, "yok", "PLU.DAT"), "1")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Assert.NotEqual(DialogResult.OK, f.ShowDialog())
+        Assert.True(f.HataVerdi)
+    End Sub
+
+    ' Sent by hand ("Değişen Ürünler" from 2025): only the stocks exported lose their send flag.
+    <Fact>
+    Public Sub Ncr_MarksOnlyTheExportedStocksAsSent()
+        Dim f As New Frm_CashSend(Db, Path.Combine(Klasor_("ncr2"), "PLU.DAT"), "1")
+        f.Show()
+        CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
+        CType(f.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = New Date(2025, 1, 1)
+        CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+        Dim sinir As Date = Now.AddSeconds(30)
+        While f.DialogResult <> DialogResult.OK AndAlso Now < sinir
+            Application.DoEvents()
+        End While
+        f.Close()
+        Assert.Equal(3, f.GonderilenKayitSayisi)
+        Assert.Equal(1L, Sorgu("SELECT COUNT(*) FROM TBL_STOK WHERE kasaya_gonder = 1"))
+        Assert.Equal(1L, Sorgu("SELECT kasaya_gonder FROM TBL_STOK WHERE stokid = 103"))
+    End Sub
+
+    <Fact>
+    Public Sub NcrAsr_WritesSMntPlu()
+        Dim f As New Frm_NcrAsr_Cash_Send(Db, Klasor_("asr"), "1")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Dim satirlar() As String = File.ReadAllLines(Path.Combine(Klasor, "asr", "S_MNTPLU.DAT"), Encoding.GetEncoding("ibm857"))
+        Assert.Equal(4, satirlar.Length)
+        Assert.All(satirlar, Sub(s) Assert.Equal("3", s.Substring(69, 1)))
+        Assert.All(satirlar, Sub(s) Assert.Equal(78, s.Length))
+        Assert.Equal("KG", satirlar.Single(Function(s) s.Contains("8680000000011")).Substring(26, 2))
+        Assert.Contains(satirlar, Function(s) s.Substring(3, 13) = "2700456000002")
+    End Sub
+
+    ' Genius: the GTF through SmartOfficeMerkez's StokBilgi (the SQL stand-in), then Genius OPA (the
+    ' stand-in program) and degisenler.bat. The count is the number of flagged rows, plus one.
+    <Fact>
+    Public Sub Genius_WritesTheGtfAndRunsOpa()
+        Dim opa As String = Klasor_("genius_office")
+        For Each ad As String In {"geniusopa.exe", "degisenler.bat"}
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ad), Path.Combine(opa, ad))
+        Next
+        Dim f As New Frm_Genius_Send(Db, Klasor_("genius"), "1", Path.Combine(opa, "geniusopa.exe"))
+        f.Asenkron = True
+        f.TumBilgi = False
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Assert.False(f.HataVerdi)
+        Assert.Equal(5, f.GonderilenKayitSayisi)
+        Assert.Equal("<SIGNATURE=GNDPLUF.GDF><VERSION=220001>", File.ReadAllLines(Path.Combine(Klasor, "genius", "GNDPLUF.GTF"))(0))
+        Assert.Contains("[Gn:StockCards]", File.ReadAllText(Path.Combine(opa, "AKTARIM.INI")))
+        Dim log As String = File.ReadAllText(Path.Combine(opa, "AKTARIM.LOG"))
+        Assert.Contains("kayit gonderildi", log)
+        Assert.Contains("degisenler.ini", log)
+    End Sub
+
+    <Fact>
+    Public Sub Inter_WritesUrunDatAndTheReloadMessage()
+        Dim kasa As String = Klasor_("inter")
+        Directory.CreateDirectory(Path.Combine(kasa, "POSGENEL"))
+        Directory.CreateDirectory(Path.Combine(kasa, "POSKON"))
+        Dim f As New FrmInterSend(Db, kasa, "1", 3)
+        f.Asenkron = True
+        f.IsCreateUrundat = True
+        f.KasaNo = "3"
+        f.TumBilgi = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Dim satirlar() As String = File.ReadAllLines(Path.Combine(kasa, "POSGENEL", "URUN.DAT"), Encoding.GetEncoding("ibm857"))
+        Assert.Equal(4, f.GonderilenKayitSayisi)
+        Assert.All(satirlar, Sub(s) Assert.Equal(83, s.Length))
+        Assert.Contains(satirlar, Function(s) s.StartsWith("18680000000011       CAY SEKERLI                   00000011750000001350"))
+        Assert.Equal("107100000000000", File.ReadAllText(Path.Combine(kasa, "POSKON", "MESAJ.003")).Trim())
+    End Sub
+
+    ' Each scale format, for the two items with a "27" barcode (102 at 7.25, 104 at 9).
+    <Theory>
+    <InlineData(Frm_Scale_Send.TeraziTip.ishida, 1, "^2700123Domates {18}01230000072501000010070Menşei Türkiye$")>
+    <InlineData(Frm_Scale_Send.TeraziTip.cas, 1, "^0123\tDomates {21}\tDomates {21}\t0725 {4}\t7  \t0   \t00123 \t27\t0  \t$")>
+    <InlineData(Frm_Scale_Send.TeraziTip.caslp, 1, "^0123\tDomates {21}\tDomates {21}\t7\.?25 +\t  0\t0   \t00123 \t 0\t0  \t$")>
+    <InlineData(Frm_Scale_Send.TeraziTip.caslpII, 1, "^0123\tDomates {21}\tDomates {21}\t00725 {3}\t007\t\0{4}\t00123 \t1 \t   \t$")>
+    <InlineData(Frm_Scale_Send.TeraziTip.preBaskul, 2, "^WHFA00123\tB000725\tC17\tE5\tF27001230000001\tG997\tH000\tK000\tQ7400\t$")>
+    <InlineData(Frm_Scale_Send.TeraziTip.Zebra, 1, "^000000002700123000000000030000000725Domates {11}0010103000000000$")>
+    Public Sub Scale_WritesItsFormat(tip As Frm_Scale_Send.TeraziTip, satirBasina As Integer, ilkSatir As String)
+        Dim dosya As String = Path.Combine(Klasor_("terazi"), "terazi.txt")
+        Dim f As New Frm_Scale_Send(Db, dosya, "1", tip, "27")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Assert.False(f.HataVerdi)
+        Assert.Equal(2, f.GonderilenKayitSayisi)
+        Dim satirlar() As String = File.ReadAllLines(dosya, If(tip = Frm_Scale_Send.TeraziTip.ishida OrElse tip = Frm_Scale_Send.TeraziTip.Zebra OrElse tip = Frm_Scale_Send.TeraziTip.preBaskul, Encoding.Default, Encoding.GetEncoding("ibm857")))
+        Assert.Equal(2 * satirBasina, satirlar.Length)
+        Assert.Matches(New Regex(ilkSatir), satirlar(0))
+    End Sub
+
+    ' A scale item with neither price gets 0, not the price of the item before it.
+    <Fact>
+    Public Sub Scale_ItemWithoutPricesGetsZero()
+        Sorgu("UPDATE TBL_STOK SET genelfiyat1 = NULL WHERE stokid = 104")
+        Dim dosya As String = Path.Combine(Klasor_("ishida"), "ishida.txt")
+        Dim f As New Frm_Scale_Send(Db, dosya, "1", Frm_Scale_Send.TeraziTip.ishida, "27")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Assert.Equal("00000000", File.ReadAllLines(dosya).Single(Function(s) s.StartsWith("2700456")).Substring(36, 8))
+    End Sub
+End Class
