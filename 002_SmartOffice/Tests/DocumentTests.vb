@@ -13,9 +13,9 @@ Public Class DocumentTests
     Private ReadOnly BirimPntr As Integer
 
     Public Sub New()
+        ProgramFolder.Hazirla()
         Ayar_Oku()
-        UzakServis.Url = Servis_Url
-        Dim r As DataRow = UzakServis.ExecuteSql(Sql_Server, Database_Name, "SELECT TOP 1 bar_kodu, bar_stokkodu, bar_birimpntr FROM BARKOD_TANIMLARI ORDER BY bar_kodu").Tables(0).Rows(0)
+        Dim r As DataRow = New SmartOfficeService.Service With {.Url = Servis_Url}.ExecuteSql(Sql_Server, Database_Name, "SELECT TOP 1 bar_kodu, bar_stokkodu, bar_birimpntr FROM BARKOD_TANIMLARI ORDER BY bar_kodu").Tables(0).Rows(0)
         Barkod = r.Item(0) : StokKodu = r.Item(1) : BirimPntr = r.Item(2)
     End Sub
 
@@ -120,7 +120,7 @@ Public Class DocumentTests
             ust.txtSira.Text = header.Sira.ToString()
             Cagir(ust, "txtSira_KeyDown", ust.txtSira, New KeyEventArgs(Keys.Enter))
             Dim liste As List(Of SiparisHareketBilgi) = Alan(f, "Liste")
-            Assert.Equal(StokKodu, liste(0).StokKodu)
+            Assert.Equal({StokKodu, Barkod}, {liste(0).StokKodu, liste(0).Barkod})
             Assert.Equal(3D, liste(0).Miktar)
             Assert.Equal(BirimPntr, CInt(liste(0).BirimPntr))
             ' The depots come back where they were entered, in return mode too.
@@ -137,6 +137,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub Liste_PickReturnsCodeNameAndBarcode()
+        ' Its callers (FrmSayim, the header control in FrmFirmaSiparis) have set the service's address.
+        UzakServis.Url = Servis_Url
         Using f As New FrmListe
             f.ListeTipi = FrmListe.ListeTipleri.SubeUrunListe
             f.Filtre = Depo_Kod
@@ -149,7 +151,7 @@ Public Class DocumentTests
             t.Start()
             Assert.Equal(DialogResult.Yes, f.ShowDialog())
             t.Dispose()
-            Dim ad As String = UzakServis.ExecuteString(Sql_Server, Database_Name, "SELECT sto_isim FROM STOKLAR WHERE sto_kod = N'" & StokKodu & "'")
+            Dim ad As String = New SmartOfficeService.Service With {.Url = Servis_Url}.ExecuteString(Sql_Server, Database_Name, "SELECT sto_isim FROM STOKLAR WHERE sto_kod = N'" & StokKodu & "'")
             Assert.Equal(StokKodu & "æ" & ad & "æ" & Barkod, f.Tag)
         End Using
     End Sub

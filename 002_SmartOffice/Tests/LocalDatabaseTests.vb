@@ -1,16 +1,15 @@
 Imports System.IO
 Imports Mono.Data.Sqlite
 
-' Start-up maintenance of the local database (Mdl_Main.CompactDB and ImportData) on DATA\SmartOffice.mdb,
-' made from the shipped schema on its first open, with DATA\IMPORT.mdb as head office sends it.
+' Start-up maintenance of the local database: Mdl_Main.ImportData copies DATA\IMPORT.mdb, as head office
+' sends it, into DATA\SmartOffice.mdb, which is made from the shipped schema on its first open. (CompactDB
+' works under the program's own folder, Application.StartupPath\DATA, which is the test host's here.)
 Public Class LocalDatabaseTests
     Implements IDisposable
 
     Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "localdb-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly EskiYerel As String = Local_Database_Name
     Private ReadOnly EskiImport As String = Imported_Database_Name
-    ' CompactDB keeps its backup and its work file under the program's own DATA folder.
-    Private ReadOnly Yedek As String = Path.Combine(Application.StartupPath, "DATA", "yedek.mdb")
 
     Public Sub New()
         Directory.CreateDirectory(Dir)
@@ -23,7 +22,6 @@ Public Class LocalDatabaseTests
         Local_Database_Name = EskiYerel
         Imported_Database_Name = EskiImport
         Directory.Delete(Dir, True)
-        File.Delete(Yedek)
     End Sub
 
     Private Function Sql(ByVal dosya As String, ByVal komut As String) As DataTable
@@ -69,16 +67,15 @@ Public Class LocalDatabaseTests
     End Sub
 
     <Fact>
-    Public Sub CompactDB_KeepsABackupAndTheDataAndImports()
+    Public Sub ImportData_ThatFailsPartWay_KeepsTheOldRows()
         ImportDosyasi()
         ImportData()
-        Sql("SmartOffice.mdb", "INSERT INTO CARI (ID, kod, adi) VALUES (7, 'C007', 'ÇAĞLAR GIDA')")
+        ' A barcode table with a column the local table lacks fails after the stock table was emptied.
+        Sql("IMPORT.mdb", "DELETE FROM TBL_STOK; DROP TABLE TBL_BARKOD; CREATE TABLE TBL_BARKOD (stokid INT, barkod TEXT(50), fazla INT);" &
+            "INSERT INTO TBL_BARKOD VALUES (12, '8690000000222', 1)")
 
-        CompactDB()
+        Assert.ThrowsAny(Of Exception)(Sub() ImportData())
 
-        Assert.False(File.Exists(Path.Combine(Application.StartupPath, "DATA", "tmp.mdb")))
-        Assert.Equal("ÇAĞLAR GIDA", Sql("SmartOffice.mdb", "SELECT adi FROM CARI WHERE ID = 7").Rows(0)(0))
-        Assert.Equal("ÇAĞLAR GIDA", Sql(Yedek, "SELECT adi FROM CARI WHERE ID = 7").Rows(0)(0))
         Assert.Equal(2L, Sql("SmartOffice.mdb", "SELECT COUNT(*) FROM TBL_STOK").Rows(0)(0))
     End Sub
 End Class

@@ -81,6 +81,23 @@ Public Class PosTests
     End Function
 
     <Fact>
+    Public Sub KasaAyarlari_RefusesARegisterWithoutTypeAndKeepsTheOthers()
+        Using f As New FrmKasaAyarlari
+            f.Show()
+            Dim kontrol = Function(ad As String) CObj(f.Controls.Find(ad, True)(0))
+            kontrol("txtKasaNo").Text = "4"
+            DialogKapat(f, Sub() kontrol("btnEkle").PerformClick())
+            kontrol("cmbKasaTipi").SelectedIndex = KasaTipi.Inter
+            kontrol("txtKasaNo").Text = "4"
+            kontrol("btnEkle").PerformClick()
+        End Using
+        BinarySerialization.DosyaAdi = "Kasa.bin"
+        Dim kasalar As List(Of SerializeParms.KasaTanim) = BinarySerialization.Deserialize()
+        Assert.Equal({"4"}, kasalar.Select(Function(k) k.KasaNo).ToArray())
+        Assert.Equal(CByte(KasaTipi.Inter), kasalar(0).KasaTipi)
+    End Sub
+
+    <Fact>
     Public Sub CariGonder_WritesCustomerFileAndIndexesForInter()
         Sql("INSERT INTO CARI (ID, kod, adi, adres, vergidairesi, verginumarasi, indirimorani, fiyatno) VALUES (7, 'M002', 'şule gıda', 'Çarşı 5', 'KADIKÖY', '1234567890', 5, 3)")
         Sql("INSERT INTO CARI (ID, kod, adi, adres, vergidairesi, verginumarasi, indirimorani, fiyatno) VALUES (12, 'M001', 'Ali', NULL, '', '', 0, 10)")
@@ -153,8 +170,9 @@ Public Class PosTests
         Dim ornek As String = UzakServis.UploadFile(Uzak_kasa_yol & "ornek.txt", {1})
         Dim hedef As String = Path.GetDirectoryName(Path.GetFullPath(ornek))
         Try
-            Using f As New FrmSaleSend(True)
-                DialogKapat(f, Sub() f.ShowDialog())
+            Using f As New FrmSaleSend()
+                f.Show()
+                DialogKapat(f, Sub() f.Button1.PerformClick())
                 Assert.Equal("Inter Satışları Gönderildi! Gönderim Adeti=1", f.Mesaj)
             End Using
             Assert.Equal("satis 004", File.ReadAllText(Path.Combine(hedef, ad)))

@@ -8,6 +8,10 @@ Imports System.IO
 ''' </summary>
 Public Class SettingsTests
 
+    Public Sub New()
+        ProgramFolder.Hazirla()
+    End Sub
+
     <Fact>
     Public Sub GenelTanimlar_SavesWhatAyarOkuReadsBack()
         Dim path = Application.StartupPath & "\Ayarlar.xml"

@@ -423,7 +423,8 @@ Public Class Cls_Database
 
     ''' <summary>
     ''' Reads in 4097-byte chunks, because unzipBuf(4096) declares the upper bound, not the length.
-    ''' Each chunk is decoded with Encoding.Default, and the text is folded by Cevir before it
+    ''' The chunks go through one Encoding.Default decoder, so a character split between two
+    ''' chunks stays whole, and the text is folded by Cevir before it
     ''' becomes bytes again. The returned bytes are therefore not the raw decompressed data.
     ''' </summary>
     Public Function DeCompress(ByVal bytInput() As Byte) As Byte()
@@ -431,12 +432,14 @@ Public Class Cls_Database
         Dim unc As String = ""
         Dim uncLen As Integer = 0
         Dim unzipBuf(4096) As Byte
+        Dim unzipChars(4096) As Char
+        Dim decoder As System.Text.Decoder = System.Text.Encoding.Default.GetDecoder()
         Dim unzipStream As IO.Stream = New GZipStream(New MemoryStream(bytInput), CompressionMode.Decompress)
         Do
             Dim uncRead As Integer = unzipStream.Read(unzipBuf, 0, unzipBuf.Length)
             If uncRead > 0 Then
                 uncLen += uncRead
-                unc &= System.Text.Encoding.Default.GetString(unzipBuf, 0, uncRead)
+                unc &= New String(unzipChars, 0, decoder.GetChars(unzipBuf, 0, uncRead, unzipChars, 0))
             Else
                 Exit Do
             End If
@@ -584,6 +587,14 @@ Public Class Cls_Database
         dt_stok.Columns.Add("sto_RECid_DBCno", GetType(Integer))
         dt_stok.Columns.Add("sto_lastup_date", GetType(Date))
         dt_stok.Columns.Add("sto_sat_cari_kod", GetType(String))
+        ' Frm_Update also reads the currency types and the three fields below, which this file
+        ' does not hold.
+        For Each doviz As String In {"f1doviz", "f2doviz", "f3doviz", "f4doviz", "f5doviz"}
+            dt_stok.Columns.Add(doviz, GetType(Integer)).DefaultValue = 0
+        Next
+        dt_stok.Columns.Add("SatisDursun", GetType(Boolean))
+        dt_stok.Columns.Add("muhteviyat", GetType(String))
+        dt_stok.Columns.Add("rafOmru", GetType(Integer))
 
         Dim dt_barkod As New DataTable
         dt_barkod.Columns.Add("bar_kodu", GetType(String))
@@ -770,6 +781,10 @@ Public Class Cls_Database
         dt_stok.Columns.Add("f3doviz", GetType(Integer))
         dt_stok.Columns.Add("f4doviz", GetType(Integer))
         dt_stok.Columns.Add("f5doviz", GetType(Integer))
+        ' Frm_Update also reads these three fields, which this file does not hold.
+        dt_stok.Columns.Add("SatisDursun", GetType(Boolean))
+        dt_stok.Columns.Add("muhteviyat", GetType(String))
+        dt_stok.Columns.Add("rafOmru", GetType(Integer))
 
         Dim return_type(3) As DataTable
         Dim dt_barkod As New DataTable

@@ -11,7 +11,7 @@ Imports FastReport
 ''' </summary>
 Public Class FrmFirmaSiparis
 
-    Private Shared ReadOnly Basliklar() As String = {"Bayi Sipariş", "Şube Sipariş", "Bayi İade", "Depo Sevk İade", "Alış İrsaliyesi", "Alış İade İrsaliyesi", "Satış İrsaliyesi"}
+    Private Shared ReadOnly Basliklar() As String = {"Firma Sipariş", "Şube Sipariş", "İade Sipariş", "Depo Sevk İade", "Alış İrsaliyesi", "Alış İade İrsaliyesi", "Satış İrsaliyesi"}
     ' The layout names FrmDizayn saves, by EvrakTipi value.
     Private Shared ReadOnly Raporlar() As String = {"Bayi", "Sube", "BayiIadeSiparis", "DepoSevkIade", "AlisIrsaliyesi", "AlisIadeIrsaliyesi", "SatisIrsaliyesi"}
 
@@ -33,8 +33,13 @@ Public Class FrmFirmaSiparis
         End Set
     End Property
 
-    Private Sub FrmFirmaSiparis_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Public Sub New()
+        InitializeComponent()
+        ' The header control reads the depots through the service before this form's Load runs.
         UzakServis.Url = Servis_Url
+    End Sub
+
+    Private Sub FrmFirmaSiparis_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = Basliklar(FormNo)
         Me.btnUrun.Buttons(0).Shortcut = New KeyShortcut(Keys.F10)
         Me.GridControl1.DataSource = Liste
@@ -130,6 +135,8 @@ Public Class FrmFirmaSiparis
     ''' A loaded document replaces the lines; saving it again rewrites it under the same number.
     ''' </summary>
     Private Sub SubeSiparisUstBilgi1_KayitVarmi(ByVal sonuc As Boolean, ByVal lines As List(Of SiparisHareketBilgi)) Handles SubeSiparisUstBilgi1.KayitVarmi
+        ' The open cell editor is closed first, so that it writes nothing into the loaded lines.
+        Me.GridView1.PostEditor()
         Liste.Clear()
         Liste.AddRange(lines)
         EskiSatirlar = New List(Of SiparisHareketBilgi)(lines)
@@ -233,6 +240,7 @@ Public Class FrmFirmaSiparis
     End Sub
 
     Private Sub btnYeni_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnYeni.Click
+        Me.GridView1.PostEditor()
         Liste.Clear()
         EskiSatirlar.Clear()
         SubeSiparisUstBilgi1.Enabled = True

@@ -133,6 +133,8 @@ Public Class FrmKasiyerTanim
         If Liste.Count > 0 Then
             BinarySerialization.DosyaAdi = "Kasa.bin"
             Dim liste_ As List(Of SerializeParms.KasaTanim) = CType(BinarySerialization.Deserialize(), List(Of SerializeParms.KasaTanim))
+            ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+            If liste_ Is Nothing Then liste_ = New List(Of SerializeParms.KasaTanim)
             Dim ErrMessageIret As String = ""
             If liste_.Count > 0 Then
                 ' The first exception stops the loop, so the remaining tills are not updated.

@@ -93,6 +93,8 @@ Public Class FrmSaleSend
         Dim fileName As String = "Kasa.bin"
         BinarySerialization.DosyaAdi = fileName
         Dim KasaList As List(Of SerializeParms.KasaTanim) = BinarySerialization.Deserialize()
+        ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+        If KasaList Is Nothing Then KasaList = New List(Of SerializeParms.KasaTanim)
 
         ' With no saved registers, the current Kasa_Tipi, Kasa_Kod and SatisDosyaAdi values decide
         ' what is sent.

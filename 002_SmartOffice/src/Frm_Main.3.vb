@@ -110,6 +110,7 @@ Partial Public Class Frm_Main
             UzakServis.Url = Servis_Url
 
             If CalismaSekli = CalismaTipi.Dosya Then
+                bgworker2.WorkerReportsProgress = True
                 bgworker2.ReportProgress(50)
                 Dim Array As DataTable() = Bilgi.GeniusRead
                 ' Indexes 0 to 3 are renamed, so a non-empty result must hold at least four
@@ -441,6 +442,8 @@ Partial Public Class Frm_Main
 
         BinarySerialization.DosyaAdi = "Terazi.bin"
         newf = BinarySerialization.Deserialize
+        ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
+        If newf Is Nothing Then newf = New List(Of SerializeParmss.TeraziTanim)
 
         ' Each scale in Terazi.bin is sent in turn, with TeraziTipi and Terazi_Yolu overwritten
         ' before each call. With no saved scales, the current module settings are used once.

@@ -98,7 +98,6 @@ Partial Public Class Frm_Main
         Degisim_Tarihi = tarih
         asenkronTumBilgiAktar = True
         devamEt = False
-        bgworker2.WorkerReportsProgress = True
         BilgiAl(True)
         If devamEt Then
             BarButtonItem14_ItemClick(Nothing, Nothing)

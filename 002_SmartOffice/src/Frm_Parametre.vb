@@ -8,7 +8,7 @@ Public Class Frm_Parametre
     Private Sub Frm_Parametre_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Ayar_Oku()
         If Not AyarDs.Tables.Contains("AYARLAR") Then AyarDs.Tables.Add("AYARLAR")
-        If Not AyarDs.Tables.Contains("ETIKET") Then AyarDs.Tables.Add("ETIKET")
+        If Not AyarDs.Tables.Contains("ETIKET") Then AyarDs.Tables.Add("ETIKET").Columns.Add("Satir")
         Dim ayar As DataTable = AyarDs.Tables("AYARLAR")
         For i As Integer = 1 To Adlar.Length
             If Not ayar.Columns.Contains("A" & i) Then ayar.Columns.Add("A" & i)

@@ -55,6 +55,7 @@ namespace FastReport.Design.StandardDesigner
             if (Report == null) { layout.Text = ""; return; }
             foreach (var f in Report.FieldNames()) fields.Items.Add(f);
             layout.Text = Report.Layout.Replace("\r\n", "\n").Replace("\n", Environment.NewLine);
+            layout.Select(0, 0);
         }
 
         public void BeginInit() { }

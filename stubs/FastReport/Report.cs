@@ -146,6 +146,7 @@ namespace FastReport
             print.Click += (s, e) => PrintText();
             Controls.Add(text);
             Controls.Add(print);
+            Shown += (s, e) => text.Select(0, 0);
         }
 
         void PrintText()

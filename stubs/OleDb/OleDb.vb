@@ -101,6 +101,7 @@ Namespace Global.System.Data.OleDb
             If yeni AndAlso Not File.Exists(sema) Then Throw New FileNotFoundException("Could not find file '" & dosya & "'.", dosya)
             Db = New SqliteConnection("Data Source=" & dosya & ";Version=3")
             Db.Open()
+            ' Jet writes its file lazily too: without this every row inserted on its own waits for the disk.
             JetSql.Exec(Db, "PRAGMA synchronous=OFF")
             If yeni Then JetSql.RunScript(Me, File.ReadAllText(sema))
             JetSql.LoadQueries(Me)

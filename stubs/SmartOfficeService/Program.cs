@@ -208,7 +208,7 @@ static class Program
         string file = Path.Combine(parts.Prepend(filesDir).ToArray());
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
         File.WriteAllBytes(file, bytes);
-        return file;
+        return Path.GetFullPath(file);
     }
 
     static string ExecuteSiparis(string server, string db, string sql)
