@@ -36,6 +36,26 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TeraziAyarlari_KeepsTheScaleList()
+        BinarySerialization.DosyaAdi = "Terazi.bin"
+        File.Delete(BinarySerialization.Path)
+        Try
+            Using frm As New FrmTeraziAyarlari()
+                frm.Show()
+                frm.cmbTeraziTipi.SelectedIndex = TeraziTip.caslp
+                frm.txtDosyaYolu.Text = "TERAZI"
+                frm.btnEkle.PerformClick()
+            End Using
+            BinarySerialization.DosyaAdi = "Terazi.bin"
+            Dim teraziler As List(Of SerializeParmss.TeraziTanim) = BinarySerialization.Deserialize()
+            Assert.Equal(CByte(TeraziTip.caslp), teraziler.Single().Tip)
+            Assert.Equal("TERAZI", teraziler.Single().DosyaYolu)
+        Finally
+            File.Delete(BinarySerialization.Path)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LisansGirisi_TakesNoWrongKeyAndAbortsOnExit()
         Using frm As New FrmSifre()
             frm.Show()

@@ -178,6 +178,11 @@ GO
 -- Sample data
 INSERT INTO DEPOLAR (dep_no, dep_adi) VALUES (1, N'MERKEZ MAĞAZA'), (2, N'ŞUBE 2'), (100, N'ANA DEPO')
 GO
+-- Responsibility centres (the order form's picker, list type 2)
+CREATE TABLE SORUMLULUK_MERKEZLERI (som_kod nvarchar(25) NOT NULL PRIMARY KEY, som_isim nvarchar(40) NULL)
+GO
+INSERT INTO SORUMLULUK_MERKEZLERI (som_kod, som_isim) VALUES (N'M01', N'MERKEZ'), (N'S02', N'ŞUBE 2')
+GO
 INSERT INTO STOK_ANA_GRUPLARI (san_kod, san_isim) VALUES (N'GIDA', N'GIDA'), (N'MANAV', N'MANAV'), (N'ICECEK', N'İÇECEK')
 GO
 INSERT INTO STOK_ALT_GRUPLARI (sta_ana_grup_kod, sta_kod, sta_isim) VALUES (N'GIDA', N'FIRIN', N'FIRIN'), (N'GIDA', N'SUT', N'SÜT ÜRÜNLERİ'), (N'MANAV', N'SEBZE', N'SEBZE'), (N'ICECEK', N'SICAK', N'SICAK İÇECEK')

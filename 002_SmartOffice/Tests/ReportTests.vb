@@ -1,0 +1,133 @@
+''' <summary>
+''' The reports (FrmSatisRaporu, frmSiparisTahmin, Frm_Rapor1) and the store's daily order (Frm_Siparis)
+''' on the SQL and web-service stand-ins' seed (store depot 1, sales 2026-12-10..12), through the forms' buttons.
+''' </summary>
+Public Class ReportTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Ilk As New Date(2026, 12, 1), Son As New Date(2026, 12, 15)
+
+    Public Sub New()
+        ProgramFolder.Hazirla()
+        Ayar_Oku()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ayar_Oku()
+    End Sub
+
+    Private Shared Function Kolon(ByVal g As DataGridView, ByVal ad As String) As String()
+        Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) If(IsDBNull(r.Cells(ad).Value), "", CDec(r.Cells(ad).Value).ToString("0.##"))).ToArray()
+    End Function
+
+    Private Shared Function Adlar(ByVal g As DataGridView) As String()
+        Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells("Stok Adı").Value)).ToArray()
+    End Function
+
+    ' Runs a step that opens modal windows: a print dialog is answered OK, a preview is closed once it
+    ' has drawn its pages, any other window (message box) is closed.
+    Private Shared Sub Pencereler(ByVal keep As Form, ByVal adim As Action, Optional ByVal sayfa As Func(Of Boolean) = Nothing)
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot keep).ToList()
+                                       Console.WriteLine("PENCERE " & f.GetType().FullName & " " & f.Text)
+                                       If TypeOf f Is PrintPreviewDialog Then
+                                           If sayfa() Then f.Close()
+                                       ElseIf f.Text.Contains("Yazdır") OrElse f.Text.StartsWith("Print") Then
+                                           f.DialogResult = DialogResult.OK
+                                       Else
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            adim()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SatisRaporu_FourTabsShowTheSeedSales()
+        Using f As New FrmSatisRaporu()
+            f.Show()
+            f.DateTimePicker1.Value = Ilk : f.dteAna1.Value = Ilk : f.dteEncok1.Value = Ilk : f.dteDuran1.Value = Ilk
+            f.DateTimePicker2.Value = Son : f.dteAna2.Value = Son : f.dteEncok2.Value = Son : f.dteDuran2.Value = Son
+            f.txtTeminci.Text = "C001"
+            f.Button1.PerformClick()
+            Assert.Equal({"S001", "S002"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value.ToString()).ToArray())
+            Assert.Equal({"12", "4"}, Kolon(f.DataGridView1, "Satış Miktarı"))
+            Assert.Equal({"88", "56"}, Kolon(f.DataGridView1, "Eldeki Miktar"))
+            f.btnAnaGrupRapor.PerformClick()
+            Assert.Equal({"16", "7.25", "", "23.25"}, Kolon(f.DataGridView2, "Satış Miktarı"))
+            Assert.Equal({"252.5", "181.23", "", "433.73"}, Kolon(f.DataGridView2, "Satış Tutarı"))
+            f.btnEncok.PerformClick()
+            Assert.Equal({"EKMEK 250 GR", "DOMATES", "SÜT 1 LT", "", "Toplam :"}, Adlar(f.DataGridView3))
+            f.txtAnaGrup.Text = "ICECEK"
+            f.btnDuranMallar.PerformClick()
+            Assert.Equal({"ÇAY 500 GR", "", "TOPLAM :"}, Adlar(f.DataGridView4))
+            Assert.Equal({"50", "", "50"}, Kolon(f.DataGridView4, "Tutar"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SiparisTahmin_SuggestsTheOrderBySupplierAndByStockName()
+        Using f As New frmSiparisTahmin()
+            f.Show()
+            f.DateTimePicker1.Value = Ilk : f.DateTimePicker2.Value = Son
+            f.txtSiparis.Text = "200"
+            f.txtTeminci.Text = "ANADOLU"
+            f.Button3.PerformClick()
+            Assert.Equal("C001-ANADOLU GIDA-A.Ş.", f.txtTeminci.Text)
+            f.Button1.PerformClick()
+            ' 200 days of 12 and 4 sold in 14 days, less 88 and 56 in the store
+            Assert.Equal({"84", "2"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
+            Assert.Equal({"88", "56"}, Kolon(f.DataGridView1, "Merkez Depo Miktar"))
+            SatisDepoKod = ""
+            f.txtTeminci.Text = ""
+            f.TextBox1.Text = "ÇAY"
+            f.Button1.PerformClick()
+            Assert.Equal({"0"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
+            Assert.Equal({""}, Kolon(f.DataGridView1, "Merkez Depo Miktar"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SiparisTahmin_PrintsTheRowsToOrder()
+        Using f As New frmSiparisTahmin()
+            f.Show()
+            f.DateTimePicker1.Value = Ilk : f.DateTimePicker2.Value = Son
+            f.txtSiparis.Text = "200"
+            f.TextBox1.Text = "D"
+            f.Button1.PerformClick()
+            Dim basilan As New List(Of String), sayfa As Integer
+            AddHandler f.DataGridView1.CellFormatting, Sub(s, e) If f.DataGridView1.Columns(e.ColumnIndex).Name = "Stok Adı" AndAlso sayfa = -1 Then basilan.Add(e.Value)
+            AddHandler f.MyPrintDocument.BeginPrint, Sub() sayfa = -1
+            AddHandler f.MyPrintDocument.EndPrint, Sub() sayfa = 1
+            Pencereler(f, AddressOf f.Button2.PerformClick, Function() sayfa = 1)
+            Assert.Equal({"DOMATES"}, basilan.ToArray())
+            Assert.Equal(2, f.DataGridView1.Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Siparis_SavedOrderShowsInBothOrderReports()
+        Using f As New Frm_Siparis()
+            f.Show()
+            Assert.Equal({"EKMEK 250 GR", "SÜT 1 LT"}, Adlar(f.DataGridView1))
+            Assert.Equal({"DOMATES"}, Adlar(f.DataGridView2))
+            f.DataGridView1.Rows(1).Cells(2).Value = 2.5D
+            f.DataGridView2.Rows(0).Cells(2).Value = 4D
+            Pencereler(f, AddressOf f.Button1.PerformClick)
+        End Using
+        Using r As New Frm_Rapor1()
+            r.Show()
+            r.RadioButton1.Checked = True
+            r.Button1.PerformClick()
+            Assert.Equal({"0", "2.5", "4"}, Kolon(r.DataGridView1, "MERKEZ MAĞAZA"))
+            r.RadioButton2.Checked = True
+            r.Button1.PerformClick()
+            Assert.Equal({"EKMEK 250 GR", "DOMATES"}, Adlar(r.DataGridView1))
+            Assert.Equal({"0", "4"}, Kolon(r.DataGridView1, "Siparis Miktari"))
+            Assert.Equal({"2.5", ""}, Kolon(r.DataGridView1, "s4"))
+        End Using
+    End Sub
+End Class
