@@ -16,26 +16,37 @@ Public Class ReportTests
         Ayar_Oku()
     End Sub
 
+    Private Shared Function Satirlar(ByVal g As DataGridView) As IEnumerable(Of DataGridViewRow)
+        Return g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow)
+    End Function
+
     Private Shared Function Kolon(ByVal g As DataGridView, ByVal ad As String) As String()
-        Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) If(IsDBNull(r.Cells(ad).Value), "", CDec(r.Cells(ad).Value).ToString("0.##"))).ToArray()
+        Return Satirlar(g).Select(Function(r) If(IsDBNull(r.Cells(ad).Value), "", CDec(r.Cells(ad).Value).ToString("0.##", Globalization.CultureInfo.InvariantCulture))).ToArray()
     End Function
 
-    Private Shared Function Adlar(ByVal g As DataGridView) As String()
-        Return g.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells("Stok Adı").Value)).ToArray()
+    Private Shared Function Adlar(ByVal g As DataGridView, Optional ByVal ad As String = "Stok Adı") As String()
+        Return Satirlar(g).Select(Function(r) Convert.ToString(r.Cells(ad).Value)).ToArray()
     End Function
 
-    ' Runs a step that opens modal windows: a print dialog is answered OK, a preview is closed once it
-    ' has drawn its pages, any other window (message box) is closed.
-    Private Shared Sub Pencereler(ByVal keep As Form, ByVal adim As Action, Optional ByVal sayfa As Func(Of Boolean) = Nothing)
+    ' Presses a form's print button as a user does: the print dialog is answered OK, a question closed, the
+    ' preview closed once its pages are drawn. Returns the texts of column kolon drawn on the pages.
+    Private Shared Function Yazdir(ByVal f As Form, ByVal g As DataGridView, ByVal dugme As Button, ByVal kolon As String) As String()
+        Dim basilan As New List(Of String), durum As Integer
+        Dim belge = CType(f.GetType().GetProperty("MyPrintDocument", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Printing.PrintDocument)
+        AddHandler g.CellFormatting, Sub(s, e) If durum = 1 AndAlso g.Columns(e.ColumnIndex).Name = kolon Then basilan.Add(e.Value)
+        AddHandler belge.BeginPrint, Sub() durum = 1
+        AddHandler belge.EndPrint, Sub() durum = 2
+        Pencereler(f, AddressOf dugme.PerformClick, Function() durum = 2)
+        Return basilan.ToArray()
+    End Function
+
+    Private Shared Sub Pencereler(ByVal keep As Form, ByVal adim As Action, Optional ByVal basildi As Func(Of Boolean) = Nothing)
         Using t As New Timer With {.Interval = 300}
             AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot keep).ToList()
-                                       Console.WriteLine("PENCERE " & f.GetType().FullName & " " & f.Text)
-                                       If TypeOf f Is PrintPreviewDialog Then
-                                           If sayfa() Then f.Close()
-                                       ElseIf f.Text.Contains("Yazdır") OrElse f.Text.StartsWith("Print") Then
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot keep AndAlso x.Text <> "Printing").ToList()
+                                       If f.Text = "Print" Then
                                            f.DialogResult = DialogResult.OK
-                                       Else
+                                       ElseIf Not TypeOf f Is PrintPreviewDialog OrElse basildi() Then
                                            f.Close()
                                        End If
                                    Next
@@ -53,14 +64,17 @@ Public Class ReportTests
             f.DateTimePicker2.Value = Son : f.dteAna2.Value = Son : f.dteEncok2.Value = Son : f.dteDuran2.Value = Son
             f.txtTeminci.Text = "C001"
             f.Button1.PerformClick()
-            Assert.Equal({"S001", "S002"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(0).Value.ToString()).ToArray())
+            Assert.Equal({"S001", "S002"}, Adlar(f.DataGridView1, "Stok Kodu"))
             Assert.Equal({"12", "4"}, Kolon(f.DataGridView1, "Satış Miktarı"))
             Assert.Equal({"88", "56"}, Kolon(f.DataGridView1, "Eldeki Miktar"))
+            f.TabControl1.SelectedTab = f.TabPage2
             f.btnAnaGrupRapor.PerformClick()
             Assert.Equal({"16", "7.25", "", "23.25"}, Kolon(f.DataGridView2, "Satış Miktarı"))
             Assert.Equal({"252.5", "181.23", "", "433.73"}, Kolon(f.DataGridView2, "Satış Tutarı"))
+            f.TabControl1.SelectedTab = f.TabPage3
             f.btnEncok.PerformClick()
             Assert.Equal({"EKMEK 250 GR", "DOMATES", "SÜT 1 LT", "", "Toplam :"}, Adlar(f.DataGridView3))
+            f.TabControl1.SelectedTab = f.TabPage4
             f.txtAnaGrup.Text = "ICECEK"
             f.btnDuranMallar.PerformClick()
             Assert.Equal({"ÇAY 500 GR", "", "TOPLAM :"}, Adlar(f.DataGridView4))
@@ -96,24 +110,19 @@ Public Class ReportTests
             f.Show()
             f.DateTimePicker1.Value = Ilk : f.DateTimePicker2.Value = Son
             f.txtSiparis.Text = "200"
-            f.TextBox1.Text = "D"
+            f.txtTeminci.Text = "C002"
             f.Button1.PerformClick()
-            Dim basilan As New List(Of String), sayfa As Integer
-            AddHandler f.DataGridView1.CellFormatting, Sub(s, e) If f.DataGridView1.Columns(e.ColumnIndex).Name = "Stok Adı" AndAlso sayfa = -1 Then basilan.Add(e.Value)
-            AddHandler f.MyPrintDocument.BeginPrint, Sub() sayfa = -1
-            AddHandler f.MyPrintDocument.EndPrint, Sub() sayfa = 1
-            Pencereler(f, AddressOf f.Button2.PerformClick, Function() sayfa = 1)
-            Assert.Equal({"DOMATES"}, basilan.ToArray())
-            Assert.Equal(2, f.DataGridView1.Rows.Count)
+            Assert.Equal({"DOMATES"}, Yazdir(f, f.DataGridView1, f.Button2, "Stok Adı"))
+            Assert.Equal(2, Satirlar(f.DataGridView1).Count())
         End Using
     End Sub
 
     <Fact>
-    Public Sub Siparis_SavedOrderShowsInBothOrderReports()
+    Public Sub Siparis_SavedOrderShowsAndPrintsInTheOrderReport()
         Using f As New Frm_Siparis()
             f.Show()
-            Assert.Equal({"EKMEK 250 GR", "SÜT 1 LT"}, Adlar(f.DataGridView1))
-            Assert.Equal({"DOMATES"}, Adlar(f.DataGridView2))
+            Assert.Equal({"S001", "S002"}, Adlar(f.DataGridView1, "Stok Kodu"))
+            Assert.Equal({"S003"}, Adlar(f.DataGridView2, "Stok Kodu"))
             f.DataGridView1.Rows(1).Cells(2).Value = 2.5D
             f.DataGridView2.Rows(0).Cells(2).Value = 4D
             Pencereler(f, AddressOf f.Button1.PerformClick)
@@ -122,12 +131,13 @@ Public Class ReportTests
             r.Show()
             r.RadioButton1.Checked = True
             r.Button1.PerformClick()
-            Assert.Equal({"0", "2.5", "4"}, Kolon(r.DataGridView1, "MERKEZ MAĞAZA"))
+            Assert.Equal({"0", "2.5", "4"}, Kolon(r.DataGridView1, "MERKEZ MAGAZA"))
             r.RadioButton2.Checked = True
             r.Button1.PerformClick()
             Assert.Equal({"EKMEK 250 GR", "DOMATES"}, Adlar(r.DataGridView1))
             Assert.Equal({"0", "4"}, Kolon(r.DataGridView1, "Siparis Miktari"))
             Assert.Equal({"2.5", ""}, Kolon(r.DataGridView1, "s4"))
+            Assert.Equal({"EKMEK 250 GR", "DOMATES"}, Yazdir(r, r.DataGridView1, r.Button2, "Stok Adı"))
         End Using
     End Sub
 End Class

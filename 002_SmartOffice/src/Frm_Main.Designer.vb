@@ -241,6 +241,7 @@ Partial Class Frm_Main
         Me.BarLargeButtonItem6.Caption = "BarLargeButtonItem6"
         Me.BarLargeButtonItem6.Id = 12
         Me.BarLargeButtonItem6.Name = "BarLargeButtonItem6"
+        Me.BarLargeButtonItem6.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
         '
         'btnSiparisGirisi
         '
@@ -302,6 +303,7 @@ Partial Class Frm_Main
         Me.BarLargeButtonItem23.Caption = "BarLargeButtonItem23"
         Me.BarLargeButtonItem23.Id = 22
         Me.BarLargeButtonItem23.Name = "BarLargeButtonItem23"
+        Me.BarLargeButtonItem23.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
         '
         'btnRaporlar
         '
@@ -333,6 +335,7 @@ Partial Class Frm_Main
         Me.BarLargeButtonItem1.Caption = "BarLargeButtonItem1"
         Me.BarLargeButtonItem1.Id = 27
         Me.BarLargeButtonItem1.Name = "BarLargeButtonItem1"
+        Me.BarLargeButtonItem1.Visibility = DevExpress.XtraBars.BarItemVisibility.Never
         '
         'btnAyarlar
         '
