@@ -131,11 +131,13 @@ Partial Public Class Frm_Main
 #End Region
 
 #End Region
-    Private Sub TeraziyeBilgiGonder()
 
+    ''' <summary>
+    ''' The scale sender for the current TeraziTipi and Terazi_Yolu. Each scale type maps to the
+    ''' matching Frm_Scale_Send type; any unmatched value falls back to preBaskul.
+    ''' </summary>
+    Private Function TeraziFormu() As Frm_Scale_Send
         Dim FrmTerazi As Frm_Scale_Send
-        ' Each scale type maps to the matching Frm_Scale_Send type. Any unmatched value falls back
-        ' to preBaskul.
         If TeraziTipi = TeraziTip.ishida Then
             FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.ISHIDA, BarkodMaskesi)
 
@@ -150,6 +152,12 @@ Partial Public Class Frm_Main
         Else
             FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.preBaskul, BarkodMaskesi)
         End If
+        Return FrmTerazi
+    End Function
+
+    Private Sub TeraziyeBilgiGonder()
+
+        Dim FrmTerazi As Frm_Scale_Send = TeraziFormu()
         FrmTerazi.StartPosition = FormStartPosition.CenterScreen
         FrmTerazi.WindowState = FormWindowState.Normal
         ' A transfer is logged only when the dialog returns OK and HataVerdi is False. The count
@@ -238,23 +246,7 @@ Partial Public Class Frm_Main
                                 ' and later manual sends use those values.
                                 TeraziTipi = CInt(KayitliTeraziler.Item(i).Tip)
                                 Terazi_Yolu = KayitliTeraziler.Item(i).DosyaYolu
-                                Dim FrmTerazi As Frm_Scale_Send
-                                ' Mapped as in TeraziyeBilgiGonder: any type not named here is
-                                ' sent as preBaskul.
-                                If TeraziTipi = TeraziTip.ishida Then
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.ISHIDA, BarkodMaskesi)
-
-                                ElseIf TeraziTipi = TeraziTip.cas Then
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.CAS, BarkodMaskesi)
-                                ElseIf TeraziTipi = TeraziTip.Zebra Then
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.Zebra, BarkodMaskesi)
-                                ElseIf TeraziTipi = TeraziTip.caslp Then
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslp, BarkodMaskesi)
-                                ElseIf TeraziTipi = TeraziTip.caslpII Then
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslpII, BarkodMaskesi)
-                                Else
-                                    FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.preBaskul, BarkodMaskesi)
-                                End If
+                                Dim FrmTerazi As Frm_Scale_Send = TeraziFormu()
                                 FrmTerazi.YardimciProgram = KayitliTeraziler.Item(i).YardimciProgram
                                 FrmTerazi.StartPosition = FormStartPosition.CenterScreen
                                 FrmTerazi.WindowState = FormWindowState.Normal
@@ -290,23 +282,8 @@ Partial Public Class Frm_Main
 
                     Else
                         ' With no saved scales, the current TeraziTipi and Terazi_Yolu fields are
-                        ' used, mapped as above.
-                        Dim FrmTerazi As Frm_Scale_Send
-
-                        If TeraziTipi = TeraziTip.ishida Then
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.ISHIDA, BarkodMaskesi)
-
-                        ElseIf TeraziTipi = TeraziTip.cas Then
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.CAS, BarkodMaskesi)
-                        ElseIf TeraziTipi = TeraziTip.Zebra Then
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.Zebra, BarkodMaskesi)
-                        ElseIf TeraziTipi = TeraziTip.caslp Then
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslp, BarkodMaskesi)
-                        ElseIf TeraziTipi = TeraziTip.caslpII Then
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.caslpII, BarkodMaskesi)
-                        Else
-                            FrmTerazi = New Frm_Scale_Send(Local_Database_Name, Terazi_Yolu, Depo_Kod, Frm_Scale_Send.TeraziTip.preBaskul, BarkodMaskesi)
-                        End If
+                        ' used.
+                        Dim FrmTerazi As Frm_Scale_Send = TeraziFormu()
                         FrmTerazi.StartPosition = FormStartPosition.CenterScreen
                         FrmTerazi.WindowState = FormWindowState.Normal
                         FrmTerazi.Tarih = tarih
