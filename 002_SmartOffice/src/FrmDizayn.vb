@@ -41,28 +41,35 @@ Public Class FrmDizayn
 
     End Sub
 
-    Private Sub FrmDizayn_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim rapor As Report
+    ''' <summary>
+    ''' Each document type maps to its own .repx file in the application folder: the layout that
+    ''' this form opens and saves, and that the order form prints with. For a type not listed, the
+    ''' path stays the folder itself, File.Exists is false for it, and a blank report opens.
+    ''' </summary>
+    Friend Shared Function RaporYolu(ByVal tip As EvrakTipi) As String
         Dim reportPath As String = Application.StartupPath
 
-        ' Each document type maps to its own .repx file in the application folder. For a type not
-        ' listed, the path stays the folder itself, File.Exists is false for it, and a blank
-        ' report opens.
-        If FormType = EvrakTipi.BayiSiparis Then
+        If tip = EvrakTipi.BayiSiparis Then
             reportPath += "\\Bayi.repx"
-        ElseIf FormType = EvrakTipi.BayiIadeSiparis Then
+        ElseIf tip = EvrakTipi.BayiIadeSiparis Then
             reportPath += "\\BayiIadeSiparis.repx"
-        ElseIf FormType = EvrakTipi.SubeSiparis Then
+        ElseIf tip = EvrakTipi.SubeSiparis Then
             reportPath += "\\Sube.repx"
-        ElseIf FormType = EvrakTipi.DepoSevkIade Then
+        ElseIf tip = EvrakTipi.DepoSevkIade Then
             reportPath += "\\DepoSevkIade.repx"
-        ElseIf FormType = EvrakTipi.AlisIrsaliyesi Then
+        ElseIf tip = EvrakTipi.AlisIrsaliyesi Then
             reportPath += "\\AlisIrsaliyesi.repx"
-        ElseIf FormType = EvrakTipi.AlisIadeIrsaliyesi Then
+        ElseIf tip = EvrakTipi.AlisIadeIrsaliyesi Then
             reportPath += "\\AlisIadeIrsaliyesi.repx"
-        ElseIf FormType = EvrakTipi.SatisIrsaliyesi Then
+        ElseIf tip = EvrakTipi.SatisIrsaliyesi Then
             reportPath += "\\SatisIrsaliyesi.repx"
         End If
+        Return reportPath
+    End Function
+
+    Private Sub FrmDizayn_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Dim rapor As Report
+        Dim reportPath As String = RaporYolu(FormType)
 
         If File.Exists(reportPath) Then
 
@@ -99,30 +106,10 @@ Public Class FrmDizayn
     End Sub
 
     ''' <summary>
-    ''' This builds the same path chain as Load. The two must stay in step, or a layout would be
-    ''' saved to a different file than it was opened from.
+    ''' Saves the layout to the file it was opened from.
     ''' </summary>
     Private Sub cmd_Save(sender As Object, e As EventArgs)
-
-        Dim reportPath As String = Application.StartupPath
-
-        If Me.FormType = EvrakTipi.BayiSiparis Then
-            reportPath += "\\Bayi.repx"
-        ElseIf Me.FormType = EvrakTipi.BayiIadeSiparis Then
-            reportPath += "\\BayiIadeSiparis.repx"
-        ElseIf Me.FormType = EvrakTipi.SubeSiparis Then
-            reportPath += "\\Sube.repx"
-        ElseIf Me.FormType = EvrakTipi.DepoSevkIade Then
-            reportPath += "\\DepoSevkIade.repx"
-        ElseIf Me.FormType = EvrakTipi.AlisIrsaliyesi Then
-            reportPath += "\\AlisIrsaliyesi.repx"
-        ElseIf Me.FormType = EvrakTipi.AlisIadeIrsaliyesi Then
-            reportPath += "\\AlisIadeIrsaliyesi.repx"
-        ElseIf Me.FormType = EvrakTipi.SatisIrsaliyesi Then
-            reportPath += "\\SatisIrsaliyesi.repx"
-        End If
-
-        DesignerControl1.Report.Save(reportPath)
+        DesignerControl1.Report.Save(RaporYolu(Me.FormType))
     End Sub
 
 End Class

@@ -12,8 +12,6 @@ Imports FastReport
 Public Class FrmFirmaSiparis
 
     Private Shared ReadOnly Basliklar() As String = {"Firma Sipariş", "Şube Sipariş", "İade Sipariş", "Depo Sevk İade", "Alış İrsaliyesi", "Alış İade İrsaliyesi", "Satış İrsaliyesi"}
-    ' The layout names FrmDizayn saves, by EvrakTipi value.
-    Private Shared ReadOnly Raporlar() As String = {"Bayi", "Sube", "BayiIadeSiparis", "DepoSevkIade", "AlisIrsaliyesi", "AlisIadeIrsaliyesi", "SatisIrsaliyesi"}
 
     Private Liste As New List(Of SiparisHareketBilgi)
     ' The lines of a loaded document: the service deletes them before it writes the lines again.
@@ -232,7 +230,7 @@ Public Class FrmFirmaSiparis
         For Each s In Liste.Where(Function(x) x.StokKodu <> "")
             item.Lines.Add(New HareketSatiri With {.Barkodu = s.Barkod, .StokKodu = s.StokKodu, .StokAdi = s.StokAdi, .Aciklama = s.Aciklama, .Birim = s.Birim, .Miktar = s.Miktar, .NetAgirlik = s.NetAgirlik})
         Next
-        Dim reportPath As String = Application.StartupPath & "\\" & Raporlar(FormNo) & ".repx"
+        Dim reportPath As String = FrmDizayn.RaporYolu(FormNo)
         Dim rapor As Report = If(File.Exists(reportPath), Report.FromFile(reportPath), New Report())
         rapor.RegisterData(New BindingSource With {.DataSource = item}, "Invoice", 10)
         rapor.GetDataSource("Invoice").Enabled = True
