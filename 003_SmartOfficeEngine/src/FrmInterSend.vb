@@ -90,21 +90,6 @@ Public Class FrmInterSend
     End Sub
 
     ''' <summary>
-    ''' Clears kasaya_gonder on the stocks whose barcodes were sent.
-    ''' </summary>
-    Private Sub Gonderildi(ByVal Tbl As DataTable)
-        Using bagla As New OleDbConnection(Cnn_String)
-            bagla.Open()
-            Dim komut As New OleDbCommand("UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokid IN (SELECT stokid FROM TBL_BARKOD WHERE barkod = @barkod)", bagla)
-            komut.Parameters.Add("@barkod", OleDbType.VarChar)
-            For Each satir As DataRow In Tbl.Rows
-                komut.Parameters("@barkod").Value = satir("barkod")
-                komut.ExecuteNonQuery()
-            Next
-        End Using
-    End Sub
-
-    ''' <summary>
     ''' The register reloads its stocks when it finds this message.
     ''' </summary>
     Private Function MesajYaz(ByVal path As String, ByVal kasaNo As String) As Boolean

@@ -103,25 +103,6 @@ Public Class Frm_CashSend
 
 #Region "STOKLARI GONDER"
 
-    Private Sub Gonderildi(ByVal Tbl As DataTable)
-
-        Dim bagla As New OleDbConnection(Cnn_String)
-        Dim komut As OleDbCommand
-
-        bagla.Open()
-        komut = New OleDbCommand
-        komut.Connection = bagla
-        komut.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokid IN (SELECT stokid FROM TBL_BARKOD WHERE barkod = @barkod)"
-        komut.Parameters.Add("@barkod", OleDbType.VarChar)
-        For Each satir As DataRow In Tbl.Rows
-            komut.Parameters("@barkod").Value = satir("barkod")
-            komut.ExecuteNonQuery()
-        Next
-
-        bagla.Close()
-
-    End Sub
-
     Private Sub Stock_Exports()
 
         Try

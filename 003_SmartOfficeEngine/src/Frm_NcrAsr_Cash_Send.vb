@@ -91,28 +91,6 @@ Public Class Frm_NcrAsr_Cash_Send
 
     End Sub
 
-    ''' <summary>
-    ''' Resets kasaya_gonder to 0 for the stocks whose barcodes were exported.
-    ''' </summary>
-    Private Sub Gonderildi(ByVal Stoklar As DataTable)
-
-        Dim Kasa_C As New OleDbConnection(Cnn_String)
-        Kasa_C.Open()
-        Dim Kasa_Cmd As New OleDbCommand
-        Kasa_Cmd.Connection = Kasa_C
-
-        Kasa_Cmd.CommandText = "UPDATE TBL_STOK SET TBL_STOK.kasaya_gonder = 0 WHERE stokid IN (SELECT stokid FROM TBL_BARKOD WHERE barkod = @barkod)"
-        Kasa_Cmd.Parameters.Add("@barkod", OleDbType.VarChar)
-        For Each satir As DataRow In Stoklar.Rows
-            Kasa_Cmd.Parameters("@barkod").Value = satir("barkod")
-            Kasa_Cmd.ExecuteNonQuery()
-        Next
-
-        Kasa_C.Close()
-
-
-    End Sub
-
     Private Sub Stock_Exports()
         Try
             Dim Stoklar_C As New OleDbConnection(Cnn_String)
