@@ -64,7 +64,7 @@ namespace Yonetim.SessionMaganager
             string deger;
             if (!_Degerler.TryGetValue(anahtar, out deger))
                 return default(T);
-            return (T)Convert.ChangeType(deger, typeof(T));
+            return Converter.Conversion.Parse<T>(deger);
         }
 
         /// <summary>
