@@ -32,23 +32,6 @@ Public Class DocumentTests
         o.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
     End Sub
 
-    ' Runs a step that opens modal windows and closes each, returning their titles and text boxes.
-    Private Shared Function Pencereler(ByVal keep As Form, ByVal adim As Action) As String
-        Dim metin As String = ""
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f Is keep Then Continue For
-                                       metin &= f.Text & vbLf & String.Join(vbLf, f.Controls.OfType(Of TextBox)().Select(Function(x) x.Text))
-                                       f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            adim()
-        End Using
-        Return metin
-    End Function
-
     ' Types a value into a cell of the line grid and presses Enter there, as the user does.
     Private Shared Sub Gir(ByVal f As Form, ByVal satir As Integer, ByVal kolon As String, ByVal deger As String)
         Dim uye As Func(Of String, Object) = Function(ad) f.GetType().GetProperty(ad, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)

@@ -56,19 +56,6 @@ Public Class PosTests
         Return f
     End Function
 
-    ' Runs a step that may open modal dialogs (messages, file pickers) and closes every form but keep.
-    Private Shared Sub DialogKapat(ByVal keep As Form, ByVal adim As Action)
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f IsNot keep Then f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            adim()
-        End Using
-    End Sub
-
     Private Sub Kasalar(ParamArray kasalar() As SerializeParms.KasaTanim)
         BinarySerialization.DosyaAdi = "Kasa.bin"
         BinarySerialization.Serialization(kasalar.ToList())
@@ -86,7 +73,7 @@ Public Class PosTests
             f.Show()
             Dim kontrol = Function(ad As String) CObj(f.Controls.Find(ad, True)(0))
             kontrol("txtKasaNo").Text = "4"
-            DialogKapat(f, Sub() kontrol("btnEkle").PerformClick())
+            Pencereler(f, Sub() kontrol("btnEkle").PerformClick())
             kontrol("cmbKasaTipi").SelectedIndex = KasaTipi.Inter
             kontrol("txtKasaNo").Text = "4"
             kontrol("btnEkle").PerformClick()
@@ -144,7 +131,7 @@ Public Class PosTests
                 f.txtSifre.Text = "123456"
                 f.cmbTip.SelectedItem = "X"
                 f.btnEkle.PerformClick()
-                DialogKapat(f, Sub() f.btnKasayaGonder.PerformClick())
+                Pencereler(f, Sub() f.btnKasayaGonder.PerformClick())
             End Using
             ' "1" + number 4 + name 20 (upper case, Turkish capitals folded) + password 6 + authority 1.
             Dim beklenen() As String = {"10007" & "SUKRU CELIK".PadRight(20) & "000042Z", "10012" & "AYSE".PadRight(20) & "123456X"}
@@ -172,7 +159,7 @@ Public Class PosTests
         Try
             Using f As New FrmSaleSend()
                 f.Show()
-                DialogKapat(f, Sub() f.Button1.PerformClick())
+                Pencereler(f, Sub() f.Button1.PerformClick())
                 Assert.Equal("Inter Satışları Gönderildi! Gönderim Adeti=1", f.Mesaj)
             End Using
             Assert.Equal("satis 004", File.ReadAllText(Path.Combine(hedef, ad)))
@@ -237,7 +224,7 @@ Public Class PosTests
                     item.YeniFiyat = item.EskiFiyat + 1.25D
                     evrak.Insert(0, item)
                 Next
-                DialogKapat(f, Sub() f.btnKaydet.PerformClick())
+                Pencereler(f, Sub() f.btnKaydet.PerformClick())
             End Using
         Finally
             Local_Database_Name = eskiDb

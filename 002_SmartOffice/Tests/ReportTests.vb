@@ -40,24 +40,6 @@ Public Class ReportTests
         Return basilan.ToArray()
     End Function
 
-    Private Shared Sub Pencereler(ByVal keep As Form, ByVal adim As Action, Optional ByVal basildi As Func(Of Boolean) = Nothing)
-        Dim tik As Integer
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   tik += 1
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot keep AndAlso x.Text <> "Printing").ToList()
-                                       If f.Text = "Print" Then
-                                           f.DialogResult = DialogResult.OK
-                                       ElseIf Not TypeOf f Is PrintPreviewDialog OrElse basildi() OrElse tik > 100 Then
-                                           f.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            adim()
-        End Using
-    End Sub
-
     <Fact>
     Public Sub SatisRaporu_FourTabsShowTheSeedSales()
         Using f As New FrmSatisRaporu()
