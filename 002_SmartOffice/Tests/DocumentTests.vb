@@ -32,16 +32,23 @@ Public Class DocumentTests
         o.GetType().GetMethod(ad, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
     End Sub
 
-    ' Types a value into a cell of the line grid and presses Enter there, as the user does.
+    ' Clicks into the line grid, types a value into a cell and presses Enter there, as the user does.
     Private Shared Sub Gir(ByVal f As Form, ByVal satir As Integer, ByVal kolon As String, ByVal deger As String)
         Dim uye As Func(Of String, Object) = Function(ad) f.GetType().GetProperty(ad, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
         Dim grid As DevExpress.XtraGrid.GridControl = uye("GridControl1")
         Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = uye("GridView1")
+        If Not grid.ContainsFocus Then f.ActiveControl = grid
         gv.FocusedRowHandle = satir
         gv.FocusedColumn = gv.Columns(kolon)
         grid.BeginEdit(False)
         grid.EditingControl.Text = deger
-        Cagir(f, "GridView1_KeyDown", gv, New KeyEventArgs(Keys.Enter))
+        Tus(grid, Keys.Enter)
+    End Sub
+
+    ' A key pressed in the grid's open cell editor.
+    Private Shared Sub Tus(ByVal grid As DevExpress.XtraGrid.GridControl, ByVal tus As Keys)
+        Dim m As Message = Message.Create(grid.EditingControl.Handle, &H100, New IntPtr(tus), IntPtr.Zero)
+        grid.EditingControl.PreProcessMessage(m)
     End Sub
 
     <Theory>
@@ -115,6 +122,35 @@ Public Class DocumentTests
             Assert.Contains(ad & ".repx", onizleme)
             Assert.Contains(StokKodu & vbTab, onizleme)
             Assert.Contains(": " & header.Seri & vbLf, onizleme.Replace(vbCr, ""))
+        End Using
+    End Sub
+
+    ' Typing in a line cell: each key saves what is typed and leaves the editor open; the end of the
+    ' edit (Enter finds the barcode and moves to the quantity) keeps the focus in the grid, so the
+    ' header typed before the lines keeps its values.
+    <Fact>
+    Public Sub Document_TypedLineSurvivesTheNextKeyAndHeaderKeepsItsValues()
+        Using f As New FrmFirmaSiparis
+            f.FormNo = EvrakTipi.SubeSiparis
+            f.Show()
+            Dim ust As SubeSiparisUstBilgi = f.SubeSiparisUstBilgi1
+            ust.txtSeri.Text = "T"
+            ust.txtSrmMerkez.Text = "S02"
+            ust.cmbKaynakDepo.SelectedIndex = ust.cmbKaynakDepo.Properties.Items.Count - 1
+            Dim kaynak As String = ust.cmbKaynakDepo.Text
+            Dim grid As DevExpress.XtraGrid.GridControl = f.Controls.OfType(Of DevExpress.XtraGrid.GridControl)().Single()
+            Dim liste As List(Of SiparisHareketBilgi) = Alan(f, "Liste")
+            f.ActiveControl = grid
+            grid.BeginEdit(False)
+            grid.EditingControl.Text = Barkod
+            Tus(grid, Keys.D0)
+            Assert.True(grid.IsCurrentCellInEditMode)
+            Assert.Equal(Barkod, grid.EditingControl.Text)
+            Assert.Equal(Barkod, liste(0).Barkod)
+            Tus(grid, Keys.Enter)
+            Assert.Equal(StokKodu, liste(0).StokKodu)
+            Assert.True(grid.ContainsFocus OrElse f.ActiveControl Is grid)
+            Assert.Equal({"T", "S02", kaynak}, {ust.txtSeri.Text, ust.txtSrmMerkez.Text, ust.cmbKaynakDepo.Text})
         End Using
     End Sub
 

@@ -48,6 +48,7 @@ namespace DevExpress.XtraGrid
         // or a filtered copy of a list (the items themselves), so row handles count the rows shown.
         internal void Rebind()
         {
+            ShowPostedValue();
             var shown = dataSource;
             var filters = View?.Columns.Where(c => c.FilterInfo.Match != null).ToList();
             if (shown != null && filters?.Count > 0)
@@ -68,6 +69,15 @@ namespace DevExpress.XtraGrid
             else if (shown != null && BindingContext?[shown] is CurrencyManager cm) cm.Refresh();
         }
 
+        // Moving the current cell from code opens its editor only while the grid has the focus, as the
+        // control it stands in for does; the editor opens when the grid gets the focus.
+        protected override void OnCellBeginEdit(DataGridViewCellCancelEventArgs e)
+        {
+            var active = (GetContainerControl() as ContainerControl)?.ActiveControl;
+            e.Cancel = active == null || !(active == this || Contains(active));
+            base.OnCellBeginEdit(e);
+        }
+        protected override void OnEnter(EventArgs e) { base.OnEnter(e); BeginInvoke((Action)(() => { if (!IsCurrentCellInEditMode) BeginEdit(false); })); }
         protected override void OnClick(EventArgs e) { base.OnClick(e); View?.RaiseClick(e); }
         protected override void OnDoubleClick(EventArgs e) { base.OnDoubleClick(e); View?.RaiseDoubleClick(e); }
 
@@ -105,12 +115,31 @@ namespace DevExpress.XtraGrid
             if (!a.ForeColor.IsEmpty) e.CellStyle.ForeColor = a.ForeColor;
         }
 
+        // Whether the open editor's text changed since it opened or since PostEditor saved it.
+        internal bool Edited;
+        void OnEdited(object sender, EventArgs e) => Edited = true;
+
+        // Code that moves the current cell or re-reads the rows closes the editor: one with nothing typed since
+        // its value was saved first shows the item's value, so that closing it does not write an older one back.
+        internal void ShowPostedValue()
+        {
+            if (IsCurrentCellInEditMode && !Edited && EditingControl != null) EditingControl.Text = Convert.ToString(CurrentCell.FormattedValue);
+        }
+
+        // A closing editor that is the form's active control hands that to the grid, not to the form's next control.
+        protected override void OnControlRemoved(ControlEventArgs e)
+        {
+            if (e.Control == EditingControl && GetContainerControl() is ContainerControl c && c.ActiveControl == e.Control) c.ActiveControl = this;
+            base.OnControlRemoved(e);
+        }
+
         // In-place editors: a text column editor's password char, a button editor's button, key and shortcut events.
         protected override void OnEditingControlShowing(DataGridViewEditingControlShowingEventArgs e)
         {
             base.OnEditingControlShowing(e);
             if (!(e.Control is TextBox box)) return;
             box.Controls.Clear(); box.PasswordChar = '\0';
+            box.TextChanged -= OnEdited; box.TextChanged += OnEdited; Edited = false;
             var ri = View?.Columns.FirstOrDefault(c => c.Col.Index == CurrentCell.ColumnIndex)?.ColumnEdit as RepositoryItemTextEdit;
             if (ri == null) return;
             box.PasswordChar = ri.PasswordChar;
@@ -265,15 +294,16 @@ namespace DevExpress.XtraGrid.Views.Grid
         void SetCurrent(int row, int col)
         {
             var g = Grid;
+            g.ShowPostedValue();
             if (col < 0 || !g.Columns[col].Visible) col = g.Columns.Cast<DataGridViewColumn>().FirstOrDefault(c => c.Visible)?.Index ?? -1;
             if (col >= 0 && g.Rows[row].Visible) g.CurrentCell = g.Rows[row].Cells[col];
         }
 
-        // Commits the value being typed in the active cell to the bound item.
+        // Commits the value being typed in the active cell to the bound item; the editor stays open.
         public void PostEditor()
         {
             var g = Grid;
-            if (g != null && g.IsCurrentCellInEditMode) { g.CommitEdit(DataGridViewDataErrorContexts.Commit); g.EndEdit(); }
+            if (g != null && g.IsCurrentCellInEditMode) { g.CommitEdit(DataGridViewDataErrorContexts.Commit); g.Edited = false; }
         }
 
         IEnumerable<GridColumn> Shown => Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex);
