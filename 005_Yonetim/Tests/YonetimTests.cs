@@ -1,6 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
 using Xunit;
 using Yonetim;
 using Yonetim.MerkezData;
@@ -49,6 +51,55 @@ namespace Yonetim.Tests
             Assert.Equal("Yeni ad", new MagazaInfo().GetListe().Single(x => x.No == mgz.No).Adi);
             Assert.True(new MagazaInfo() { No = mgz.No }.Sil());
             Assert.DoesNotContain(new MagazaInfo().GetListe(), x => x.No == mgz.No);
+        }
+
+        [Fact]
+        public void MagazaListesi_YanlisSunucudaMesajGosterirDuzelinceListeler()
+        {
+            MagazaInfo mgz = MagazaEkle();
+            string sunucu = Session.Instance.GetValue<string>(SettingValue.SqlServerName);
+            using (FrmMain f = new FrmMain())
+            {
+                f.Show();
+                TabControl sekmeler = f.Controls.OfType<TabControl>().Single();
+                TabPage sayfa = sekmeler.TabPages.Cast<TabPage>().Single(x => x.Text == "Mağazalar");
+                sekmeler.SelectedTab = sayfa;
+                FlowLayoutPanel pnl = (FlowLayoutPanel)sayfa.Controls[0];
+                ListBox lst = pnl.Controls.OfType<ListBox>().Single();
+                Func<string, Button> dugme = baslik => pnl.Controls.OfType<Button>().Single(x => x.Text == baslik);
+                dugme("Listele").PerformClick();
+                Assert.Contains(lst.Items.Cast<MagazaInfo>(), x => x.No == mgz.No);
+
+                // Kaydet reloads the list from a server that cannot be reached: the user is told, the list empties.
+                Session.Instance.SetValue(SettingValue.SqlServerName, "127.0.0.1,1");
+                List<string> mesajlar = new List<string>();
+                try
+                {
+                    using (Timer t = new Timer() { Interval = 300 })
+                    {
+                        t.Tick += delegate
+                        {
+                            foreach (Form m in Application.OpenForms.Cast<Form>().Where(x => x != f).ToList())
+                            {
+                                // Mono's message box keeps its text in this field.
+                                mesajlar.Add((string)m.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(m));
+                                m.Close();
+                            }
+                        };
+                        t.Start();
+                        dugme("Kaydet").PerformClick();
+                    }
+                }
+                finally
+                {
+                    Session.Instance.SetValue(SettingValue.SqlServerName, sunucu);
+                }
+                Assert.Equal(new[] { "Lütfen Bağlantınızı Kontrol Ediniz" }, mesajlar);
+                Assert.Empty(lst.Items);
+
+                dugme("Listele").PerformClick();
+                Assert.Contains(lst.Items.Cast<MagazaInfo>(), x => x.No == mgz.No);
+            }
         }
 
         [Fact]

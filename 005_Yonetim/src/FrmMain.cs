@@ -206,19 +206,44 @@ namespace Yonetim
             Sonuc("Session", "kaydedildi");
         }
 
+        /// <summary>
+        /// Runs a list reload. When the database cannot be reached it shows the message that
+        /// Tanim.GetList shows, leaves the reloaded lists empty and returns 0.
+        /// </summary>
+        private static int Listele(Func<int> yukle, params ListControl[] listeler)
+        {
+            try
+            {
+                return yukle();
+            }
+            catch (Exception)
+            {
+                foreach (ListControl liste in listeler)
+                    liste.DataSource = null;
+                MessageBox.Show("Lütfen Bağlantınızı Kontrol Ediniz");
+                return 0;
+            }
+        }
+
         private int MagazaListele()
         {
-            var liste = new MagazaInfo().GetListe();
-            lstMagaza.DataSource = liste;
-            return liste.Count;
+            return Listele(delegate
+            {
+                var liste = new MagazaInfo().GetListe();
+                lstMagaza.DataSource = liste;
+                return liste.Count;
+            }, lstMagaza);
         }
 
         private int KasiyerListele()
         {
-            cmbKasiyerMagaza.DataSource = new MagazaInfo().GetListe();
-            var liste = new KasiyerInfo().GetListe();
-            lstKasiyer.DataSource = liste;
-            return liste.Count;
+            return Listele(delegate
+            {
+                cmbKasiyerMagaza.DataSource = new MagazaInfo().GetListe();
+                var liste = new KasiyerInfo().GetListe();
+                lstKasiyer.DataSource = liste;
+                return liste.Count;
+            }, cmbKasiyerMagaza, lstKasiyer);
         }
 
         private int TanimListele()
@@ -246,12 +271,15 @@ namespace Yonetim
 
         private int RaporListele()
         {
-            cmbRaporKasiyer.DataSource = new KasiyerInfo().GetListe();
-            using (KasaAlimEntities ety = new KasaAlimEntities())
+            return Listele(delegate
             {
-                lstRapor.DataSource = ety.UstBilgiler.OrderBy(x => x.EvrakTarihi).ToList();
-            }
-            return lstRapor.Items.Count;
+                cmbRaporKasiyer.DataSource = new KasiyerInfo().GetListe();
+                using (KasaAlimEntities ety = new KasaAlimEntities())
+                {
+                    lstRapor.DataSource = ety.UstBilgiler.OrderBy(x => x.EvrakTarihi).ToList();
+                }
+                return lstRapor.Items.Count;
+            }, lstRapor, cmbRaporKasiyer);
         }
 
         /// <summary>
