@@ -11,8 +11,8 @@
 //   SiparisUstBilgi and SiparisHareketBilgi (Seri, Sira, Satir, BelgeNo, EvrakTarihi, SrmMerkez, DepoNo, HedefDepo,
 //   StokKodu, Miktar, Katsayi, BirimPntr, Aciklama) or after the table's own columns. Each line replaces the one with
 //   the same Seri, Sira and Satir; the lines in dtDeletesRow (Seri, Sira, Satir) are deleted. The quantity is stored
-//   in the base unit (Miktar * Katsayi), as SubeSiparisUstBilgi.KayitBul divides it back. ExecuteSiparis runs its SQL
-//   text in one transaction. These answer with the number of rows written.
+//   in the base unit (Miktar * Katsayi), as SubeSiparisUstBilgi.KayitBul divides it back. These answer with the
+//   number of rows written.
 using System.Data;
 using System.Data.SqlClient;
 using System.Globalization;
@@ -90,7 +90,6 @@ static class Program
                 "ExecuteString" => ExecuteString(server, db, Arg("sql_string")),
                 "ExecuteSql" => ExecuteSql(server, db, Arg("sql_string")),
                 "UploadFile" => UploadFile(Arg("filedirectory"), Convert.FromBase64String(Arg("byt") ?? "")),
-                "ExecuteSiparis" => ExecuteSiparis(server, db, Arg("sql_string")),
                 "ExecuteDepoSiparis" or "ExecuteBayisSiparis" => Belge(server, db, Table(call, "dt"), Table(call, "dtDeletesRow"), Siparis, "DEPOLAR_ARASI_SIPARISLER"),
                 "ExecuteIrsaliye" => Belge(server, db, Table(call, "dt"), Table(call, "dtDeletesRow"), Hareket, "STOK_HAREKETLERI"),
                 _ => throw new InvalidOperationException("Unknown method: " + method),
@@ -209,15 +208,6 @@ static class Program
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(file)));
         File.WriteAllBytes(file, bytes);
         return Path.GetFullPath(file);
-    }
-
-    static string ExecuteSiparis(string server, string db, string sql)
-    {
-        using var con = Open(server, db);
-        using var tr = con.BeginTransaction();
-        int n = new SqlCommand(sql, con, tr) { CommandTimeout = 0 }.ExecuteNonQuery();
-        tr.Commit();
-        return n.ToString(Inv);
     }
 
     static object Deger(DataRow r, (string Kol, string Alan, object Sabit) a, DataRowVersion v)
