@@ -276,7 +276,7 @@ class TdsReader
             case 0x7F: return BitConverter.ToInt64(Take(8));
             case 0x32: return Byte() != 0;
             case 0x3E: return BitConverter.ToDouble(Take(8));
-            case 0x26: case 0x68: case 0x6D: case 0x6E: case 0x6F: case 0x24:
+            case 0x26: case 0x68: case 0x6D: case 0x6F:
                 {
                     Byte(); int len = Byte();
                     if (len == 0) return DBNull.Value;
@@ -286,8 +286,6 @@ class TdsReader
                         case 0x26: return len == 1 ? v[0] : len == 2 ? BitConverter.ToInt16(v) : len == 4 ? BitConverter.ToInt32(v) : BitConverter.ToInt64(v);
                         case 0x68: return v[0] != 0;
                         case 0x6D: return len == 4 ? BitConverter.ToSingle(v) : BitConverter.ToDouble(v);
-                        case 0x6E: return (len == 4 ? BitConverter.ToInt32(v) : ((long)BitConverter.ToInt32(v, 0) << 32) | BitConverter.ToUInt32(v, 4)) / 10000m;
-                        case 0x24: return new Guid(v).ToString();
                         default:
                             return len == 4 ? new DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(v)).AddMinutes(BitConverter.ToUInt16(v, 2))
                                 : new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(v)).AddMilliseconds(BitConverter.ToUInt32(v, 4) / 0.3);
@@ -302,16 +300,15 @@ class TdsReader
                     var d = (decimal)mag / (decimal)Math.Pow(10, scale);
                     return pos ? d : -d;
                 }
-            case 0x28: case 0x29: case 0x2A: case 0x2B:
+            case 0x28: case 0x2A:
                 {
                     byte scale = t == 0x28 ? (byte)0 : Byte(); int len = Byte();
                     if (len == 0) return DBNull.Value;
                     var v = Take(len);
                     long ticks = 0;
-                    int tlen = t == 0x28 ? 0 : t == 0x2B ? len - 5 : t == 0x29 ? len : len - 3;
+                    int tlen = t == 0x28 ? 0 : len - 3;
                     for (int i = tlen - 1; i >= 0; i--) ticks = ticks * 256 + v[i];
                     var time = TimeSpan.FromTicks(ticks * (long)Math.Pow(10, 7 - scale));
-                    if (t == 0x29) return time.ToString();
                     int days = v[tlen] | (v[tlen + 1] << 8) | (v[tlen + 2] << 16);
                     return new DateTime(1, 1, 1).AddDays(days).Add(time);
                 }

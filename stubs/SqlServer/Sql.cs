@@ -39,7 +39,6 @@ class Engine
             Exec("CREATE TABLE IF NOT EXISTS tds_routines (name TEXT PRIMARY KEY, kind TEXT, params TEXT, rettype TEXT, body TEXT)");
             db.CreateFunction<object, object>("tds_dt", v => v is string s ? (object)NormDate(s) ?? s : v, true);
             db.CreateFunction<object, object>("tds_str", v => v is double d ? d.ToString("0.##########", Inv) : v is DBNull ? null : Convert.ToString(v, Inv), true);
-            db.CreateFunction("tds_now", () => Iso(DateTime.Now), false);
             db.CreateFunction<string, string, object>("like", (p, v) => p == null || v == null ? null : Like(p, v), true);
             db.CreateFunction<string, object>("serverproperty", p => p == "EngineEdition" ? 3L : null, true);   // EF6 asks it
             using (var cmd = db.CreateCommand())
@@ -132,7 +131,7 @@ class Engine
     }
 
     static readonly HashSet<string> Starts = new(StringComparer.OrdinalIgnoreCase)
-        { "SELECT", "INSERT", "UPDATE", "DELETE", "EXEC", "EXECUTE", "CREATE", "DROP", "ALTER", "SET", "DECLARE", "USE", "COMMIT", "ROLLBACK", "PRINT", "BEGIN", "TRUNCATE" };
+        { "SELECT", "INSERT", "UPDATE", "DELETE", "EXEC", "EXECUTE", "CREATE", "DROP", "ALTER", "SET", "DECLARE", "USE", "COMMIT", "ROLLBACK", "BEGIN" };
 
     /// <summary>Splits a batch into statements at ';' and at the keywords that start a statement.</summary>
     static List<List<Tok>> Split(List<Tok> toks)
@@ -205,7 +204,7 @@ class Engine
         if (Program.Verbose) Console.WriteLine("> " + string.Join(" ", st.Select(x => x.Src)));
         switch (k)
         {
-            case "SET": case "USE": case "PRINT": case "DECLARE": return true;
+            case "SET": case "USE": case "DECLARE": return true;
             case "BEGIN": Begin(); return true;
             case "COMMIT": case "ROLLBACK": End(k == "COMMIT"); return true;
             case "EXEC": case "EXECUTE":
@@ -427,8 +426,6 @@ class Engine
                 i = e; continue;
             }
             if (x.Is("ISNULL")) { o.Add(new Tok('w', "ifnull", "")); continue; }
-            if (x.Is("GETDATE")) { o.Add(new Tok('w', "tds_now", "")); continue; }
-            if (x.Is("LEN")) { o.Add(new Tok('w', "length", "")); continue; }
             if (x.Is("SCOPE_IDENTITY")) { o.Add(new Tok('w', "last_insert_rowid", "")); continue; }
             if (x.K == 'v' && x.T.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase)) { o.Add(new Tok('w', "last_insert_rowid()", "")); continue; }
             if (x.K == 'v' && x.T.Equals("@@ROWCOUNT", StringComparison.OrdinalIgnoreCase)) { o.Add(new Tok('n', lastCount.ToString(), "")); continue; }
@@ -595,10 +592,9 @@ class Engine
             case "float": case "real": case "double": return new Column { Kind = 'f' };
             case "decimal": case "numeric":
                 return new Column { Kind = 'd', Precision = m.Groups[2].Success ? byte.Parse(m.Groups[2].Value) : (byte)18, Scale = m.Groups[3].Success ? byte.Parse(m.Groups[3].Value) : (byte)0 };
-            case "money": case "smallmoney": return new Column { Kind = 'd', Precision = 19, Scale = 4 };
             case "datetime": case "smalldatetime": case "date": case "datetime2": return new Column { Kind = 't' };
             case "varbinary": case "binary": case "image": case "timestamp": case "rowversion": return new Column { Kind = 'x' };
-            case "char": case "varchar": case "nchar": case "nvarchar": case "text": case "ntext": case "uniqueidentifier": case "xml": case "sysname":
+            case "char": case "varchar": case "nchar": case "nvarchar": case "text": case "ntext": case "sysname":
                 return new Column { Kind = 's' };
         }
         return null;
