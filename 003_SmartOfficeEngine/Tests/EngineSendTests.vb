@@ -73,6 +73,19 @@ Public Class EngineSendTests
         Return yol
     End Function
 
+    ' A send by hand: the choice, the date 2025-01-01, "Gönder", then the result (30 s at most).
+    Private Shared Sub ElleGonder(f As Form, secim As String, tarihKutusu As String)
+        f.Show()
+        CType(f.Controls.Find(secim, True)(0), RadioButton).Checked = True
+        CType(f.Controls.Find(tarihKutusu, True)(0), DateTimePicker).Value = New Date(2025, 1, 1)
+        CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+        Dim sinir As Date = Now.AddSeconds(30)
+        While f.DialogResult <> DialogResult.OK AndAlso Now < sinir
+            Application.DoEvents()
+        End While
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub Update_KeepsSubGroupCodeAndNameApart()
         Assert.Equal(4L, Sorgu("SELECT COUNT(*) FROM TBL_STOK WHERE kasaya_gonder = 1"))
@@ -114,15 +127,7 @@ Public Class EngineSendTests
     <Fact>
     Public Sub Ncr_MarksOnlyTheExportedStocksAsSent()
         Dim f As New Frm_CashSend(Db, Path.Combine(Klasor_("ncr2"), "PLU.DAT"), "1")
-        f.Show()
-        CType(f.Controls.Find("RadioButton2", True)(0), RadioButton).Checked = True
-        CType(f.Controls.Find("DateTimePicker1", True)(0), DateTimePicker).Value = New Date(2025, 1, 1)
-        CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
-        Dim sinir As Date = Now.AddSeconds(30)
-        While f.DialogResult <> DialogResult.OK AndAlso Now < sinir
-            Application.DoEvents()
-        End While
-        f.Close()
+        ElleGonder(f, "RadioButton2", "DateTimePicker1")
         Assert.Equal(3, f.GonderilenKayitSayisi)
         Assert.Equal(1L, Sorgu("SELECT COUNT(*) FROM TBL_STOK WHERE kasaya_gonder = 1"))
         Assert.Equal(1L, Sorgu("SELECT kasaya_gonder FROM TBL_STOK WHERE stokid = 103"))
@@ -142,25 +147,37 @@ Public Class EngineSendTests
         Assert.Contains(satirlar, Function(s) s.Substring(3, 13) = "2700456000002")
     End Sub
 
-    ' Genius: the GTF through SmartOfficeMerkez's StokBilgi (the SQL stand-in), then Genius OPA (the
-    ' stand-in program) and degisenler.bat. The count is the number of flagged rows, plus one.
-    <Fact>
-    Public Sub Genius_WritesTheGtfAndRunsOpa()
+    ' Genius: GNDPLUF.GTF from the local rows of depot 1 that the choice selects (S101 at its depot
+    ' price), then Genius OPA (the stand-in program) and degisenler.bat; the count is the records
+    ' written. "Değişen Bilgiler" runs unattended, as Frm_Main opens it; the other two by hand, which
+    ' also clears the send flag of the stocks sent.
+    <Theory>
+    <InlineData("Rd_Tum", "S101 S102 S103 S104", "")>
+    <InlineData("RadioButton2", "S101 S102 S104", "S103")>
+    <InlineData("RadioButton1", "S101 S102 S103", "S101 S102 S103")>
+    Public Sub Genius_SendsTheDepotsLocalRowsOfTheChoice(secim As String, gonderilen As String, bekleyen As String)
+        Sorgu("UPDATE TBL_STOK SET kasaya_gonder = 0 WHERE stokid = 104")
         Dim opa As String = Klasor_("genius_office")
         For Each ad As String In {"geniusopa.exe", "degisenler.bat"}
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ad), Path.Combine(opa, ad))
         Next
         Dim f As New Frm_Genius_Send(Db, Klasor_("genius"), "1", Path.Combine(opa, "geniusopa.exe"))
-        f.Asenkron = True
-        f.TumBilgi = False
-        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        If secim = "RadioButton1" Then
+            f.Asenkron = True
+            Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Else
+            ElleGonder(f, secim, "Dte_Start")
+        End If
         Assert.False(f.HataVerdi)
-        Assert.Equal(5, f.GonderilenKayitSayisi)
-        Assert.Equal("<SIGNATURE=GNDPLUF.GDF><VERSION=220001>", File.ReadAllLines(Path.Combine(Klasor, "genius", "GNDPLUF.GTF"))(0))
-        Assert.Contains("[Gn:StockCards]", File.ReadAllText(Path.Combine(opa, "AKTARIM.INI")))
+        Dim kayitlar() As String = File.ReadAllLines(Path.Combine(Klasor, "genius", "GNDPLUF.GTF")).Skip(1).ToArray()
+        Assert.Equal(gonderilen, String.Join(" ", kayitlar.Select(Function(s) s.Substring(58, 24).Trim()).OrderBy(Function(s) s)))
+        Assert.Equal(Format(11.75D, "000000.00"), kayitlar.Single(Function(s) s.Contains("S101")).Substring(112, 9))
+        Assert.Equal(Format(7.25D, "000000.00"), kayitlar.Single(Function(s) s.Contains("S102")).Substring(112, 9))
+        Assert.Equal(kayitlar.Length, f.GonderilenKayitSayisi)
         Dim log As String = File.ReadAllText(Path.Combine(opa, "AKTARIM.LOG"))
-        Assert.Contains("kayit gonderildi", log)
+        Assert.Contains(kayitlar.Length & " kayit gonderildi", log)
         Assert.Contains("degisenler.ini", log)
+        Assert.Equal(bekleyen, Sorgu("SELECT group_concat(stokkod, ' ') FROM (SELECT stokkod FROM TBL_STOK WHERE kasaya_gonder = 1 ORDER BY stokkod)") & "")
     End Sub
 
     <Fact>

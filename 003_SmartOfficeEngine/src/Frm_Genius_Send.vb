@@ -196,35 +196,19 @@ son:
         Dim sayi As Integer = 1
         Dim cnn As New OleDbConnection(Cnn_String)
         cnn.Open()
-        Dim cmd As OleDbCommand = New OleDbCommand
-
-        cmd.Connection = cnn
+        Dim cmd As OleDbCommand
 
 
         If Rd_Tum.Checked = True Then
-            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim"
-            ' OLE DB passes parameters by position, not by name, so they must be added in the
-            ' order the saved query declares them: depot first, then date.
-            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
-            cmd.Parameters.Add("@tarih", OleDbType.Date)
-            cmd.Parameters("@depoid").Value = Depo_No
             ' A date of 1900-01-01 makes every product count as changed, which is how "all" is
             ' expressed. DoWork uses the same date as text.
-            cmd.Parameters("@tarih").Value = New Date(1900, 1, 1, 0, 0, 0)
+            cmd = Cls_Genius.KasaAktarim(cnn, "Count(*)", Depo_No, New Date(1900, 1, 1, 0, 0, 0), 1, 0)
 
         ElseIf RadioButton2.Checked = True Then
-            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim"
-            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
-            cmd.Parameters.Add("@tarih", OleDbType.Date)
-            cmd.Parameters("@depoid").Value = Depo_No
-            cmd.Parameters("@tarih").Value = New Date(Dte_Start.Value.Year, Dte_Start.Value.Month, Dte_Start.Value.Day, 0, 0, 0)
+            cmd = Cls_Genius.KasaAktarim(cnn, "Count(*)", Depo_No, New Date(Dte_Start.Value.Year, Dte_Start.Value.Month, Dte_Start.Value.Day, 0, 0, 0), 1, 1)
         Else
             ' The third option counts the rows of Q_KasaAktarim2, with register number 1.
-            cmd.CommandText = "SELECT Count(*) FROM Q_KasaAktarim2"
-            cmd.Parameters.Add("@depoid", OleDbType.VarChar)
-            cmd.Parameters.Add("@kasa", OleDbType.Integer)
-            cmd.Parameters("@depoid").Value = Depo_No
-            cmd.Parameters("@kasa").Value = 1
+            cmd = Cls_Genius.KasaAktarim(cnn, "Count(*)", Depo_No, Nothing, 1, 2)
         End If
 
         Dim dr As OleDbDataReader = cmd.ExecuteReader
@@ -233,8 +217,8 @@ son:
             sayi = 1
         Else
             ' The count is raised by one so the progress bar's Maximum is never zero: no rows or a
-            ' NULL gives 1, and 250 rows give 251. GonderilenKayitSayisi keeps this raised value,
-            ' not the raw count.
+            ' NULL gives 1, and 250 rows give 251. GonderilenKayitSayisi keeps this raised value
+            ' until the worker sets it to the records written.
             sayi = dr(0) + 1
         End If
         GonderilenKayitSayisi = sayi
@@ -286,6 +270,7 @@ son:
         Select Case Islem_Tipi
             Case 0
                 Gonderilenler = geniusurunaktar.Stok_Karti(s, tarih, Depo_No, 1, zaman, stok_tipi)
+                GonderilenKayitSayisi = Gonderilenler.Rows.Count
             Case 1
                 geniusurunaktar.musterikart(s, tarih, Depo_No, zaman)
             Case 2
@@ -411,7 +396,7 @@ son:
         cmd.Parameters.Add("@stokkod", OleDbType.VarChar)
         If Gonderilenler IsNot Nothing Then
             For Each satir As DataRow In Gonderilenler.Rows
-                cmd.Parameters("@stokkod").Value = satir("Stok Kodu")
+                cmd.Parameters("@stokkod").Value = satir("stokkod")
                 cmd.ExecuteNonQuery()
             Next
         End If

@@ -50,14 +50,6 @@ public class KasaBilgiGonderTests
     }
 
     [Fact]
-    public void StokBilgi_ReadsEveryStockBarcodeChangedSinceTheDate()
-    {
-        DataTable dt = new KasaBilgiGonder().StokBilgi("1900-01-01");
-        Assert.Equal(Convert.ToInt32(Scalar(Erp, "SELECT COUNT(*) FROM STOKLAR INNER JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu")), dt.Rows.Count);
-        Assert.Equal(20, dt.Columns.Count);
-    }
-
-    [Fact]
     public void musteribilgi_alma_ReadsEveryCustomer_AndKeepsOneWithoutCreationDate()
     {
         Scalar(Erp, "DELETE FROM CARI_HESAPLAR WHERE cari_kod = @p0", "T15-TARIHSIZ");

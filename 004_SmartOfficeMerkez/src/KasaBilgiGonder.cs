@@ -121,7 +121,7 @@ namespace SmartOfficeMerkez
         /// with several barcodes therefore yields several rows. The values passed to dt.Rows.Add
         /// must stay in the same order as the columns declared here.
         /// </summary>
-        public DataTable StokBilgi(string tarih)
+        private DataTable StokBilgi(string tarih)
         {
             DataTable dt = new DataTable();
 
