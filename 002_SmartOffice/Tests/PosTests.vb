@@ -144,8 +144,9 @@ Public Class PosTests
         End Try
     End Sub
 
+    ' Timer1's automatic send (A22): the sales window sends by itself and closes.
     <Fact>
-    Public Sub SatisGonder_UploadsTheDaysInterSalesFilesToTheService()
+    Public Sub SatisGonder_OnTheTimer_UploadsTheDaysInterSalesFilesToTheService()
         Dim yol As String = Path.Combine(Dir, "satis")
         Kasalar(Inter("3", yol))
         Dim ad As String = "HR" & Date.Today.ToString("ddMMyy") & ".004"
@@ -157,10 +158,8 @@ Public Class PosTests
         Dim ornek As String = UzakServis.UploadFile(Uzak_kasa_yol & "ornek.txt", {1})
         Dim hedef As String = Path.GetDirectoryName(Path.GetFullPath(ornek))
         Try
-            Using f As New FrmSaleSend()
-                f.Show()
-                Pencereler(f, Sub() f.Button1.PerformClick())
-                Assert.Equal("Inter Satışları Gönderildi! Gönderim Adeti=1", f.Mesaj)
+            Using f As New Frm_Main()
+                Assert.Equal("", Pencereler(f, Sub() GetType(Frm_Main).GetMethod("Timer1_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f, EventArgs.Empty})))
             End Using
             Assert.Equal("satis 004", File.ReadAllText(Path.Combine(hedef, ad)))
         Finally

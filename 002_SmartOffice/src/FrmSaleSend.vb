@@ -197,11 +197,11 @@ Public Class FrmSaleSend
         End With
     End Sub
 
-    Private Sub FrmSaleSend_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FrmSaleSend_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated, Me.Shown
         If AutoSend Then
             ' Cleared before sending, because Activated fires again whenever focus returns, for
             ' example after a message box or the helper program closes, and would otherwise send a
-            ' second time.
+            ' second time. Shown starts the send where no window is ever activated (Mono under Xvfb).
             AutoSend = False
             Call Button1_Click(sender, e)
             Me.Close()
