@@ -42,7 +42,7 @@ Public Class DataGridViewPrinter
             Using brush As New SolidBrush(titleColor)
                 g.DrawString(titleText, titleFont, brush, left, y)
             End Using
-            y += titleFont.GetHeight(g) + 4
+            y += g.MeasureString(titleText, titleFont).Height + 4
         End If
         DrawRow(g, cols.Select(Function(c) c.HeaderText).ToList(), cols, left, y, rowHeight, True)
         y += rowHeight
