@@ -152,7 +152,7 @@ Public Class FrmKasiyerTanim
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 Finally
-                    If ErrMessageIret <> "" Then MessageBox.Show(ErrMessageIret)
+                    MessageBox.Show(ErrMessageIret)
                     Me.Cursor = Cursors.Default
                 End Try
             Else

@@ -119,7 +119,9 @@ Public Class EngineSendTests
         Dim f As New Frm_CashSend(Db, Path.Combine(Klasor, "yok", "PLU.DAT"), "1")
         f.Asenkron = True
         f.TumBilgi = True
-        Assert.NotEqual(DialogResult.OK, f.ShowDialog())
+        Dim sonuc As DialogResult
+        Assert.NotEqual("", Pencereler(f, Sub() sonuc = f.ShowDialog()))
+        Assert.NotEqual(DialogResult.OK, sonuc)
         Assert.True(f.HataVerdi)
     End Sub
 

@@ -252,6 +252,8 @@ Public Class Frm_CashSend
                 Process.Start(YardimciProgram)
             End If
         Catch ex As Exception
+            MsgBox("Stoklar Gönderilemedi")
+
             Mesaj = "NCR Kasa için Stoklar Gönderilemedi"
             Throw
         End Try

@@ -315,6 +315,7 @@ Public Class Frm_NcrAsr_Cash_Send
             End If
 
         Catch ex As Exception
+            MsgBox("Stoklar Gönderilemedi")
             Mesaj = "NCR Kasa için Stoklar Gönderilemedi"
             Throw
         End Try
