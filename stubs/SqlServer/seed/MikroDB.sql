@@ -194,7 +194,7 @@ INSERT INTO STOKLAR (sto_RECid_RECno, sto_kod, sto_isim, sto_yabanci_isim, sto_a
     (1, N'S001', N'EKMEK 250 GR', N'Un, su, tuz', N'GIDA', N'FIRIN', N'R1', N'', N'C001', N'ADET', 1, 0.25, NULL, 0, 1, 1, 2, '2026-01-01 00:00:00'),
     (2, N'S002', N'SÜT 1 LT', N'Süt', N'GIDA', N'SUT', N'R1', N'', N'C001', N'ADET', 1, 1, N'KOLI', 12, 1, 1, 5, '2026-01-01 00:00:00'),
     (3, N'S003', N'DOMATES', N'', N'MANAV', N'SEBZE', N'R2', N'PARALI', N'C002', N'KG', 1, 1, NULL, 0, 1, 1, 7, '2026-01-01 00:00:00'),
-    (4, N'S004', N'ÇAY 500 GR', N'Siyah çay', N'ICECEK', N'SICAK', N'R2', N'', N'C002', N'ADET', 1, 0.5, N'KOLI', 24, 20, 20, 365, '2026-01-01 00:00:00')
+    (4, N'S004', N'ÇAY 500 GR', N'Siyah çay', N'ICECEK', N'SICAK', N'R2', N'', N'C002', N'ADET', 1, 0.5, N'KOLI', 24, 3, 3, 365, '2026-01-01 00:00:00')
 GO
 INSERT INTO BARKOD_TANIMLARI (bar_RECid_RECno, bar_kodu, bar_stokkodu, bar_barkodtipi, bar_birimpntr, bar_icerigi, bar_master) VALUES
     (1, N'8690000000011', N'S001', 0, 1, 0, 1),
