@@ -10,6 +10,8 @@ Public Class DataGridViewPrinter
     Private ReadOnly titleFont As Font
     Private ReadOnly titleColor As Color
     Private rowIndex, pageNo As Integer
+    ' Unclipped, so a printer's Graphics that measures text taller than the row still draws it.
+    Private Shared ReadOnly NoClip As New StringFormat(StringFormatFlags.NoClip)
 
     Public Sub New(ByVal dgv As DataGridView, ByVal printDocument As System.Drawing.Printing.PrintDocument, ByVal centerOnPage As Boolean, ByVal withTitle As Boolean, ByVal titleText As String, ByVal titleFont As Font, ByVal titleColor As Color, ByVal withPaging As Boolean)
         Me.dgv = dgv
@@ -64,7 +66,7 @@ Public Class DataGridViewPrinter
         For i As Integer = 0 To cols.Count - 1
             If header Then g.FillRectangle(Brushes.LightGray, x, y, cols(i).Width, height)
             g.DrawRectangle(Pens.Black, x, y, cols(i).Width, height)
-            g.DrawString(texts(i), dgv.Font, Brushes.Black, New RectangleF(x + 2, y + 2, cols(i).Width - 4, height - 2))
+            g.DrawString(texts(i), dgv.Font, Brushes.Black, New RectangleF(x + 2, y + 2, cols(i).Width - 4, height - 2), NoClip)
             x += cols(i).Width
         Next
     End Sub

@@ -353,7 +353,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 Action<Func<GridColumn, string>> line = text =>
                 {
                     for (int i = 0; i < cols.Count; i++)
-                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(e.MarginBounds.Left + i * w, y, w, h));
+                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(e.MarginBounds.Left + i * w, y, w, h), new StringFormat(StringFormatFlags.NoClip));
                     y += h;
                 };
                 line(c => c.Caption);
