@@ -31,9 +31,9 @@ Public Class FrmSaleSend
 
         With DateTimePicker1.Value
             gftDosyaAdi = Format(.Day, "00") & Format(.Month, "00") & Format(.Year, "0000") & ".GTF"
-            ' The drive letter comes from the startup path, so a program on D: reads D:\ followed
+            ' The root comes from the startup path, so a program on D: reads D:\ followed
             ' by DDMMYYYY.GTF.
-            gftFileName = Mid(Application.StartupPath, 1, 1) & ":\" & Format(.Day, "00") & Format(.Month, "00") & Format(.Year, "0000") & ".GTF"
+            gftFileName = Path.GetPathRoot(Application.StartupPath) & Format(.Day, "00") & Format(.Month, "00") & Format(.Year, "0000") & ".GTF"
         End With
 
 
@@ -61,7 +61,7 @@ Public Class FrmSaleSend
         Dim IniStr As String = ""
         With DateTimePicker1.Value
             ' This path must match gftFileName in GeniusGonder, which reads the file back.
-            SatisDefteri = Mid(Application.StartupPath, 1, 1) & ":\" & Format(.Day, "00") & Format(.Month, "00") & Format(.Year, "0000") & ".GTF"
+            SatisDefteri = Path.GetPathRoot(Application.StartupPath) & Format(.Day, "00") & Format(.Month, "00") & Format(.Year, "0000") & ".GTF"
         End With
 
         GeniusOpa_Run = False
@@ -81,7 +81,7 @@ Public Class FrmSaleSend
 
             ' Waits for the helper to exit, so the GTF file it writes is in place before
             ' GeniusGonder checks for it.
-            Shell(Opa_Yol & " /I:" & fi.DirectoryName & "\SATIS.INI", AppWinStyle.NormalFocus, True)
+            Shell(fi.FullName & " /I:" & fi.DirectoryName & "\SATIS.INI", AppWinStyle.NormalFocus, True)
             GeniusOpa_Run = True
         Else
             MsgBox("Genius Opa Bulunamadı !")
