@@ -102,6 +102,8 @@ Public Class DocumentTests
             Assert.True(header.Sira > 0 And header.DepoNo <> header.HedefDepo)
             Pencereler(f, Sub() f.btnKaydet.PerformClick())
         End Using
+        ' The saved document's copy is kept in the A30 folder.
+        Assert.True(File.Exists(Path.Combine(Path.GetFullPath(SiparisSaveFolder), String.Format("{0}{1}_{2}.sip", header.Seri, header.Sira, tip))))
 
         Using f As New FrmFirmaSiparis
             f.FormNo = tip

@@ -205,7 +205,7 @@ Public Class FrmFirmaSiparis
         ' A copy of the document (header and lines) is kept in the order folder when one is set.
         If SiparisSaveFolder <> "" Then
             Directory.CreateDirectory(SiparisSaveFolder)
-            BinarySerialization.Path = SiparisSaveFolder
+            BinarySerialization.Path = Path.GetFullPath(SiparisSaveFolder)
             BinarySerialization.DosyaAdi = String.Format("{0}{1}_{2}.sip", header.Seri, header.Sira, FormNo)
             BinarySerialization.Serialization(New Object() {header, satirlar})
             BinarySerialization.Path = ""
