@@ -20,7 +20,7 @@ Partial Public Class Frm_Main
 
         ' The running instance counts itself, so a second match means another copy is already
         ' open.
-        For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses
+        For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcessesByName("SmartOffice")
             If p.ProcessName = "SmartOffice" Then
                 i += 1
                 If i = 2 Then
