@@ -53,52 +53,84 @@ namespace Yonetim.Tests
             Assert.DoesNotContain(new MagazaInfo().GetListe(), x => x.No == mgz.No);
         }
 
+        private static FlowLayoutPanel Sayfa(FrmMain f, string baslik)
+        {
+            TabControl sekmeler = f.Controls.OfType<TabControl>().Single();
+            TabPage sayfa = sekmeler.TabPages.Cast<TabPage>().Single(x => x.Text == baslik);
+            sekmeler.SelectedTab = sayfa;
+            return (FlowLayoutPanel)sayfa.Controls[0];
+        }
+
+        private static Button Dugme(FlowLayoutPanel pnl, string baslik)
+        {
+            return pnl.Controls.OfType<Button>().Single(x => x.Text == baslik);
+        }
+
+        /// <summary>
+        /// Clicks a button with the server set to one that cannot be reached, closing each message box
+        /// that opens, and returns their texts. The saved server is put back afterwards.
+        /// </summary>
+        private static List<string> YanlisSunucudaTikla(FrmMain f, Button dugme)
+        {
+            string sunucu = Session.Instance.GetValue<string>(SettingValue.SqlServerName);
+            Session.Instance.SetValue(SettingValue.SqlServerName, "127.0.0.1,1");
+            List<string> mesajlar = new List<string>();
+            try
+            {
+                using (Timer t = new Timer() { Interval = 300 })
+                {
+                    t.Tick += delegate
+                    {
+                        foreach (Form m in Application.OpenForms.Cast<Form>().Where(x => x != f).ToList())
+                        {
+                            // Mono's message box keeps its text in this field.
+                            mesajlar.Add((string)m.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(m));
+                            m.Close();
+                        }
+                    };
+                    t.Start();
+                    dugme.PerformClick();
+                }
+            }
+            finally
+            {
+                Session.Instance.SetValue(SettingValue.SqlServerName, sunucu);
+            }
+            return mesajlar;
+        }
+
         [Fact]
         public void MagazaListesi_YanlisSunucudaMesajGosterirDuzelinceListeler()
         {
             MagazaInfo mgz = MagazaEkle();
-            string sunucu = Session.Instance.GetValue<string>(SettingValue.SqlServerName);
             using (FrmMain f = new FrmMain())
             {
                 f.Show();
-                TabControl sekmeler = f.Controls.OfType<TabControl>().Single();
-                TabPage sayfa = sekmeler.TabPages.Cast<TabPage>().Single(x => x.Text == "Mağazalar");
-                sekmeler.SelectedTab = sayfa;
-                FlowLayoutPanel pnl = (FlowLayoutPanel)sayfa.Controls[0];
+                FlowLayoutPanel pnl = Sayfa(f, "Mağazalar");
                 ListBox lst = pnl.Controls.OfType<ListBox>().Single();
-                Func<string, Button> dugme = baslik => pnl.Controls.OfType<Button>().Single(x => x.Text == baslik);
-                dugme("Listele").PerformClick();
+                Dugme(pnl, "Listele").PerformClick();
                 Assert.Contains(lst.Items.Cast<MagazaInfo>(), x => x.No == mgz.No);
 
                 // Kaydet reloads the list from a server that cannot be reached: the user is told, the list empties.
-                Session.Instance.SetValue(SettingValue.SqlServerName, "127.0.0.1,1");
-                List<string> mesajlar = new List<string>();
-                try
-                {
-                    using (Timer t = new Timer() { Interval = 300 })
-                    {
-                        t.Tick += delegate
-                        {
-                            foreach (Form m in Application.OpenForms.Cast<Form>().Where(x => x != f).ToList())
-                            {
-                                // Mono's message box keeps its text in this field.
-                                mesajlar.Add((string)m.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(m));
-                                m.Close();
-                            }
-                        };
-                        t.Start();
-                        dugme("Kaydet").PerformClick();
-                    }
-                }
-                finally
-                {
-                    Session.Instance.SetValue(SettingValue.SqlServerName, sunucu);
-                }
-                Assert.Equal(new[] { "Lütfen Bağlantınızı Kontrol Ediniz" }, mesajlar);
+                Assert.Equal(new[] { "Lütfen Bağlantınızı Kontrol Ediniz" }, YanlisSunucudaTikla(f, Dugme(pnl, "Kaydet")));
                 Assert.Empty(lst.Items);
 
-                dugme("Listele").PerformClick();
+                Dugme(pnl, "Listele").PerformClick();
                 Assert.Contains(lst.Items.Cast<MagazaInfo>(), x => x.No == mgz.No);
+            }
+        }
+
+        [Fact]
+        public void BilgiGonderRaporKaydetSil_YanlisSunucudaMesajGosterir()
+        {
+            using (FrmMain f = new FrmMain())
+            {
+                f.Show();
+                string[] mesaj = { "Lütfen Bağlantınızı Kontrol Ediniz" };
+                Assert.Equal(mesaj, YanlisSunucudaTikla(f, Dugme(Sayfa(f, "Mağazalar"), "Mağazalara Bilgi Gönder")));
+                FlowLayoutPanel rapor = Sayfa(f, "Kasa Raporu");
+                Assert.Equal(mesaj, YanlisSunucudaTikla(f, Dugme(rapor, "Kaydet")));
+                Assert.Equal(mesaj, YanlisSunucudaTikla(f, Dugme(rapor, "Sil")));
             }
         }
 

@@ -68,7 +68,7 @@ namespace Yonetim
             Dugme(pnl, "Listele", delegate { Sonuc("MagazaInfo.GetListe", MagazaListele()); });
             Dugme(pnl, "Kaydet", delegate { Sonuc("MagazaInfo.KaydetGuncelle", new MagazaInfo() { No = txtMagazaNo.Text, Adi = txtMagazaAdi.Text }.KaydetGuncelle()); MagazaListele(); });
             Dugme(pnl, "Sil", delegate { Sonuc("MagazaInfo.Sil", new MagazaInfo() { No = txtMagazaNo.Text }.Sil()); MagazaListele(); });
-            Dugme(pnl, "Mağazalara Bilgi Gönder", delegate { Sonuc("MagazaInfo.MagazaBilgiGonder", new MagazaInfo().MagazaBilgiGonder()); });
+            Dugme(pnl, "Mağazalara Bilgi Gönder", delegate { Calistir("MagazaInfo.MagazaBilgiGonder", new MagazaInfo().MagazaBilgiGonder); });
             lstMagaza.SelectedIndexChanged += delegate
             {
                 MagazaInfo mgz = lstMagaza.SelectedItem as MagazaInfo;
@@ -153,7 +153,7 @@ namespace Yonetim
             Dugme(pnl, "Listele", delegate { Sonuc("UstBilgiler", RaporListele()); });
             Dugme(pnl, "Yeni", delegate { lstRapor.ClearSelected(); raporID = 0; SatirlariGoster(new List<HareketInfo>()); });
             Dugme(pnl, "Kaydet", RaporKaydet);
-            Dugme(pnl, "Sil", delegate { Sonuc("Tanim.EvrakSil", new Tanim().EvrakSil(raporID)); RaporListele(); });
+            Dugme(pnl, "Sil", delegate { if (Calistir("Tanim.EvrakSil", () => new Tanim().EvrakSil(raporID))) RaporListele(); });
             lstRapor.SelectedIndexChanged += delegate { RaporGoster(lstRapor.SelectedItem as MerkezData.UstBilgi); };
             lstRapor.FormattingEnabled = true;
             lstRapor.Format += delegate(object sender, ListControlConvertEventArgs e)
@@ -222,6 +222,25 @@ namespace Yonetim
                     liste.DataSource = null;
                 MessageBox.Show("Lütfen Bağlantınızı Kontrol Ediniz");
                 return 0;
+            }
+        }
+
+        /// <summary>
+        /// Runs a call that leaves a connection failure to its caller, as MagazaBilgiGonder,
+        /// UstBilgiInfo.KaydetGuncelle and EvrakSil do, and shows its result. When the database
+        /// cannot be reached it shows the list reloads' message and returns false.
+        /// </summary>
+        private bool Calistir(string islem, Func<bool> cagri)
+        {
+            try
+            {
+                Sonuc(islem, cagri());
+                return true;
+            }
+            catch (Exception)
+            {
+                MessageBox.Show("Lütfen Bağlantınızı Kontrol Ediniz");
+                return false;
             }
         }
 
@@ -326,8 +345,8 @@ namespace Yonetim
                 KasaFarki = numKasaFarki.Value,
                 HareketListesi = SatirlariOku()
             };
-            Sonuc("UstBilgiInfo.KaydetGuncelle", rapor.KaydetGuncelle());
-            RaporListele();
+            if (Calistir("UstBilgiInfo.KaydetGuncelle", rapor.KaydetGuncelle))
+                RaporListele();
         }
     }
 }
