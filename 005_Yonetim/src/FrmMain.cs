@@ -207,8 +207,9 @@ namespace Yonetim
         }
 
         /// <summary>
-        /// Runs a list reload. When the database cannot be reached it shows the message that
-        /// Tanim.GetList shows, leaves the reloaded lists empty and returns 0.
+        /// Runs a call on the database, such as a list reload. When the database cannot be reached
+        /// it shows the message that Tanim.GetList shows, leaves the reloaded lists empty and
+        /// returns 0.
         /// </summary>
         private static int Listele(Func<int> yukle, params ListControl[] listeler)
         {
@@ -232,16 +233,7 @@ namespace Yonetim
         /// </summary>
         private bool Calistir(string islem, Func<bool> cagri)
         {
-            try
-            {
-                Sonuc(islem, cagri());
-                return true;
-            }
-            catch (Exception)
-            {
-                MessageBox.Show("Lütfen Bağlantınızı Kontrol Ediniz");
-                return false;
-            }
+            return Listele(delegate { Sonuc(islem, cagri()); return 1; }) == 1;
         }
 
         private int MagazaListele()
