@@ -344,6 +344,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public void PrintDialog()
         {
             var cols = Shown.ToList(); var rows = ShownRows.ToList(); int next = 0;
+            var noClip = new StringFormat(StringFormatFlags.NoClip);
             var doc = new PrintDocument();
             doc.BeginPrint += (s, e) => next = 0;
             doc.PrintPage += (s, e) =>
@@ -353,7 +354,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                 Action<Func<GridColumn, string>> line = text =>
                 {
                     for (int i = 0; i < cols.Count; i++)
-                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(e.MarginBounds.Left + i * w, y, w, h), new StringFormat(StringFormatFlags.NoClip));
+                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(e.MarginBounds.Left + i * w, y, w, h), noClip);
                     y += h;
                 };
                 line(c => c.Caption);
