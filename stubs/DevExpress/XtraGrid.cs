@@ -340,7 +340,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             }
         }
 
-        // Print preview of the visible rows as a plain table.
+        // The standard Print dialog, then the visible rows printed as a plain table; nothing on Cancel.
+        // The page is laid out in points (72 per inch, margins given in hundredths), where Mono's printer also places text.
         public void PrintDialog()
         {
             var cols = Shown.ToList(); var rows = ShownRows.ToList(); int next = 0;
@@ -349,19 +350,22 @@ namespace DevExpress.XtraGrid.Views.Grid
             doc.BeginPrint += (s, e) => next = 0;
             doc.PrintPage += (s, e) =>
             {
-                var font = Grid.Font; float y = e.MarginBounds.Top, h = font.GetHeight(e.Graphics) + 4;
-                float w = (float)e.MarginBounds.Width / Math.Max(cols.Count, 1);
+                e.Graphics.PageUnit = GraphicsUnit.Point;
+                var m = e.MarginBounds; const float pt = 0.72f;
+                var font = Grid.Font; float y = m.Top * pt, h = font.GetHeight(e.Graphics) + 4;
+                float w = m.Width * pt / Math.Max(cols.Count, 1);
                 Action<Func<GridColumn, string>> line = text =>
                 {
                     for (int i = 0; i < cols.Count; i++)
-                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(e.MarginBounds.Left + i * w, y, w, h), noClip);
+                        e.Graphics.DrawString(text(cols[i]), font, Brushes.Black, new RectangleF(m.Left * pt + i * w, y, w, h), noClip);
                     y += h;
                 };
                 line(c => c.Caption);
-                while (next < rows.Count && y + h <= e.MarginBounds.Bottom) { var r = rows[next++]; line(c => Convert.ToString(r.Cells[c.Col.Index].FormattedValue)); }
+                while (next < rows.Count && y + h <= m.Bottom * pt) { var r = rows[next++]; line(c => Convert.ToString(r.Cells[c.Col.Index].FormattedValue)); }
                 e.HasMorePages = next < rows.Count;
             };
-            using (var dlg = new PrintPreviewDialog { Document = doc }) dlg.ShowDialog(Grid?.FindForm());
+            using (var dlg = new System.Windows.Forms.PrintDialog { Document = doc })
+                if (dlg.ShowDialog(Grid?.FindForm()) == DialogResult.OK) doc.Print();
         }
     }
 }
