@@ -156,11 +156,14 @@ namespace FastReport
             using (var doc = new PrintDocument())
             using (var dialog = new PrintDialog { Document = doc })
             {
+                // Laid out in points (72 per inch, margins given in hundredths), where Mono's printer also places text.
                 doc.PrintPage += (s, e) =>
                 {
-                    float y = e.MarginBounds.Top, h = text.Font.GetHeight(e.Graphics);
-                    while (next < lines.Length && y + h <= e.MarginBounds.Bottom)
-                    { e.Graphics.DrawString(lines[next++], text.Font, Brushes.Black, e.MarginBounds.Left, y); y += h; }
+                    e.Graphics.PageUnit = GraphicsUnit.Point;
+                    var m = e.MarginBounds; const float pt = 0.72f;
+                    float y = m.Top * pt, h = text.Font.GetHeight(e.Graphics);
+                    while (next < lines.Length && y + h <= m.Bottom * pt)
+                    { e.Graphics.DrawString(lines[next++], text.Font, Brushes.Black, m.Left * pt, y); y += h; }
                     e.HasMorePages = next < lines.Length;
                 };
                 if (dialog.ShowDialog(this) == DialogResult.OK) doc.Print();
