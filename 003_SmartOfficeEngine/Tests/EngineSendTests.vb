@@ -31,21 +31,24 @@ Public Class EngineSendTests
                              birim, 1, 1, "", 0, 0, "", 0, 0, 8, 8, "", 0, 0, 0, 0, 0, False, "Menşei Türkiye", 7}
     End Function
 
+    Private Const StokKolonlari As String = "sto_lastup_date, sto_RECno, sto_kod, sto_isim, san_kod, san_isim, sta_kod, sta_isim, ryn_kod, ryn_ismi, f1, f2, f3, f4, f5, " &
+                                            "sto_birim1_ad, b1a, b1k, sto_birim2_ad, b2a, b2k, sto_birim3_ad, b3a, b3k, sto_toptan_vergi, sto_perakende_vergi, sto_sat_cari_kod, " &
+                                            "f1doviz, f2doviz, f3doviz, f4doviz, f5doviz, SatisDursun, muhteviyat, rafOmru"
+    Private Const DepoKolonlari As String = "sto_RECno, sdp_lastup_date, sdp_depo_no, f1, f2, f3, f4, f5, f1doviz, f2doviz, f3doviz, f4doviz, f5doviz"
+
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Klasor, "DATA"))
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DATA", "SmartOffice.sql"), Path.Combine(Klasor, "DATA", "SmartOffice.sql"))
         Db = Path.Combine(Klasor, "DATA", "SmartOffice.mdb")
         Dim yeni As New Date(2026, 1, 10), eski As New Date(2020, 1, 1)
         Dim ds As New DataSet
-        ds.Tables.Add(Tablo("STOK", "sto_lastup_date, sto_RECno, sto_kod, sto_isim, san_kod, san_isim, sta_kod, sta_isim, ryn_kod, ryn_ismi, f1, f2, f3, f4, f5, " &
-                            "sto_birim1_ad, b1a, b1k, sto_birim2_ad, b2a, b2k, sto_birim3_ad, b3a, b3k, sto_toptan_vergi, sto_perakende_vergi, sto_sat_cari_kod, " &
-                            "f1doviz, f2doviz, f3doviz, f4doviz, f5doviz, SatisDursun, muhteviyat, rafOmru",
+        ds.Tables.Add(Tablo("STOK", StokKolonlari,
                             Stok(101, "S101", "Çay Şekerli", "01", "KG", 12.5D, yeni), Stok(102, "S102", "Domates", "02", "ADET", 7.25D, yeni),
                             Stok(103, "S103", "Eski Ürün", "03", "AD", 3D, eski), Stok(104, "S104", "Biber", "02", "KG", 9D, yeni)))
         ds.Tables.Add(Tablo("BARKOD", "bar_kodu, bar_barkodtipi, bar_birimpntr, sto_RECno, bar_icerigi",
                             New Object() {"8680000000011", 0, 1, 101, 0}, New Object() {"2700123", 0, 1, 102, 1},
                             New Object() {"8690000000012", 0, 1, 103, 0}, New Object() {"2700456", 0, 1, 104, 2}))
-        ds.Tables.Add(Tablo("STOKDEPO", "sto_RECno, sdp_lastup_date, sdp_depo_no, f1, f2, f3, f4, f5, f1doviz, f2doviz, f3doviz, f4doviz, f5doviz",
+        ds.Tables.Add(Tablo("STOKDEPO", DepoKolonlari,
                             New Object() {101, yeni, 1, 11.75D, 0, 0, 0, 0, 0, 0, 0, 0, 0}))
         ds.Tables.Add(Tablo("CARI", "id, kod, adi, grup, adres, vergidairesi, vergino, indirim, fiyatno",
                             New Object() {1, "C001", "Müşteri", "G1", "Adres", "VD", "123", 0, 1}))
@@ -91,6 +94,28 @@ Public Class EngineSendTests
         Assert.Equal(4L, Sorgu("SELECT COUNT(*) FROM TBL_STOK WHERE kasaya_gonder = 1"))
         Assert.Equal("011", Sorgu("SELECT altgrupkod FROM TBL_STOK WHERE stokid = 101"))
         Assert.Equal("ALT GRUP 01", Sorgu("SELECT altgrupad FROM TBL_STOK WHERE stokid = 101"))
+    End Sub
+
+    ' The main group (the one whose depot prices the store sets itself): only a stock stored under
+    ' it before this import keeps its depot price, and a skipped row still counts for the result.
+    ' A stock new to the group gets its depot price; with no group set nothing is skipped.
+    <Theory>
+    <InlineData("02", "103:6.5")>
+    <InlineData("", "102:6.25 103:6.5 104:6.75")>
+    Public Sub Update_SkipsOnlyTheDepotPricesKeptUnderTheGroup(grup As String, depoFiyatlari As String)
+        Sorgu("UPDATE TBL_STOK SET anagrupkod = '' WHERE stokid = 103")
+        Dim ds As New DataSet
+        ds.Tables.Add(Tablo("STOK", StokKolonlari, Stok(105, "S105", "Maydanoz", "02", "ADET", 4D, New Date(2026, 1, 11))))
+        ds.Tables.Add(Tablo("STOKDEPO", DepoKolonlari, New Object() {105, New Date(2026, 1, 11), 1, 5.5D, 0, 0, 0, 0, 0, 0, 0, 0, 0},
+                            New Object() {102, New Date(2026, 1, 11), 1, 6.25D, 0, 0, 0, 0, 0, 0, 0, 0, 0},
+                            New Object() {103, New Date(2026, 1, 11), 1, 6.5D, 0, 0, 0, 0, 0, 0, 0, 0, 0},
+                            New Object() {104, New Date(2026, 1, 11), 1, 6.75D, 0, 0, 0, 0, 0, 0, 0, 0, 0}))
+        Dim f As New Frm_Update(ds, Db, "1", "1", False)
+        f.anaGrupKodu = grup
+        f.Asenkron = True
+        Assert.Equal(DialogResult.OK, f.ShowDialog())
+        Assert.Equal(5.5, CDbl(Sorgu("SELECT depofiyat1 FROM TBL_STOKDEPO WHERE stokid = 105")))
+        Assert.Equal(depoFiyatlari, Sorgu("SELECT group_concat(d, ' ') FROM (SELECT stokid || ':' || depofiyat1 AS d FROM TBL_STOKDEPO WHERE stokid IN (102, 103, 104) ORDER BY stokid)") & "")
     End Sub
 
     ' 78-character NCR records: barcode 4-16 (weighable ones padded to 12 with an EAN check digit),

@@ -8,8 +8,7 @@ Public Class Frm_Update
     Public WithEvents bgworker As New BackgroundWorker
     Public HataVerdi As Boolean = False
     ''' <summary>
-    ''' Read by the main-group checks in steps 0 and 2. An empty value turns off the step 0 check
-    ''' only; step 2 still queries with an empty group.
+    ''' Read by the main-group checks in steps 0 and 2. An empty value turns off both checks.
     ''' </summary>
     Public anaGrupKodu As String = ""
     Dim Tamamlandi As Boolean = False
@@ -25,6 +24,10 @@ Public Class Frm_Update
     ''' Collects the ids of stock rows skipped in step 0.
     ''' </summary>
     Private stokIdList As New List(Of Integer)
+    ''' <summary>
+    ''' Collects the ids of stock rows written in step 0, whose depot rows step 2 always imports.
+    ''' </summary>
+    Private yazilanStokIdList As New List(Of Integer)
 
     ''' <summary>
     ''' One counter for the whole run, shared by the history step and all four import steps. Only
@@ -797,6 +800,7 @@ Public Class Frm_Update
                             cmd.Parameters("@rafOmru").Value = db_RafOmru
 
                             cmd.ExecuteNonQuery()
+                            yazilanStokIdList.Add(stokid)
 
                         Catch ex As Exception
                             Dim fs As New StreamWriter("hatalikayitlar.txt", True)
@@ -906,10 +910,13 @@ Public Class Frm_Update
                     Dim tarih2 As Date = Now
 
                     For s = 0 To WorkData.Tables("STOKDEPO").Rows.Count - 1
-                        ' Skips depot rows for stocks stored locally under anaGrupKodu, and
-                        ' skipped rows report no progress. The raw sto_RECno is passed before its
-                        ' DBNull check, so a null here throws.
-                        If AnaGrupKontrol(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno"), anaGrupKodu) Then
+                        ' Skips depot rows for stocks that were already stored locally under
+                        ' anaGrupKodu before this import, as step 0 skips their stock rows; a
+                        ' skipped row still reports progress. The raw sto_RECno is passed before
+                        ' its DBNull check, so a null here throws.
+                        If Not anaGrupKodu = "" AndAlso AnaGrupKontrol(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno"), anaGrupKodu) AndAlso Not yazilanStokIdList.Contains(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno")) Then
+                            prgpercent += 1
+                            bgworker.ReportProgress(prgpercent)
                             Continue For
                         End If
 
