@@ -257,4 +257,19 @@ Public Class EngineSendTests
         Assert.Equal(DialogResult.OK, f.ShowDialog())
         Assert.Equal("00000000", File.ReadAllLines(dosya).Single(Function(s) s.StartsWith("2700456")).Substring(36, 8))
     End Sub
+    ' A scale send that fails (its folder is missing) is reported as failed, and the unattended
+    ' form closes.
+    <Theory>
+    <InlineData(Frm_Scale_Send.TeraziTip.ishida)>
+    <InlineData(Frm_Scale_Send.TeraziTip.preBaskul)>
+    <InlineData(Frm_Scale_Send.TeraziTip.Zebra)>
+    Public Sub Scale_ReportsAFailedSend(tip As Frm_Scale_Send.TeraziTip)
+        Dim f As New Frm_Scale_Send(Db, Path.Combine(Klasor, "yok", "terazi.txt"), "1", tip, "27")
+        f.Asenkron = True
+        f.TumBilgi = True
+        Dim sonuc As DialogResult
+        Pencereler(f, Sub() sonuc = f.ShowDialog())
+        Assert.NotEqual(DialogResult.OK, sonuc)
+        Assert.True(f.HataVerdi)
+    End Sub
 End Class

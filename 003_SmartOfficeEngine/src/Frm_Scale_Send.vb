@@ -209,11 +209,13 @@ Public Class Frm_Scale_Send
     ' Tamamlandığında bu metot çalışacak
     Public Sub worker_complete(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker.RunWorkerCompleted
         ' e.Error is set only by exceptions that leave dowork. The Ishida export shows its own
-        ' error and the DigiSM80 and Zebra exports drop theirs, so those never set HataVerdi. The
-        ' Cas exports set it only for errors before their row loop.
+        ' error first. The Cas exports set it only for errors before their row loop.
         If e.Error IsNot Nothing Then
             HataVerdi = True
             Label1.Text = "Aktarılamadı !"
+            If Asenkron = True Then
+                Close()
+            End If
         Else
             Label1.Text = "Aktarım Tamamlandı."
 
@@ -398,6 +400,7 @@ Public Class Frm_Scale_Send
             Cnn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            Throw
         End Try
 
     End Sub
@@ -806,8 +809,8 @@ Public Class Frm_Scale_Send
             Dim onekuzeyengeli As String = ""
             Dim fiyatstr As String = ""
 
-            ' The surrounding Try covers the whole loop, so one bad row ends the export. The error
-            ' is dropped and the worker reports success.
+            ' The surrounding Try covers the whole loop, so one bad row ends the export and the
+            ' error is passed on to worker_complete.
             While Tera.Read
                 If bgworker.CancellationPending = True Then
                     Return
@@ -872,6 +875,7 @@ Public Class Frm_Scale_Send
             str_Writer.Close()
             Cnn.Close()
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
@@ -984,6 +988,7 @@ Public Class Frm_Scale_Send
             str_Writer.Close()
             Cnn.Close()
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
