@@ -247,16 +247,20 @@ Public Class EngineSendTests
     End Sub
 
     ' A scale item with neither price gets 0, not the price of the item before it.
-    <Fact>
-    Public Sub Scale_ItemWithoutPricesGetsZero()
+    <Theory>
+    <InlineData(Frm_Scale_Send.TeraziTip.ishida, "2700456", 36, "00000000")>
+    <InlineData(Frm_Scale_Send.TeraziTip.preBaskul, "WHFA00456", 11, "000000")>
+    <InlineData(Frm_Scale_Send.TeraziTip.Zebra, "000000002700456", 26, "0000000000")>
+    Public Sub Scale_ItemWithoutPricesGetsZero(tip As Frm_Scale_Send.TeraziTip, satir As String, sira As Integer, fiyat As String)
         Sorgu("UPDATE TBL_STOK SET genelfiyat1 = NULL WHERE stokid = 104")
-        Dim dosya As String = Path.Combine(Klasor_("ishida"), "ishida.txt")
-        Dim f As New Frm_Scale_Send(Db, dosya, "1", Frm_Scale_Send.TeraziTip.ishida, "27")
+        Dim dosya As String = Path.Combine(Klasor_("terazi"), "terazi.txt")
+        Dim f As New Frm_Scale_Send(Db, dosya, "1", tip, "27")
         f.Asenkron = True
         f.TumBilgi = True
         Assert.Equal(DialogResult.OK, f.ShowDialog())
-        Assert.Equal("00000000", File.ReadAllLines(dosya).Single(Function(s) s.StartsWith("2700456")).Substring(36, 8))
+        Assert.Equal(fiyat, File.ReadAllLines(dosya).Single(Function(s) s.StartsWith(satir)).Substring(sira, fiyat.Length))
     End Sub
+
     ' A scale send that fails (its folder is missing) is reported as failed, and the unattended
     ' form closes.
     <Theory>
