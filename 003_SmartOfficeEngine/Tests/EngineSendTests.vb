@@ -150,6 +150,23 @@ Public Class EngineSendTests
         Assert.True(f.HataVerdi)
     End Sub
 
+    ' A row that fails the length check (a factor above 999) fails the send, and the file is
+    ' closed all the same: the next send writes it.
+    <Fact>
+    Public Sub Ncr_FailedSendLeavesTheFileFree()
+        Dim dosya As String = Path.Combine(Klasor_("kilit"), "PLU.DAT")
+        Sorgu("UPDATE TBL_STOK SET birim1katsayi = 1000 WHERE stokid = 102")
+        For Each ikinci As Boolean In {False, True}
+            Dim f As New Frm_CashSend(Db, dosya, "1")
+            f.Asenkron = True
+            f.TumBilgi = True
+            Dim sonuc As DialogResult
+            Pencereler(f, Sub() sonuc = f.ShowDialog())
+            Assert.Equal(ikinci, sonuc = DialogResult.OK)
+            Sorgu("UPDATE TBL_STOK SET birim1katsayi = 1 WHERE stokid = 102")
+        Next
+    End Sub
+
     ' Sent by hand ("Değişen Ürünler" from 2025): only the stocks exported lose their send flag.
     <Fact>
     Public Sub Ncr_MarksOnlyTheExportedStocksAsSent()

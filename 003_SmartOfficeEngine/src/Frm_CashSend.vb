@@ -166,8 +166,9 @@ Public Class Frm_CashSend
             Dim BirimAdString As String = "AD"
 
 
-            ' Overwrites the register file and writes it in the ibm857 code page.
-            Dim ncrDosya As StreamWriter = New StreamWriter(Kasa_Dosya, False, Encoding.GetEncoding("ibm857"))
+            ' Overwrites the register file and writes it in the ibm857 code page. The file is
+            ' closed on leaving the block, also when a row throws.
+            Using ncrDosya As StreamWriter = New StreamWriter(Kasa_Dosya, False, Encoding.GetEncoding("ibm857"))
             Dim Satir As String = ""
 
             GonderilenKayitSayisi = Tbl.Rows.Count
@@ -242,7 +243,7 @@ Public Class Frm_CashSend
 
 
             Next
-            ncrDosya.Close()
+            End Using
 
             ' When not asynchronous, kasaya_gonder is cleared on the stocks exported. This runs
             ' only after the file has been written without error.

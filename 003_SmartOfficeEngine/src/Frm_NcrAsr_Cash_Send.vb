@@ -149,8 +149,9 @@ Public Class Frm_NcrAsr_Cash_Send
             Dim stokad As String = ""
             Dim f1 As String = ""
             Dim f2 As String = ""
-            ' The price file is overwritten on each run and written in code page 857.
-            Dim Dosya_Yaz As StreamWriter = New StreamWriter(Kasa_Dosya + "\\S_MNTPLU.DAT", False, System.Text.Encoding.GetEncoding("ibm857"))
+            ' The price file is overwritten on each run and written in code page 857. It is
+            ' closed on leaving the block, also when a row throws.
+            Using Dosya_Yaz As StreamWriter = New StreamWriter(Kasa_Dosya + "\\S_MNTPLU.DAT", False, System.Text.Encoding.GetEncoding("ibm857"))
             Dim Yazilan_Satir As String
             Yazilan_Satir = ""
             ' Set before writing, so it holds the row count even if the export stops part way.
@@ -301,7 +302,7 @@ Public Class Frm_NcrAsr_Cash_Send
 
             Next
 
-            Dosya_Yaz.Close()
+            End Using
 
             ' Clears the send flag on the exported stocks, only after the file has been fully
             ' written.

@@ -323,7 +323,7 @@ Public Class Frm_Scale_Send
 
             ' Encoding.Default is the machine's ANSI code page, so the bytes written for non-ASCII
             ' names depend on the Windows regional settings.
-            Dim str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
+            Using str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
             While Tera.Read
                 If bgworker.CancellationPending = True Then
                     Return
@@ -396,7 +396,7 @@ Public Class Frm_Scale_Send
                 bgworker.ReportProgress(Prg_Percent, 0)
                 Prg_Percent += 1
             End While
-            str_Writer.Close()
+            End Using
             Cnn.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -800,7 +800,7 @@ Public Class Frm_Scale_Send
             Tera = Ex_cmd.ExecuteReader
             Dim urun_sayisi As Integer = 1
 
-            Dim str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
+            Using str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
             Dim barkod As String = ""
             Dim stokad As String = ""
             Dim fiyatinttip As String = ""
@@ -872,7 +872,7 @@ Public Class Frm_Scale_Send
                 Prg_Percent += 1
                 urun_sayisi += 1
             End While
-            str_Writer.Close()
+            End Using
             Cnn.Close()
         Catch ex As Exception
             Throw
@@ -935,7 +935,7 @@ Public Class Frm_Scale_Send
             Tera = Ex_cmd.ExecuteReader
             Dim urun_sayisi As Integer = 1
 
-            Dim str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
+            Using str_Writer As New IO.StreamWriter(File_Path, False, System.Text.Encoding.Default)
             Dim barkod As String = ""
             Dim stokad As String = ""
             Dim fiyat As Decimal = 0
@@ -985,7 +985,7 @@ Public Class Frm_Scale_Send
                 Prg_Percent += 1
                 urun_sayisi += 1
             End While
-            str_Writer.Close()
+            End Using
             Cnn.Close()
         Catch ex As Exception
             Throw
