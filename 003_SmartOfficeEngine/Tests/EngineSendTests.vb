@@ -76,12 +76,15 @@ Public Class EngineSendTests
         Return yol
     End Function
 
-    ' A send by hand: the choice, the date 2025-01-01, "Gönder", then the result (30 s at most).
-    Private Shared Sub ElleGonder(f As Form, secim As String, tarihKutusu As String)
+    ' A send by hand: the choice, the date 2025-01-01, "Gönder" (tiklama times), then the result
+    ' (30 s at most).
+    Private Shared Sub ElleGonder(f As Form, secim As String, tarihKutusu As String, Optional tiklama As Integer = 1)
         f.Show()
         CType(f.Controls.Find(secim, True)(0), RadioButton).Checked = True
         CType(f.Controls.Find(tarihKutusu, True)(0), DateTimePicker).Value = New Date(2025, 1, 1)
-        CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+        For i As Integer = 1 To tiklama
+            CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
+        Next
         Dim sinir As Date = Now.AddSeconds(30)
         While f.DialogResult <> DialogResult.OK AndAlso Now < sinir
             Application.DoEvents()
@@ -165,6 +168,20 @@ Public Class EngineSendTests
             Assert.Equal(ikinci, sonuc = DialogResult.OK)
             Sorgu("UPDATE TBL_STOK SET birim1katsayi = 1 WHERE stokid = 102")
         Next
+    End Sub
+
+    ' A second click on "Gönder" while the send runs starts nothing more.
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub Send_IgnoresASecondClickWhileRunning(form As Integer)
+        Dim kasa As String = Klasor_("iki")
+        Dim formlar() As Func(Of Form) = {Function() New Frm_CashSend(Db, Path.Combine(kasa, "PLU.DAT"), "1"), Function() New Frm_NcrAsr_Cash_Send(Db, kasa, "1"),
+                                          Function() New Frm_Scale_Send(Db, Path.Combine(kasa, "terazi.txt"), "1", Frm_Scale_Send.TeraziTip.ishida, "27")}
+        Dim f As Form = formlar(form)()
+        ElleGonder(f, "RadioButton1", "DateTimePicker1", 2)
+        Assert.Equal(DialogResult.OK, f.DialogResult)
     End Sub
 
     ' Sent by hand ("Değişen Ürünler" from 2025): only the stocks exported lose their send flag.

@@ -283,7 +283,8 @@ Public Class Frm_CashSend
         workerArgs(1) = ""
         workerArgs(2) = ""
 
-        bgworker.RunWorkerAsync(workerArgs)
+        ' A click while the export runs starts nothing more.
+        If Not bgworker.IsBusy Then bgworker.RunWorkerAsync(workerArgs)
 
     End Sub
 

@@ -343,7 +343,8 @@ Public Class Frm_NcrAsr_Cash_Send
         ArgList(2) = ""
         bgworker.WorkerReportsProgress = True
         bgworker.WorkerSupportsCancellation = True
-        bgworker.RunWorkerAsync(ArgList)
+        ' A click while the export runs starts nothing more.
+        If Not bgworker.IsBusy Then bgworker.RunWorkerAsync(ArgList)
     End Sub
 
     Private Sub Frm_CashSend_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

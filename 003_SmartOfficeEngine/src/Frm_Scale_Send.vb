@@ -246,8 +246,8 @@ Public Class Frm_Scale_Send
         bgworker.WorkerReportsProgress = True
         bgworker.WorkerSupportsCancellation = True
         ' This is called from the button handler on the UI thread, so progress and completion
-        ' events come back on that thread. RunWorkerAsync throws if an export is already running.
-        bgworker.RunWorkerAsync(paramters)
+        ' events come back on that thread. A click while an export runs starts nothing more.
+        If Not bgworker.IsBusy Then bgworker.RunWorkerAsync(paramters)
 
     End Sub
 
