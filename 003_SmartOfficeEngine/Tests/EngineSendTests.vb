@@ -241,6 +241,23 @@ Public Class EngineSendTests
         Assert.Equal(bekleyen, Sorgu("SELECT group_concat(stokkod, ' ') FROM (SELECT stokkod FROM TBL_STOK WHERE kasaya_gonder = 1 ORDER BY stokkod)") & "")
     End Sub
 
+    ' Genius sent by hand ("Değişen Ürünler" from 2025): without degisenler.bat the transfer fails
+    ' and no stock is marked as sent.
+    <Theory>
+    <InlineData("", "S101 S102 S103 S104")>
+    <InlineData("echo tamam >> AKTARIM.LOG", "S103")>
+    Public Sub Genius_MarksSentOnlyAfterTheTransfer(bat As String, bekleyen As String)
+        Dim opa As String = Klasor_("genius_office")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "geniusopa.exe"), Path.Combine(opa, "geniusopa.exe"))
+        If bat <> "" Then
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "degisenler.bat"), Path.Combine(opa, "degisenler.bat"))
+            File.WriteAllText(Path.Combine(opa, "degisenler.bat"), "#!/bin/sh" & vbLf & bat & vbLf)
+        End If
+        ElleGonder(New Frm_Genius_Send(Db, Klasor_("genius"), "1", Path.Combine(opa, "geniusopa.exe")), "RadioButton2", "Dte_Start")
+        Assert.Equal(bekleyen, Sorgu("SELECT group_concat(stokkod, ' ') FROM (SELECT stokkod FROM TBL_STOK WHERE kasaya_gonder = 1 ORDER BY stokkod)") & "")
+        If bat <> "" Then Assert.Contains("tamam", File.ReadAllText(Path.Combine(opa, "AKTARIM.LOG")))
+    End Sub
+
     <Fact>
     Public Sub Inter_WritesUrunDatAndTheReloadMessage()
         Dim kasa As String = Klasor_("inter")

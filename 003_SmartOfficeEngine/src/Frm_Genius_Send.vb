@@ -334,9 +334,10 @@ son:
                 End If
                 Me.Close()
             Else
-                ' Products are marked as sent only when the form is used interactively. In the
-                ' Asenkron path the form closes without marking them.
-                Gonderildi()
+                ' Products are marked as sent only when the form is used interactively, and only
+                ' after a run that was neither stopped nor failed and a transfer that worked. In
+                ' the Asenkron path the form closes without marking them.
+                If basarili AndAlso e.Error Is Nothing AndAlso Not BgWorker.CancellationPending Then Gonderildi()
 
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             End If
