@@ -242,10 +242,10 @@ Public Class EngineSendTests
     End Sub
 
     ' Genius sent by hand ("Değişen Ürünler" from 2025): without degisenler.bat the transfer fails
-    ' and no stock is marked as sent.
+    ' and no stock is marked as sent; a batch file that writes more than a pipe holds is waited for.
     <Theory>
     <InlineData("", "S101 S102 S103 S104")>
-    <InlineData("echo tamam >> AKTARIM.LOG", "S103")>
+    <InlineData("timeout 20 head -c 100000 /dev/zero && echo tamam >> AKTARIM.LOG", "S103")>
     Public Sub Genius_MarksSentOnlyAfterTheTransfer(bat As String, bekleyen As String)
         Dim opa As String = Klasor_("genius_office")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "geniusopa.exe"), Path.Combine(opa, "geniusopa.exe"))

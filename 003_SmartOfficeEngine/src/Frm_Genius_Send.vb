@@ -185,6 +185,10 @@ son:
         p.StartInfo.FileName = path & "\degisenler.bat"
 
         p.Start()
+        ' The redirected output is read as it comes, so a batch file that writes more than the pipe
+        ' holds is not left waiting.
+        p.BeginOutputReadLine()
+        p.BeginErrorReadLine()
         p.WaitForExit()
 
         If Not p.HasExited Then
