@@ -225,6 +225,8 @@ son:
             ' until the worker sets it to the records written.
             sayi = dr(0) + 1
         End If
+        dr.Close()
+        cnn.Close()
         GonderilenKayitSayisi = sayi
         Return sayi
     End Function
