@@ -238,4 +238,29 @@ Public Class PosTests
         Assert.Equal({12.25D, 21.25D}, gecmis.Rows.Cast(Of DataRow).Select(Function(r) Convert.ToDecimal(r("Fiyat"))).ToArray())
         Assert.All(gecmis.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(0L, Convert.ToInt64(r("yazdirildi"))))
     End Sub
+
+    ' Delete on a document row: the blank entry row stays, any other row goes, whichever is deleted first.
+    <Fact>
+    Public Sub FiyatDegistir_DeleteRemovesTheFocusedRowAndKeepsTheBlankOne()
+        Stok(1, "S1", "Elma", 10D, 2, 0)
+        Dim eskiDb As String = Local_Database_Name
+        Local_Database_Name = Mdb
+        ManavGrup = "MNV"
+        Try
+            Using f As New FrmFiyatDegistir
+                f.Show()
+                Dim liste = CType(GetType(FrmFiyatDegistir).GetField("Liste", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), List(Of FiyatDegisikligi))
+                Dim evrak = CType(GetType(FrmFiyatDegistir).GetField("EvrakItemList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), List(Of FiyatDegisikligi))
+                evrak.Insert(0, liste(0))
+                f.GridControl1.RefreshDataSource()
+                f.GridView1.FocusedRowHandle = 1
+                f.SatırSilToolStripMenuItem.PerformClick()
+                f.GridView1.FocusedRowHandle = 0
+                f.SatırSilToolStripMenuItem.PerformClick()
+                Assert.True(evrak.Count = 1 AndAlso evrak(0).StokKodu = "")
+            End Using
+        Finally
+            Local_Database_Name = eskiDb
+        End Try
+    End Sub
 End Class

@@ -110,6 +110,8 @@ Public Class FrmFiyatDegistir
         GridView2.Columns("StokAdi").ClearFilter()
 
         XtraTabControl1.SelectedTabPageIndex = 1
+        ' A quote in the typed value is doubled, as the filter's string literal needs.
+        value = Replace(value, "'", "''")
 
         If tip = 0 Then
             ' The typed value is used as a prefix match.
@@ -200,7 +202,7 @@ Public Class FrmFiyatDegistir
             btnExport.PerformClick()
 
         Catch ex As Exception
-
+            XtraMessageBox.Show(ex.Message)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -390,12 +392,10 @@ Public Class FrmFiyatDegistir
         If GridView1.RowCount > 0 Then
             Dim rsp As FiyatDegisikligi = GridView1.GetRow(GridView1.FocusedRowHandle)
             If rsp IsNot Nothing Then
-                For index As Integer = 0 To EvrakItemList.Count - 1
-                    If EvrakItemList(index).StokKodu = "" Or EvrakItemList(index).Barkod = "" Or EvrakItemList(index).StokAdi = "" Then
-                        EvrakItemList.Remove(rsp)
-                        Exit For
-                    End If
-                Next
+                ' The blank entry row stays; any other focused row is removed.
+                If Not (rsp.StokKodu = "" Or rsp.Barkod = "" Or rsp.StokAdi = "") Then
+                    EvrakItemList.Remove(rsp)
+                End If
             End If
             ' The list is changed in place, so the grid has to be told to refresh.
             GridControl1.RefreshDataSource()
