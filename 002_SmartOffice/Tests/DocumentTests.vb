@@ -156,6 +156,15 @@ Public Class DocumentTests
         End Using
     End Sub
 
+    ' The header is complete with a customer code only; an empty one leaves it incomplete.
+    <Fact>
+    Public Sub Header_IsCompleteOnlyWithACustomerCode()
+        Dim ust As New SiparisUstBilgi With {.DepoNo = 3, .HedefDepo = 1, .Sira = 5, .MusteriKodu = ""}
+        Assert.False(ust.EksikGirisVarmi)
+        ust.MusteriKodu = "C1"
+        Assert.True(ust.EksikGirisVarmi)
+    End Sub
+
     <Fact>
     Public Sub Liste_PickReturnsCodeNameAndBarcode()
         ' Its callers (FrmSayim, the header control in FrmFirmaSiparis) have set the service's address.

@@ -197,7 +197,7 @@ Public Class SiparisUstBilgi
     ''' 5 and MusteriKodu "C1" give True; HedefDepo 3 gives False.
     ''' </summary>
     Public Sub EqualsValue()
-        If DepoNo > 0 And (MusteriKodu IsNot Nothing Or MusteriKodu <> "") And Sira > 0 And DepoNo <> HedefDepo Then
+        If DepoNo > 0 And (MusteriKodu IsNot Nothing And MusteriKodu <> "") And Sira > 0 And DepoNo <> HedefDepo Then
             EksikGirisVarmi = True
         Else
             EksikGirisVarmi = False
