@@ -242,7 +242,7 @@ Public Class SubeSiparisUstBilgi
             Dim keyShortcut As Utils.KeyShortcut = New Utils.KeyShortcut(System.Windows.Forms.Keys.F10)
             txtSrmMerkez.Properties.Buttons(0).Shortcut = keyShortcut
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
 
 
