@@ -138,7 +138,11 @@ Public Class FrmSatisRaporu
         Dim BitisTarih As String = String.Concat(str1)
 
         Dim Limit As Integer
-        Integer.TryParse(txtLimit.Text, Limit)
+        If Not Integer.TryParse(txtLimit.Text, Limit) Then
+            MsgBox("Listelenecek Ürün Sayısını Girin")
+            txtLimit.Focus()
+            Exit Sub
+        End If
 
         Dim Stringbuild As New StringBuilder
         Stringbuild.AppendFormat("select top {0} * from (SELECT  STOKLAR.sto_isim as [Stok Adı],", Limit)
