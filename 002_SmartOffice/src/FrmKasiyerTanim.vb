@@ -150,15 +150,16 @@ Public Class FrmKasiyerTanim
                         End If
                     Next
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message)
+                    ErrMessageIret &= ex.Message
                 Finally
-                    MessageBox.Show(ErrMessageIret)
+                    MessageBox.Show(If(ErrMessageIret = "", "İşlem Tamamlandı", ErrMessageIret))
                     Me.Cursor = Cursors.Default
                 End Try
             Else
                 MessageBox.Show("Tanımlı Kasa Bulunamadı")
             End If
         End If
+        Me.Cursor = Cursors.Default
     End Sub
     ''' <summary>
     ''' Returns True only when the folder exists and the write succeeds. Exceptions are swallowed
