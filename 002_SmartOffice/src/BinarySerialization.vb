@@ -31,7 +31,7 @@ Public NotInheritable Class BinarySerialization
     
     Public Shared Sub Serialization(value As Object)
         Try
-            Using stream As Stream = New FileStream(Path, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
+            Using stream As Stream = New FileStream(Path, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
                 Dim formatter As BinaryFormatter = New BinaryFormatter
                 formatter.Serialize(stream, value)
             End Using
