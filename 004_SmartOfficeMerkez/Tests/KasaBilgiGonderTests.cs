@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using System.IO;
@@ -82,6 +83,13 @@ public class KasaBilgiGonderTests
         Assert.All(satirlar.Skip(1).Where((s, i) => i % 2 == 0), s => { Assert.StartsWith("01  0", s); Assert.Equal(468, s.Length); });
         Assert.All(satirlar.Skip(1).Where((s, i) => i % 2 == 1), s => { Assert.StartsWith("02  0", s); Assert.Equal(137, s.Length); });
         Directory.Delete(klasor, true);
+    }
+
+    // Registers are equal by name, so one name is one key of a set.
+    [Fact]
+    public void Kasa_SameNameIsOneKey()
+    {
+        Assert.Single(new HashSet<Kasa> { new Kasa { KasaAdi = "Kasa 1" }, new Kasa { KasaAdi = "Kasa 1" } });
     }
 
     [Theory]

@@ -121,12 +121,11 @@ namespace SmartOfficeMerkez
         }
 
         /// <summary>
-        /// The hash comes from object identity while Equals uses the name, so two equal registers
-        /// can hash differently and hashed sets or dictionary keys will not merge them.
+        /// The hash comes from the name, as Equals does, so equal registers hash alike.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return KasaAdi == null ? 0 : KasaAdi.GetHashCode();
         }
     }
 }
