@@ -69,7 +69,7 @@ namespace Yonetim
 
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return ID.GetHashCode();
         }
 
         /// <summary>
