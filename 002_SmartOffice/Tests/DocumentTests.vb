@@ -210,4 +210,43 @@ Public Class DocumentTests
             File.Delete(dosya)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Sayim_NameLookupTakesAStockWithoutBarcode()
+        Dim servis As New SmartOfficeService.Service With {.Url = Servis_Url}
+        servis.ExecuteSql(Sql_Server, Database_Name, "INSERT INTO STOKLAR (sto_kod, sto_isim) VALUES (N'S900', N'SAYIM DENEME')")
+        Try
+            Using f As New FrmSayim
+                f.Show()
+                Gir(f, 0, "StokAdi", "SAYIM DENEME")
+                Dim satir As FrmSayim.GridItem = CType(Alan(f, "Liste"), List(Of FrmSayim.GridItem))(0)
+                Assert.Equal({"S900", ""}, {satir.StokKodu, satir.Barkod})
+            End Using
+        Finally
+            servis.ExecuteSql(Sql_Server, Database_Name, "DELETE FROM STOKLAR WHERE sto_kod = N'S900'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Sayim_CtrlDDeletesTheFocusedLineAlsoInAFilteredView()
+        Using f As New FrmSayim
+            f.Show()
+            Dim liste As List(Of FrmSayim.GridItem) = Alan(f, "Liste")
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = f.GetType().GetProperty("GridView1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+            Dim sil = Sub()
+                          gv.FocusedRowHandle = 0
+                          Cagir(f, "GridView1_KeyDown", gv, New KeyEventArgs(Keys.Control Or Keys.D))
+                      End Sub
+            Gir(f, 0, "Barkod", Barkod) : Gir(f, 0, "Miktar", "1")
+            ' A complete line deleted while the blank entry line stays: the grid shows the lines left.
+            sil()
+            Assert.Equal(liste.Count, gv.RowCount)
+            Gir(f, 0, "Barkod", Barkod) : Gir(f, 0, "Miktar", "1")
+            Gir(f, 1, "StokAdi", "EKMEK 250 GR") : Gir(f, 1, "Miktar", "2")
+            ' Filtered to the second line, which is then the first row shown.
+            gv.Columns("StokAdi").FilterInfo = New DevExpress.XtraGrid.Columns.ColumnFilterInfo("[StokAdi] = 'EKMEK 250 GR'")
+            sil()
+            Assert.Equal({StokKodu, Nothing}, liste.Select(Function(x) x.StokKodu))
+        End Using
+    End Sub
 End Class

@@ -4,8 +4,8 @@ Imports DevExpress.Utils
 Public Class FrmSayim
 
     ''' <summary>
-    ''' The grid is bound to this list, and the code uses the focused row handle as the list index.
-    ''' That holds only while the view is unsorted and unfiltered.
+    ''' The grid is bound to this list. A sorted or filtered view's row handles are not list indexes,
+    ''' so the code takes the focused row's item from the view and a list item's row from GetRowHandle.
     ''' </summary>
     Private Liste As New List(Of GridItem)
 
@@ -92,7 +92,7 @@ Public Class FrmSayim
             Liste.Add(New GridItem())
             Me.GridControl1.RefreshDataSource()
             Me.GridView1.FocusedColumn = Me.GridView1.Columns("Barkod")
-            Me.GridView1.FocusedRowHandle = Liste.Count - 1
+            Me.GridView1.FocusedRowHandle = Me.GridView1.GetRowHandle(Liste.Count - 1)
         End If
     End Sub
 
@@ -113,9 +113,10 @@ Public Class FrmSayim
                 If listeForm.Tag <> Nothing Then
                     ' Tag carries code, name and barcode in that order, split on "æ".
                     Dim selecteditem() As String = listeForm.Tag.ToString.Split("æ")
-                    Liste(Me.GridView1.FocusedRowHandle).StokKodu = selecteditem(0)
-                    Liste(Me.GridView1.FocusedRowHandle).StokAdi = selecteditem(1)
-                    Liste(Me.GridView1.FocusedRowHandle).Barkod = selecteditem(2)
+                    Dim Satir As GridItem = Me.GridView1.GetRow(Me.GridView1.FocusedRowHandle)
+                    Satir.StokKodu = selecteditem(0)
+                    Satir.StokAdi = selecteditem(1)
+                    Satir.Barkod = selecteditem(2)
                     Me.GridView1.FocusedColumn = Me.GridView1.Columns("Miktar")
                 End If
             End If
@@ -164,6 +165,7 @@ Public Class FrmSayim
 
     Private Sub GridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles GridView1.KeyDown
         Dim Where As String = ""
+        Dim Satir As GridItem = Me.GridView1.GetRow(Me.GridView1.FocusedRowHandle)
         If e.KeyCode = Keys.Down Then
             Me.GridView1.PostEditor()
             Me.NewLine()
@@ -171,7 +173,8 @@ Public Class FrmSayim
             Me.GridView1.PostEditor()
             ' After the delete, NewLine restores a blank row when all remaining rows are complete
             ' or the list is empty.
-            Liste.RemoveAt(Me.GridView1.FocusedRowHandle)
+            Liste.Remove(Satir)
+            Me.GridControl1.RefreshDataSource()
             Me.NewLine()
         ElseIf e.KeyCode = Keys.Enter Then
             Me.GridView1.PostEditor()
@@ -181,20 +184,20 @@ Public Class FrmSayim
                 Me.GridView1.PostEditor()
                 If Me.GridView1.FocusedColumn Is Me.GridView1.Columns("StokAdi") Then
                     ' An empty or Nothing cell leaves Where empty, so no lookup is made.
-                    If Liste.Item(Me.GridView1.FocusedRowHandle).StokAdi <> "" Then
-                        Where = String.Format("STOKLAR.sto_isim =N'{0}'", Liste.Item(Me.GridView1.FocusedRowHandle).StokAdi.Replace("'", "''"))
+                    If Satir.StokAdi <> "" Then
+                        Where = String.Format("STOKLAR.sto_isim =N'{0}'", Satir.StokAdi.Replace("'", "''"))
                     End If
                 ElseIf Me.GridView1.FocusedColumn Is Me.GridView1.Columns("Barkod") Then
-                    If Liste.Item(Me.GridView1.FocusedRowHandle).Barkod <> "" Then
-                        Where = String.Format("BARKOD_TANIMLARI.bar_kodu =N'{0}'", Liste.Item(Me.GridView1.FocusedRowHandle).Barkod.Replace("'", "''"))
+                    If Satir.Barkod <> "" Then
+                        Where = String.Format("BARKOD_TANIMLARI.bar_kodu =N'{0}'", Satir.Barkod.Replace("'", "''"))
                     End If
                 End If
                 If Where <> "" Then
                     Dim dt As DataTable = UzakServis.ExecuteSql(Sql_Server, Database_Name, String.Format("SELECT  STOKLAR.sto_isim AS [Stok Adı], BARKOD_TANIMLARI.bar_kodu AS Barkodu, STOKLAR.sto_kod FROM STOKLAR left JOIN BARKOD_TANIMLARI ON STOKLAR.sto_kod = BARKOD_TANIMLARI.bar_stokkodu WHERE {0} ", Where)).Tables(0)
                     If dt.Rows.Count > 0 Then
-                        Liste.Item(Me.GridView1.FocusedRowHandle).StokAdi = dt.Rows(0).Item(0)
-                        Liste.Item(Me.GridView1.FocusedRowHandle).Barkod = dt.Rows(0).Item(1)
-                        Liste.Item(Me.GridView1.FocusedRowHandle).StokKodu = dt.Rows(0).Item(2)
+                        Satir.StokAdi = dt.Rows(0).Item(0)
+                        Satir.Barkod = Convert.ToString(dt.Rows(0).Item(1))
+                        Satir.StokKodu = dt.Rows(0).Item(2)
                         Me.GridControl1.RefreshDataSource()
                         Me.GridView1.FocusedColumn = Me.GridView1.Columns("Miktar")
                     End If

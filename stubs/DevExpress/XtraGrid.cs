@@ -266,6 +266,15 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         public object GetRow(int rowHandle) => Valid(rowHandle) ? Grid.Rows[rowHandle].DataBoundItem : null;
 
+        // The handle of the row that shows item dataSourceIndex of the bound list; int.MinValue (InvalidRowHandle) when none does.
+        public int GetRowHandle(int dataSourceIndex)
+        {
+            var list = Grid?.DataSource == null ? null : ListBindingHelper.GetList(Grid.DataSource) as IList;
+            if (list == null || dataSourceIndex < 0 || dataSourceIndex >= list.Count) return int.MinValue;
+            var row = Grid.Rows.Cast<DataGridViewRow>().FirstOrDefault(r => Equals(r.DataBoundItem, list[dataSourceIndex]));
+            return row?.Index ?? int.MinValue;
+        }
+
         public object GetRowCellValue(int rowHandle, GridColumn column) => column == null || !Valid(rowHandle) ? null : Grid.Rows[rowHandle].Cells[column.Col.Index].Value;
         public object GetRowCellValue(int rowHandle, string fieldName) => GetRowCellValue(rowHandle, Columns[fieldName]);
 
