@@ -103,6 +103,12 @@ Public Class ReportTests
 
     <Fact>
     Public Sub Siparis_SavedOrderShowsAndPrintsInTheOrderReport()
+        ' Cleared quantity cells are saved as 0; the next save of the day replaces that order.
+        Using f As New Frm_Siparis()
+            f.Show()
+            f.DataGridView1.Rows(0).Cells(2).Value = DBNull.Value : f.DataGridView2.Rows(0).Cells(2).Value = DBNull.Value
+            Pencereler(f, AddressOf f.Button1.PerformClick)
+        End Using
         Using f As New Frm_Siparis()
             f.Show()
             Assert.Equal({"S001", "S002"}, Adlar(f.DataGridView1, "Stok Kodu"))

@@ -61,8 +61,8 @@ Public Class Frm_Siparis
         Dim Envanter As Decimal = 0
         Dim Kayit As String = ""
 
-        ' Month and day are not zero padded. The delete and the inserts both use this same string
-        ' for the day.
+        ' Month and day are not zero padded. The delete and the inserts both read this same string
+        ' for the day through CONVERT style 102, whatever the login's date format.
         Dim TARIH As String = Now.Year & "-" & Now.Month & "-" & Now.Day
 
         ' Today's rows for this store are deleted before anything is inserted, so a second save on
@@ -71,24 +71,27 @@ Public Class Frm_Siparis
         ' Every row of both grids is inserted, including rows whose quantity was left at 0.
         For Satir = 0 To DataGridView1.RowCount - 1
             stok = DataGridView1.Item(0, Satir).Value
-            miktar = DataGridView1.Item(2, Satir).Value
-            If miktar = 0 Then
+            ' A cleared quantity cell holds DBNull and is saved as 0.
+            If IsDBNull(DataGridView1.Item(2, Satir).Value) Then
                 miktar = 0
+            Else
+                miktar = DataGridView1.Item(2, Satir).Value
             End If
             Kayit = "INSERT INTO SMARTOFFICE_SIPARIS  (tarih,depo, stokkod, miktar, envanter) " & _
-                "VALUES     ('" & TARIH & "'," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
+                "VALUES     (CONVERT(DATETIME, '" & TARIH & " 00:00:00', 102)," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
                 miktar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Envanter & ")"
             UzakServis.ExecuteSql(Sql_Server, Database_Name, Kayit)
         Next
 
         For Satir = 0 To DataGridView2.RowCount - 1
             stok = DataGridView2.Item(0, Satir).Value
-            miktar = DataGridView2.Item(2, Satir).Value
-            If miktar = 0 Then
+            If IsDBNull(DataGridView2.Item(2, Satir).Value) Then
                 miktar = 0
+            Else
+                miktar = DataGridView2.Item(2, Satir).Value
             End If
             Kayit = "INSERT INTO SMARTOFFICE_SIPARIS  (tarih,depo, stokkod, miktar, envanter) " & _
-                "VALUES     ('" & TARIH & "'," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
+                "VALUES     (CONVERT(DATETIME, '" & TARIH & " 00:00:00', 102)," & Depo_Kod & ", '" & Replace(stok, "'", "''") & "', " & _
                 miktar.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Envanter & ")"
             UzakServis.ExecuteSql(Sql_Server, Database_Name, Kayit)
         Next
