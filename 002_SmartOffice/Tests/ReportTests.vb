@@ -76,8 +76,9 @@ Public Class ReportTests
             f.Button3.PerformClick()
             Assert.Equal("C001-ANADOLU GIDA-A.Ş.", f.txtTeminci.Text)
             f.Button1.PerformClick()
-            ' 200 days of 12 and 4 sold in 14 days, less 88 and 56 in the store
-            Assert.Equal({"84", "2"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
+            ' 200 days of 12 and 4 sold in the 15 days, less 88 and 56 in the store, which last 110 and 210 days
+            Assert.Equal({"72", "0"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
+            Assert.Equal({"110", "210"}, Adlar(f.DataGridView1, "Eldeki Miktar Satış Süresi"))
             Assert.Equal({"88", "56"}, Kolon(f.DataGridView1, "Merkez Depo Miktar"))
             SatisDepoKod = ""
             f.txtTeminci.Text = ""
@@ -85,6 +86,31 @@ Public Class ReportTests
             f.Button1.PerformClick()
             Assert.Equal({"0"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
             Assert.Equal({""}, Kolon(f.DataGridView1, "Merkez Depo Miktar"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SiparisTahmin_PrintBeforeReportBadDayCountNewSearchAndOneDay()
+        Using f As New frmSiparisTahmin()
+            f.Show()
+            ' Print before any report: nothing to print.
+            f.Button2.PerformClick()
+            ' A second supplier search lists and picks only its own finds.
+            f.txtTeminci.Text = "YEŞİL"
+            f.Button3.PerformClick()
+            f.txtTeminci.Text = "ANADOLU"
+            f.Button3.PerformClick()
+            Assert.Equal({"C001-ANADOLU GIDA-A.Ş."}, f.txtTeminci.Items.Cast(Of String)())
+            Assert.Equal("C001-ANADOLU GIDA-A.Ş.", f.txtTeminci.Text)
+            f.txtSiparis.Text = "on"
+            ' A message asks for the day count, and no report is made.
+            Assert.NotEqual("", Pencereler(f, AddressOf f.Button1.PerformClick))
+            Assert.Null(f.DataGridView1.DataSource)
+            f.txtSiparis.Text = "200"
+            f.DateTimePicker1.Value = New Date(2026, 12, 10) : f.DateTimePicker2.Value = New Date(2026, 12, 10)
+            f.Button1.PerformClick()
+            ' 200 days of the 12 and 5 sold that day, less 88 and 56 in the store
+            Assert.Equal({"2312", "944"}, Kolon(f.DataGridView1, "Sipariş Miktarı"))
         End Using
     End Sub
 

@@ -5,7 +5,7 @@ Public Class frmSiparisTahmin
     Private MyDataGridViewPrinter As DataGridViewPrinter
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        If String.IsNullOrEmpty(txtSiparis.Text) Then
+        If Not Integer.TryParse(txtSiparis.Text, Nothing) Then
             MsgBox("Sipariş Oluşturulacak Gün Miktarını Girin")
             txtSiparis.Focus()
             Exit Sub
@@ -49,7 +49,7 @@ Public Class frmSiparisTahmin
         Dim Satis_Miktari As Decimal = 0
         Dim Eldeki_Miktar As Decimal = 0
         Dim Merkez_Depo_Miktar As Decimal = 0
-        Dim Gun_Cinsinden_Satis As Integer = DateDiff(DateInterval.Day, DateTimePicker1.Value, DateTimePicker2.Value) ' Satış Yapılan Gün Miktarı
+        Dim Gun_Cinsinden_Satis As Integer = DateDiff(DateInterval.Day, DateTimePicker1.Value, DateTimePicker2.Value) + 1 ' Satış Yapılan Gün Miktarı
         Dim Sipariş_Gün_Miktar As Integer = Integer.Parse(txtSiparis.Text) ' Kaç Günlük Sipariş Verilecekse Gir
         Dim Eldeki_Miktar_Satış_Süresi As Decimal = 0
         Dim Kac_Adet_Siparis_Lazim As Decimal = 0
@@ -60,7 +60,7 @@ Public Class frmSiparisTahmin
                 Eldeki_Miktar = Dset.Tables(0).Rows(i).Item(3) ' Eldeki Miktar
                 If Eldeki_Miktar > 0 AndAlso Satis_Miktari > 0 Then
                     Eldeki_Miktar_Satış_Süresi = Math.Ceiling(((Sipariş_Gün_Miktar * Satis_Miktari) / Gun_Cinsinden_Satis) - Eldeki_Miktar)
-                    Merkez_Depo_Satis_Suresi = Math.Ceiling((Sipariş_Gün_Miktar * Eldeki_Miktar) / Satis_Miktari)
+                    Merkez_Depo_Satis_Suresi = Math.Ceiling((Gun_Cinsinden_Satis * Eldeki_Miktar) / Satis_Miktari)
                 Else
                     Eldeki_Miktar_Satış_Süresi = Math.Ceiling((Sipariş_Gün_Miktar * Satis_Miktari) / Gun_Cinsinden_Satis)
                     Merkez_Depo_Satis_Suresi = 0
@@ -126,7 +126,8 @@ Public Class frmSiparisTahmin
     End Function
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-
+        ' Nothing to print before the first report.
+        If Dv Is Nothing Then Exit Sub
         Dv.RowFilter = "[Sipariş Miktarı] > 0"
         DataGridView1.Columns(2).Visible = False
         DataGridView1.Columns(3).Visible = False
@@ -157,6 +158,7 @@ Public Class frmSiparisTahmin
         UzakServis.Url = Servis_Url
         Dim Str As String = "SELECT cari_kod + '-' + cari_unvan1 + '-' + cari_unvan2  FROM         CARI_HESAPLAR  WHERE     (cari_unvan1 LIKE '" & txtTeminci.Text.Replace("'", "''") & "%')"
         Dim DsetSube = UzakServis.ExecuteSql(Sql_Server, Database_Name, Str)
+        txtTeminci.Items.Clear()
         If DsetSube.Tables.Count > 0 Then
             For i As Integer = 0 To DsetSube.Tables(0).Rows.Count - 1 Step 1
                 txtTeminci.Items.Add(DsetSube.Tables(0).Rows(i).Item(0))
