@@ -18,8 +18,9 @@ Public Class frmSiparisTahmin
         End If
 
         Dim stokadi As String = TextBox1.Text.Replace("'", "''''")
-        Dim dtpbaslangic As String = DateTimePicker1.Value.Year & "-" & DateTimePicker1.Value.Month & "-" & DateTimePicker1.Value.Day & " 00:00:00"
-        Dim dtpbitis As String = DateTimePicker2.Value.Year & "-" & DateTimePicker2.Value.Month & "-" & DateTimePicker2.Value.Day & " 23:59:59"
+        ' ISO 8601 dates, which the server reads the same under every login's date format.
+        Dim dtpbaslangic As String = DateTimePicker1.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) & "T00:00:00"
+        Dim dtpbitis As String = DateTimePicker2.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture) & "T23:59:59"
 
         Dim Str_Teminci_Kod As String = txtTeminci.Text.Split("-")(0).Replace("'", "''")
         Dim s As New System.Text.StringBuilder(5000)
