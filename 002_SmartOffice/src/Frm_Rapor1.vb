@@ -159,9 +159,10 @@ Public Class Frm_Rapor1
         ' Opens a print preview dialog.
 
         If SetupThePrinting() Then
-            Dim MyPrintPreviewDialog As New PrintPreviewDialog
-            MyPrintPreviewDialog.Document = MyPrintDocument
-            MyPrintPreviewDialog.ShowDialog()
+            Using MyPrintPreviewDialog As New PrintPreviewDialog
+                MyPrintPreviewDialog.Document = MyPrintDocument
+                MyPrintPreviewDialog.ShowDialog()
+            End Using
         End If
 
     End Sub

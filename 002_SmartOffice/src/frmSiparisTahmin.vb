@@ -136,9 +136,10 @@ Public Class frmSiparisTahmin
         DataGridView1.Columns(5).Visible = False
 
         If SetupThePrinting() Then
-            Dim MyPrintPreviewDialog As PrintPreviewDialog = New PrintPreviewDialog()
-            MyPrintPreviewDialog.Document = MyPrintDocument
-            MyPrintPreviewDialog.ShowDialog()
+            Using MyPrintPreviewDialog As PrintPreviewDialog = New PrintPreviewDialog()
+                MyPrintPreviewDialog.Document = MyPrintDocument
+                MyPrintPreviewDialog.ShowDialog()
+            End Using
         End If
         Dv.RowFilter = ""
         DataGridView1.Columns(2).Visible = True
