@@ -104,4 +104,37 @@ Public Class ReceiveTests
         End Using
         Assert.False(File.Exists(Local_Database_Name))
     End Sub
+
+    ' The web service is down: the receive fails with a message, in the background run of the
+    ' "Bilgi Al" button without opening the update dialog, and the head-office file stays for the
+    ' next run.
+    <Fact>
+    Public Sub Receive_WithoutTheService_ShowsTheErrorAndKeepsTheImportFile()
+        Servis_Url = "http://127.0.0.1:1/SmartOffice/Service.asmx"
+        Frm_Main.Degisim_Tarihi = New Date(2000, 1, 1)
+        Try
+            Using frm As New Frm_Main()
+                Dim worker = CType(GetType(Frm_Main).GetField("_bgworker2", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), ComponentModel.BackgroundWorker)
+                Dim acilan = Pencereler(frm, Sub()
+                                                 worker.WorkerReportsProgress = True
+                                                 worker.RunWorkerAsync()
+                                                 While worker.IsBusy
+                                                     Application.DoEvents()
+                                                     Threading.Thread.Sleep(50)
+                                                 End While
+                                             End Sub)
+                Assert.NotEqual("", acilan)
+                Assert.DoesNotContain("Merkezden Bilgi Alımı", acilan)
+            End Using
+
+            CalismaSekli = CalismaTipi.Dosya
+            ImportsFile = Path.Combine(Klasor, "GENIUS.TXT")
+            File.WriteAllLines(ImportsFile, {"BASLIK", ("01   " & "S002".PadRight(24)).PadRight(355) & "12,50".PadLeft(15) & "0".PadLeft(15) & "0".PadLeft(15) & "0".PadLeft(15) & "0".PadLeft(15)})
+            Assert.NotEqual("", Pencereler(Nothing, AddressOf BilgiAl))
+            Assert.True(File.Exists(ImportsFile))
+        Finally
+            Ayar_Oku()
+            UzakServis.Url = Servis_Url
+        End Try
+    End Sub
 End Class

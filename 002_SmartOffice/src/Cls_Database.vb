@@ -544,13 +544,12 @@ Public Class Cls_Database
     ''' </summary>
     Function GeniusRead() As DataTable()
         '' Bütün yapılar dip dibe yazıldığı için metod içerisine sıkıştı kusura bakmayın
-        On Error Resume Next
 
 
-        ' Under On Error Resume Next, a statement that throws is skipped and the next one runs. A
-        ' field that fails to convert keeps the value its variable held for the previous record.
-        ' The array has four slots, 0 to 3; slot 3 is an empty CARI table, since the file holds no
-        ' customers. When ImportsFile does not exist all slots are Nothing.
+        ' A field that fails to convert, a failed lookup or a failed file move stops the import
+        ' with its error, and the file stays for the next run. The array has four slots, 0 to 3;
+        ' slot 3 is an empty CARI table, since the file holds no customers. When ImportsFile does
+        ' not exist all slots are Nothing.
         Dim return_type(3) As DataTable
         Dim dt_stok As New DataTable
         dt_stok.Columns.Add("sto_RECno", GetType(Integer))

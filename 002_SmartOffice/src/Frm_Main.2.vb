@@ -32,8 +32,8 @@ Partial Public Class Frm_Main
 	End Sub
 	Private Sub dowrok2(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker2.DoWork
 		Try
-			' Every exception is caught here, so the completed handler still opens the update
-			' dialog after a failed read.
+			' Every exception is caught here and shown; the run is then marked cancelled, so the
+			' completed handler opens no update dialog after a failed read.
 			If dsx.Tables.Contains("HISTORY") = True Then
 				dsx.Tables.Remove("HISTORY")
 			End If
@@ -75,9 +75,9 @@ Partial Public Class Frm_Main
 				bgworker2.ReportProgress(50)
 				Dim tar As DataTable()
 				tar = Database.GeniusRead()
-				' Only emptiness is checked. Index 0 to 3 are then taken as stock, history,
-				' barcode and customer tables, in that order.
-				If tar.Length > 0 Then
+				' All four slots are Nothing when there is no import file. Index 0 to 3 are
+				' otherwise taken as stock, history, barcode and customer tables, in that order.
+				If tar(0) IsNot Nothing Then
 					tar(0).TableName = "STOK"
 					tar(1).TableName = "HISTORY"
 					tar(2).TableName = "BARKOD"
@@ -162,10 +162,15 @@ Partial Public Class Frm_Main
 			End If
 		Catch ex As Exception
 			MsgBox(ex.Message)
+			e.Cancel = True
 		End Try
 	End Sub
 
 	Private Sub complete2(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker2.RunWorkerCompleted
+		If e.Cancelled Then
+			BarStaticItem1.Caption = "İşlem Tamamlandı"
+			Return
+		End If
 		BarStaticItem1.Caption = "İşlem Tamamlanıyor...."
 		Dim gunSayisi As Integer = Mdl_Main.GunKontrol()
 		Dim updt As New Frm_Update(dsx, Local_Database_Name, Depo_Kod, gunSayisi, gunSayisi <> Depo_Kod)

@@ -113,9 +113,9 @@ Partial Public Class Frm_Main
                 bgworker2.WorkerReportsProgress = True
                 bgworker2.ReportProgress(50)
                 Dim Array As DataTable() = Bilgi.GeniusRead
-                ' Indexes 0 to 3 are renamed, so a non-empty result must hold at least four
-                ' tables.
-                If Array.Length > 0 Then
+                ' All four slots are Nothing when there is no import file; otherwise indexes 0 to
+                ' 3 are renamed.
+                If Array(0) IsNot Nothing Then
                     Array(0).TableName = "STOK"
                     Array(1).TableName = "HISTORY"
                     Array(2).TableName = "BARKOD"
@@ -193,11 +193,13 @@ Partial Public Class Frm_Main
 
             End If
         Catch ex As Exception
+            ' A failed read opens no Frm_Update and leaves devamEt False, so the unattended run
+            ' stops here.
             MsgBox(ex.Message)
+            asenkronTumBilgiAktar = False
+            Return
         End Try
 
-        ' This runs even after a failed read, so Frm_Update gets whatever tables were added before
-        ' the error.
         BarStaticItem1.Caption = "İşlem Tamamlanıyor...."
 
         Dim gunSonucu As Integer = GunKontrol()
