@@ -137,4 +137,16 @@ Public Class ReceiveTests
             UzakServis.Url = Servis_Url
         End Try
     End Sub
+
+    ' A product's units come from its own barcode lines, which follow its "2" line.
+    <Fact>
+    Public Sub GeniusOpen_GivesEachProductTheUnitsOfItsOwnBarcodes()
+        CalismaSekli = CalismaTipi.GeniusOpen
+        ImportsFile = Path.Combine(Klasor, "URUN.TXT")
+        File.WriteAllLines(ImportsFile, {"1;P100;ELMA;;;;;;;;2;2", "2;P100", "3;P100;8680000001001;;;1;KG", "3;P100;8680000001002;;;1;KOLI",
+                                         "1;P200;SU;;;;;;;;2;2", "2;P200", "3;P200;8680000002001;;;1;ADET"})
+        BilgiAl()
+        Assert.Equal("KG KOLI", Yerel("SELECT birim1ad || ' ' || birim2ad FROM TBL_STOK WHERE stokkod = 'P100'"))
+        Assert.Equal("ADET ", Yerel("SELECT birim1ad || ' ' || IFNULL(birim2ad, '') FROM TBL_STOK WHERE stokkod = 'P200'"))
+    End Sub
 End Class

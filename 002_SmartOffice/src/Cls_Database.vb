@@ -861,6 +861,16 @@ Public Class Cls_Database
                     d8 = 0
                     d9 = 0
                     cari_kod = ""
+                    ' The units come from this product's own barcode lines.
+                    sto_birim1_ad = String.Empty
+                    sto_birim2_ad = String.Empty
+                    sto_birim3_ad = String.Empty
+                    birim1_katsayi = 0
+                    birim1_fiyat = 0
+                    birim2_katsayi = 0
+                    birim2_fiyat = 0
+                    birim3_katsayi = 0
+                    birim3_fiyat = 0
                     ' Both VAT fields come from field 11 through KdvOran.
                     nTopVergi = KdvOran(Data_Row(11))
                     nPerVergi = KdvOran(Data_Row(11))
@@ -876,8 +886,8 @@ Public Class Cls_Database
                 ElseIf Data_Row(0) = "2" Then
                     ' Data Row 2
                     nSelectedItem += 1
-                    ' Unit names and factors are taken as they stand when this line is read. f10
-                    ' and the five currency columns are always 0 for this file format.
+                    ' Unit names and factors are empty here; the barcode lines that follow fill them
+                    ' in. f10 and the five currency columns are always 0 for this file format.
                     dt_stok.Rows.Add(nSelectedItem, sto_kod, sto_isim, sto_ana_kod, sto_ana_isim, sto_alt_kod, sto_alt_isim, sto_ryn_kod,
                                      sto_ryn_isim, d1, d2, d3, d4, d5, d6, d7, d8, d9, 0D, sto_birim1_ad, birim1_katsayi, birim1_fiyat,
                                      sto_birim2_ad, birim2_katsayi, birim2_fiyat, sto_birim3_ad, birim3_katsayi, birim3_fiyat, nTopVergi, nPerVergi,
@@ -904,6 +914,12 @@ Public Class Cls_Database
                             birim3_katsayi = 1D
                             nTur = 3
                     End Select
+                    ' The barcode's unit goes into its slot of the stock row the "2" line added.
+                    If x < 3 Then
+                        dt_stok.Rows(dt_stok.Rows.Count - 1)("sto_birim" & nTur & "_ad") = Data_Row(6)
+                        dt_stok.Rows(dt_stok.Rows.Count - 1)("b" & nTur & "k") = 1D
+                        dt_stok.Rows(dt_stok.Rows.Count - 1)("b" & nTur & "a") = 1D
+                    End If
 
                     nMiktar = CInt(Data_Row(5))
                     ' The barcode belongs to the product whose "2" line came last.
