@@ -149,4 +149,13 @@ Public Class ReceiveTests
         Assert.Equal("KG KOLI", Yerel("SELECT birim1ad || ' ' || birim2ad FROM TBL_STOK WHERE stokkod = 'P100'"))
         Assert.Equal("ADET ", Yerel("SELECT birim1ad || ' ' || IFNULL(birim2ad, '') FROM TBL_STOK WHERE stokkod = 'P200'"))
     End Sub
+
+    ' Program type A18 MikroV15 reads the centre as MikroV12 does, in the unattended receive too.
+    <Fact>
+    Public Sub Unattended_ReadsAMikroV15Centre()
+        ProgramTipi = ProgramTipleri.MikroV15
+        Pencereler(Nothing, AddressOf BilgiAl)
+        Dim erp = "Data Source=" & Sql_Server & ";Initial Catalog=" & Database_Name & ";User ID=sa;Password=sa"
+        Assert.Equal(CLng(Merkez(erp, "SELECT COUNT(*) FROM STOKLAR")), CLng(Yerel("SELECT COUNT(*) FROM TBL_STOK")))
+    End Sub
 End Class

@@ -138,10 +138,10 @@ Partial Public Class Frm_Main
                 ' The time of day is dropped so the cutoff starts at midnight of the change date.
                 Bilgi.Zaman = New Date(Degisim_Tarihi.Year, Degisim_Tarihi.Month, Degisim_Tarihi.Day, 0, 0, 0)
 
-                ' Any other program type leaves _ProgramID as it was.
+                ' MikroV15 reads as MikroV12, as in the background receive.
                 If ProgramTipi = ProgramTipleri.MikroV10 Then
                     Bilgi._ProgramID = Cls_Database.Program.MikroV10
-                ElseIf ProgramTipi = ProgramTipleri.MikroV12 Then
+                ElseIf ProgramTipi = ProgramTipleri.MikroV12 OrElse ProgramTipi = ProgramTipleri.MikroV15 Then
                     Bilgi._ProgramID = Cls_Database.Program.MikroV12
                 End If
 
