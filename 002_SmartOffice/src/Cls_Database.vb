@@ -105,10 +105,10 @@ Public Class Cls_Database
                     Case Tip.StokBilgisi
                         '' # Stok Bilgileri
                         If Pasif_Stok_Aktarilsin = True Then
-                            ' Date and time are separate columns in this schema. The date is
-                            ' compared from midnight of _date, and the time against base day
-                            ' 1899-12-30 plus _time. This branch and the next differ only in the
-                            ' sto_pasif_fl = 0 filter; keep their column lists identical.
+                            ' Date and time are separate columns in this schema. A later day
+                            ' passes whatever its time; on the day of _date the time must reach
+                            ' base day 1899-12-30 plus _time. This branch and the next differ only
+                            ' in the sto_pasif_fl = 0 filter; keep their column lists identical.
                             sorgu = "exec sp_executesql N'SELECT  STOK.sto_RECno, STOK.sto_kod, STOK.sto_isim, STKANAGR.san_kod, STKANAGR.san_isim, STKALTGR.sta_kod, STKALTGR.sta_isim, " & _
                                     " REYON.ryn_kod, REYON.ryn_ismi, CAST(STOK.sto_fiat1_tutar AS decimal(16, 2)) AS f1, CAST(STOK.sto_fiat2_tutar AS decimal(16, 2)) AS f2, " & _
                                     " CAST(STOK.sto_fiat3_tutar AS decimal(16, 2)) AS f3, CAST(STOK.sto_fiat4_tutar AS decimal(16, 2)) AS f4, CAST(STOK.sto_fiat5_tutar AS decimal(16, 2))  AS f5, " & _
@@ -120,7 +120,7 @@ Public Class Cls_Database
                                     " FROM         STOK  with (nolock) LEFT OUTER JOIN " & _
                                     " STKALTGR with (nolock) ON STOK.sto_anagrup_kod = STKALTGR.sta_ana_grup_kod AND STOK.sto_altgrup_kod = STKALTGR.sta_kod LEFT OUTER JOIN " & _
                                     "REYON with (nolock) ON STOK.sto_reyon_kodu = REYON.ryn_kod LEFT OUTER JOIN       STKANAGR with (nolock) ON STOK.sto_anagrup_kod = STKANAGR.san_kod " & _
-                                    "WHERE     (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) AND (STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102))'"
+                                    "WHERE     ((STOK.sto_lastup_date > CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) OR (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102) AND STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102)))'"
 
                         Else
                             sorgu = "exec sp_executesql N'SELECT  STOK.sto_RECno, STOK.sto_kod, STOK.sto_isim, STKANAGR.san_kod, STKANAGR.san_isim, STKALTGR.sta_kod, STKALTGR.sta_isim, " & _
@@ -134,7 +134,7 @@ Public Class Cls_Database
                                     " FROM         STOK  with (nolock) LEFT OUTER JOIN " & _
                                     " STKALTGR with (nolock) ON STOK.sto_anagrup_kod = STKALTGR.sta_ana_grup_kod AND STOK.sto_altgrup_kod = STKALTGR.sta_kod LEFT OUTER JOIN " & _
                                     "REYON with (nolock) ON STOK.sto_reyon_kodu = REYON.ryn_kod LEFT OUTER JOIN       STKANAGR with (nolock) ON STOK.sto_anagrup_kod = STKANAGR.san_kod " & _
-                                    "WHERE     (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) AND (STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102)) AND (STOK.sto_pasif_fl = 0)'"
+                                    "WHERE     ((STOK.sto_lastup_date > CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) OR (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102) AND STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102))) AND (STOK.sto_pasif_fl = 0)'"
                         End If
 
                     ' Not filtered by Zaman: every row of warehouse Depo_Kod is returned on each
@@ -151,7 +151,7 @@ Public Class Cls_Database
                     Case Tip.Barkod
                         '' # Barkodlar
                         sorgu = "exec sp_executesql N'SELECT   BARKOD.bar_kodu, STOK.sto_RECno,BARKOD.bar_barkodtipi,BARKOD.bar_birimpntr,BARKOD.bar_RECid_RECno,BARKOD.bar_RECid_DBCno,BARKOD.bar_icerigi " & _
-                                "FROM  BARKOD  with (nolock) inner JOIN      STOK with(nolock) ON BARKOD.bar_stokkodu = STOK.sto_kod where (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) and (STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102))'"
+                                "FROM  BARKOD  with (nolock) inner JOIN      STOK with(nolock) ON BARKOD.bar_stokkodu = STOK.sto_kod where ((STOK.sto_lastup_date > CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102)) OR (STOK.sto_lastup_date >= CONVERT(DATETIME, ''" & _date & " 00:00:00'', 102) AND STOK.sto_lastup_time >= CONVERT(DATETIME, ''1899-12-30 " & _time & "'', 102)))'"
                     ' No filter: the whole SMARTOFFICE_URUNLER table is returned.
                     Case Tip.SiparisListe
                         '' # Sipariş Listesi 
