@@ -78,4 +78,22 @@ Public Class LocalDatabaseTests
 
         Assert.Equal(2L, Sql("SmartOffice.mdb", "SELECT COUNT(*) FROM TBL_STOK").Rows(0)(0))
     End Sub
+
+    ' The backup at start fails on a locked database while a temp file of an earlier run is left:
+    ' the database stays as it is.
+    <Fact>
+    Public Sub CompactDB_ThatCannotBackUpTheDatabase_KeepsIt()
+        Dim tmp As String = Path.Combine(Application.StartupPath, "DATA", "tmp.mdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(tmp))
+        File.WriteAllText(tmp, "eski")
+        File.WriteAllText(Local_Database_Name, "guncel")
+        Try
+            Using kilit As New FileStream(Local_Database_Name, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                Assert.NotEqual("", Pencereler(Nothing, AddressOf CompactDB))
+            End Using
+            Assert.Equal("guncel", File.ReadAllText(Local_Database_Name))
+        Finally
+            File.Delete(tmp)
+        End Try
+    End Sub
 End Class

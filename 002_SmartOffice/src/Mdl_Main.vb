@@ -324,6 +324,7 @@ Module Mdl_Main
         MyDatabaseName = Local_Database_Name
         MyTempDatabaseName = System.Windows.Forms.Application.StartupPath & "\DATA\tmp.mdb"
         MyDBEngine = New DAO.DBEngine
+        Dim sikistirildi As Boolean = False
         Try
             If File.Exists(System.Windows.Forms.Application.StartupPath & "\DATA\yedek.mdb") Then
                 File.Delete(System.Windows.Forms.Application.StartupPath & "\DATA\yedek.mdb")
@@ -337,12 +338,14 @@ Module Mdl_Main
             ' DAO's CompactDatabase needs a destination file that does not already exist, which is
             ' why tmp.mdb is removed first.
             MyDBEngine.CompactDatabase(MyDatabaseName, MyTempDatabaseName)
+            sikistirildi = True
         Catch ex As Exception
             MsgBox(ex.Message)
             System.Windows.Forms.Cursor.Current = Cursors.Default
         Finally
-            ' The compacted copy replaces the live file only if compaction produced tmp.mdb.
-            If File.Exists(MyTempDatabaseName) Then
+            ' The compacted copy replaces the live file only if compaction produced tmp.mdb, not
+            ' when a tmp.mdb of an earlier run is left after a failed backup.
+            If sikistirildi AndAlso File.Exists(MyTempDatabaseName) Then
                 File.Delete(MyDatabaseName)
                 File.Move(MyTempDatabaseName, MyDatabaseName)
             End If
