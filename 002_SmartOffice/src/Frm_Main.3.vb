@@ -26,6 +26,7 @@ Partial Public Class Frm_Main
                 If i = 2 Then
                     MsgBox("Smart Office zaten Açık")
                     Application.Exit()
+                    Return
                 End If
             End If
         Next
