@@ -263,4 +263,46 @@ Public Class PosTests
             Local_Database_Name = eskiDb
         End Try
     End Sub
+
+    ' The automatic scale send after the unattended receive (AKTARIM, Settings.ini) to a scale whose
+    ' folder is missing: the store stays marked for the scales, with Terazi.bin and without it.
+    <Fact>
+    Public Sub TeraziGonder_Unattended_ThatFails_KeepsTheStoreMarkedForTheScales()
+        ProgramFolder.Hazirla()
+        Dim kasa = Settings.Instance.GetSqlConnKasa()
+        Dim aktarim = Function(sql As String)
+                          Using cnn As New SqlClient.SqlConnection(kasa), cmd As New SqlClient.SqlCommand(sql, cnn)
+                              cnn.Open()
+                              Return cmd.ExecuteScalar()
+                          End Using
+                      End Function
+        Dim eskiDb As String = Local_Database_Name
+        Local_Database_Name = Mdb
+        Depo_Kod = "1"
+        TeraziTipi = TeraziTip.cas
+        Terazi_Yolu = Path.Combine(Dir, "yok", "TERAZI")
+        Try
+            For Each kayitli In {False, True}
+                If kayitli Then
+                    BinarySerialization.DosyaAdi = "Terazi.bin"
+                    BinarySerialization.Serialization(New List(Of SerializeParmss.TeraziTanim) From {New SerializeParmss.TeraziTanim With {.Tip = TeraziTip.cas, .DosyaYolu = Terazi_Yolu}})
+                End If
+                aktarim("DELETE FROM AKTARIM")
+                aktarim("INSERT INTO AKTARIM (MagazaNo, KasaBilgiGonder, TeraziyeBilgiGonder, TumBilgi, EtiketBasildi, Tarih) VALUES ('1', 1, 0, 1, 0, '2000-01-01')")
+                Using f As New Frm_Main(), t As New Timer With {.Interval = 300}
+                    ' The scale window stays open on an error until it is closed.
+                    AddHandler t.Tick, Sub()
+                                           For Each w In Application.OpenForms.OfType(Of SmartOfficeEngine.Frm_Scale_Send)().Where(Function(x) x.HataVerdi).ToList()
+                                               w.Close()
+                                           Next
+                                       End Sub
+                    t.Start()
+                    GetType(Frm_Main).GetMethod("AsenkronTeraziyeBilgiGonder", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {True, Date.Today})
+                End Using
+                Assert.False(CBool(aktarim("SELECT TeraziyeBilgiGonder FROM AKTARIM")))
+            Next
+        Finally
+            Local_Database_Name = eskiDb
+        End Try
+    End Sub
 End Class

@@ -238,6 +238,7 @@ Partial Public Class Frm_Main
                 Dim v As Integer = CInt(cmd.ExecuteScalar)
                 If v > 0 Then
                     If KayitliTeraziler.Count > 0 Then
+                        Dim hata As Boolean
                         Try
                             For i = 0 To KayitliTeraziler.Count - 1
 
@@ -257,6 +258,7 @@ Partial Public Class Frm_Main
                                 ' The dialog result is ignored on this path, so logging depends
                                 ' only on HataVerdi.
                                 FrmTerazi.ShowDialog(Me)
+                                hata = hata OrElse FrmTerazi.HataVerdi
                                 Try
                                     If FrmTerazi.HataVerdi = False Then
                                         UzakServis.Url = Servis_Url
@@ -272,13 +274,15 @@ Partial Public Class Frm_Main
                             Next
 
                         Catch ex As Exception
-
+                            hata = True
+                            MsgBox(ex.Message)
                         End Try
-                        ' This runs after the loop even if a scale reported an error or the loop
-                        ' threw, because the outer Catch swallows the exception. Every row of the
-                        ' store is marked as sent.
-                        cmd.CommandText = "UPDATE  AKTARIM SET TeraziyeBilgiGonder =1 WHERE (MagazaNo = @depo)"
-                        cmd.ExecuteNonQuery()
+                        ' Every row of the store is marked as sent only when no scale reported an
+                        ' error and the loop did not throw; otherwise the next run sends again.
+                        If Not hata Then
+                            cmd.CommandText = "UPDATE  AKTARIM SET TeraziyeBilgiGonder =1 WHERE (MagazaNo = @depo)"
+                            cmd.ExecuteNonQuery()
+                        End If
 
                     Else
                         ' With no saved scales, the current TeraziTipi and Terazi_Yolu fields are
@@ -292,8 +296,10 @@ Partial Public Class Frm_Main
 
                         FrmTerazi.ShowDialog(Me)
                         '*MAGAZA NO*
-                        cmd.CommandText = "UPDATE  AKTARIM SET TeraziyeBilgiGonder =1 WHERE (MagazaNo = @depo)"
-                        cmd.ExecuteNonQuery()
+                        If FrmTerazi.HataVerdi = False Then
+                            cmd.CommandText = "UPDATE  AKTARIM SET TeraziyeBilgiGonder =1 WHERE (MagazaNo = @depo)"
+                            cmd.ExecuteNonQuery()
+                        End If
                         Try
                             If FrmTerazi.HataVerdi = False Then
                                 UzakServis.Url = Servis_Url
