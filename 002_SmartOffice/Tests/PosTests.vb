@@ -305,4 +305,23 @@ Public Class PosTests
             Local_Database_Name = eskiDb
         End Try
     End Sub
+
+    ' The register send's log cannot reach head office: the user is told.
+    <Fact>
+    Public Sub KasayaGonder_WithoutTheService_ShowsTheError()
+        Kasalar(Inter("3", Path.Combine(Dir, "kasa")))
+        Dim eskiDb As String = Local_Database_Name, eskiServis As String = Servis_Url, eskiUrl As String = UzakServis.Url
+        Servis_Url = "http://127.0.0.1:1/SmartOffice/Service.asmx"
+        Local_Database_Name = Mdb
+        Try
+            Using f As New Frm_Main()
+                Dim metin = Pencereler(f, Sub() GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing}))
+                Assert.Contains("SmartOffice", metin)
+            End Using
+        Finally
+            Local_Database_Name = eskiDb
+            Servis_Url = eskiServis
+            UzakServis.Url = eskiUrl
+        End Try
+    End Sub
 End Class

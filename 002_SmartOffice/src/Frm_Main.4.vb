@@ -441,8 +441,8 @@ Partial Public Class Frm_Main
         z = True
 
         If KayitliKasalar.Count > 0 Then
-            ' Any exception in the loop or the log insert is swallowed. The remaining registers
-            ' are skipped and nothing is logged.
+            ' Any exception in the loop or the log insert is shown. The remaining registers are
+            ' skipped and nothing is logged.
             Try
                 Dim toplamkayit As Integer = 0
                 Dim yeniyol As String = ""
@@ -476,7 +476,7 @@ Partial Public Class Frm_Main
                    "    (CONVERT(DATETIME, ''{0}'', 102), {1}, {2},1)'", String.Concat(Now.Year, "-", Now.Month, "-", Now.Day, " ", Now.Hour, ":", Now.Minute, ":", Now.Second), Depo_Kod, toplamkayit))
 
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         Else
