@@ -98,4 +98,36 @@ Public Class SettingsTests
             Assert.Equal(pages, again)
         End Using
     End Sub
+
+    ' The settings password is Ayarlar.xml's A34, typed into the password box.
+    <Fact>
+    Public Sub GenelTanimlar_OpensWithThePasswordOfAyarlar()
+        Dim path = Application.StartupPath & "\Ayarlar.xml"
+        Dim saved = File.ReadAllText(path)
+        Try
+            File.WriteAllText(path, saved.Replace("<A34>4412041</A34>", "<A34>2468</A34>"))
+            Ayar_Oku()
+            Dim acilan As String = ""
+            Using frm As New Frm_Main(), t As New Timer With {.Interval = 300}
+                AddHandler t.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot frm AndAlso x.Text <> "Printing").ToList()
+                                           acilan &= f.Text & vbLf
+                                           Dim kutu = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                           If kutu IsNot Nothing AndAlso f.AcceptButton IsNot Nothing Then
+                                               kutu.Text = "2468"
+                                               f.AcceptButton.PerformClick()
+                                           Else
+                                               f.Close()
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                GetType(Frm_Main).GetMethod("Ayarlar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, Nothing)
+            End Using
+            Assert.Contains("Genel Tanımlar", acilan)
+        Finally
+            File.WriteAllText(path, saved)
+            Ayar_Oku()
+        End Try
+    End Sub
 End Class

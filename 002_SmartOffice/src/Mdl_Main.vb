@@ -131,6 +131,10 @@ Module Mdl_Main
     Public BarkodMaskesi As String
     Public ManavGrup As String
     Public SiparisTipi As String
+    ''' <summary>
+    ''' The password of the settings dialog, A34. Empty or missing, no password opens it.
+    ''' </summary>
+    Public AyarSifresi As String
 
 
     ''' <summary>
@@ -311,6 +315,9 @@ Module Mdl_Main
                 End If
                 If AyarDs.Tables("AYARLAR").Columns.Contains("A33") Then
                     SiparisTipi = CStr(AyarDs.Tables("AYARLAR").Rows(0).Item("A33"))
+                End If
+                If AyarDs.Tables("AYARLAR").Columns.Contains("A34") Then
+                    AyarSifresi = CStr(AyarDs.Tables("AYARLAR").Rows(0).Item("A34"))
                 End If
             End If
         End If
