@@ -130,4 +130,17 @@ Public Class SettingsTests
             Ayar_Oku()
         End Try
     End Sub
+
+    ' Smartoffice.ini is the one beside the program, whatever folder a file dialog left current.
+    <Fact>
+    Public Sub SmartofficeIni_IsReadBesideTheProgram()
+        Dim klasor = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Try
+            Settings.Instance.Load()
+            Assert.Equal("MERKEZ", Settings.Instance.GetValue(Information.CariAdi))
+        Finally
+            Environment.CurrentDirectory = klasor
+        End Try
+    End Sub
 End Class

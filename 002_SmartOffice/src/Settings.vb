@@ -8,9 +8,9 @@ Public Class Settings
 
     ReadOnly Property _Path() As String
         Get
-            ' Resolved against the current working directory, not the executable folder, so the
-            ' file used follows any change of working directory.
-            Return IO.Path.Combine(Environment.CurrentDirectory, "Smartoffice.ini")
+            ' Resolved against the program folder, so a file dialog that changes the working
+            ' directory does not move the file.
+            Return IO.Path.Combine(Application.StartupPath, "Smartoffice.ini")
         End Get
     End Property
 
@@ -76,16 +76,17 @@ Public Class Settings
     End Sub
 
     Sub Load()
-        ' Any error, including a missing file, is swallowed, and the entries read before it stay.
+        ' A missing file leaves the settings empty; a line with no colon or an unknown name is
+        ' skipped.
         Try
             _instance.allValue.Clear()
             Using reader As New IO.StreamReader(_instance._Path)
                 While reader.Peek <> -1
                     Dim readValue As String = reader.ReadLine
                     Dim LSplit As String() = readValue.Split(New Char() {":"c}, 2)
-                    ' A count of 2 keeps later colons in the value. A line with no colon or an
-                    ' unknown name raises, which ends the read.
-                    _instance.AddItems(DirectCast([Enum].Parse(GetType(Information), LSplit(0)), Information), LSplit(1))
+                    ' A count of 2 keeps later colons in the value.
+                    Dim bilgi As Information
+                    If LSplit.Length = 2 AndAlso [Enum].TryParse(LSplit(0), bilgi) Then _instance.AddItems(bilgi, LSplit(1))
                 End While
             End Using
         Catch
