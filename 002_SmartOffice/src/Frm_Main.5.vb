@@ -111,24 +111,28 @@ Partial Public Class Frm_Main
         ' One order form serves every document type, and FormNo must be set before ShowDialog.
         frm.FormNo = EvrakTipi.DepoSevkIade
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnBayiSiparis_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnBayiSiparis.ItemClick, btnBayiSiparisHeader.ItemClick
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.BayiSiparis
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnSubeSiparis_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSubeSiparis.ItemClick, btnSubeSiparisHeader.ItemClick
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.SubeSiparis
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnIadeIrsaliye_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnIadeIrsaliye.ItemClick, btnIadeIrsaliyeHeader.ItemClick
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.BayiIadeSiparis
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnHeaderKasaAlim_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnHeaderKasaAlim.ItemClick
@@ -203,18 +207,21 @@ Partial Public Class Frm_Main
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.AlisIrsaliyesi
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnSatisIrsaliyesi_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisIrsaliyesi.ItemClick
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.SatisIrsaliyesi
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub btnAlisIadeIrsaliyesi_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnAlisIadeIrsaliyesi.ItemClick
         Dim frm = New FrmFirmaSiparis()
         frm.FormNo = EvrakTipi.AlisIadeIrsaliyesi
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub BarLargeButtonItem22_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarLargeButtonItem22.ItemClick
