@@ -51,7 +51,11 @@ Public Class FrmSaleSend
                 UzakServis.UploadFile(Uzak_kasa_yol & fi.Name, DliStrmByte)
                 Me.Mesaj = "Genius Satışları Gönderildi!"
 
-
+            Else
+                MsgBox("Satış Dosyası Mevcut Değil")
+                Me.Mesaj = "Genius Satış Dosyası Mevcut Değil! "
+                Button1.Enabled = True
+                DateTimePicker1.Enabled = True
             End If
         End If
     End Sub
@@ -193,6 +197,9 @@ Public Class FrmSaleSend
             Else
                 MsgBox("Satış Dosyası Mevcut Değil")
                 Me.Mesaj = "NCR Satış Dosyası Mevcut Değil! "
+                ' The date can be changed and the send tried again.
+                Button1.Enabled = True
+                DateTimePicker1.Enabled = True
             End If
         End With
     End Sub
