@@ -314,10 +314,19 @@ Public Class PosTests
         Servis_Url = "http://127.0.0.1:1/SmartOffice/Service.asmx"
         Local_Database_Name = Mdb
         Try
-            Using f As New Frm_Main()
-                Dim metin = Pencereler(f, Sub() GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing}))
-                Assert.Contains("SmartOffice", metin)
+            Dim metin As String = ""
+            Using f As New Frm_Main(), t As New Timer With {.Interval = 300}
+                ' Messages are closed; the register window closes itself when its send is done.
+                AddHandler t.Tick, Sub()
+                                       For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso Not TypeOf x Is SmartOfficeEngine.FrmInterSend).ToList()
+                                           metin &= w.Text & vbLf
+                                           w.Close()
+                                       Next
+                                   End Sub
+                t.Start()
+                GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
             End Using
+            Assert.Contains("SmartOffice", metin)
         Finally
             Local_Database_Name = eskiDb
             Servis_Url = eskiServis

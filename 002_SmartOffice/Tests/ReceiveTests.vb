@@ -110,6 +110,7 @@ Public Class ReceiveTests
     ' next run.
     <Fact>
     Public Sub Receive_WithoutTheService_ShowsTheErrorAndKeepsTheImportFile()
+        Dim eskiServis As String = Servis_Url
         Servis_Url = "http://127.0.0.1:1/SmartOffice/Service.asmx"
         Frm_Main.Degisim_Tarihi = New Date(2000, 1, 1)
         Try
@@ -133,8 +134,8 @@ Public Class ReceiveTests
             Assert.NotEqual("", Pencereler(Nothing, AddressOf BilgiAl))
             Assert.True(File.Exists(ImportsFile))
         Finally
-            Ayar_Oku()
-            UzakServis.Url = Servis_Url
+            Servis_Url = eskiServis
+            UzakServis.Url = eskiServis
         End Try
     End Sub
 
@@ -154,7 +155,16 @@ Public Class ReceiveTests
     <Fact>
     Public Sub Unattended_ReadsAMikroV15Centre()
         ProgramTipi = ProgramTipleri.MikroV15
-        Pencereler(Nothing, AddressOf BilgiAl)
+        ' Messages are closed; the update window closes itself when its import is done.
+        Using t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is SmartOfficeEngine.Frm_Update).ToList()
+                                       f.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            BilgiAl()
+        End Using
         Dim erp = "Data Source=" & Sql_Server & ";Initial Catalog=" & Database_Name & ";User ID=sa;Password=sa"
         Assert.Equal(CLng(Merkez(erp, "SELECT COUNT(*) FROM STOKLAR")), CLng(Yerel("SELECT COUNT(*) FROM TBL_STOK")))
     End Sub

@@ -105,7 +105,7 @@ Public Class SettingsTests
         Dim path = Application.StartupPath & "\Ayarlar.xml"
         Dim saved = File.ReadAllText(path)
         Try
-            File.WriteAllText(path, saved.Replace("<A34>4412041</A34>", "<A34>2468</A34>"))
+            File.WriteAllText(path, Text.RegularExpressions.Regex.Replace(saved, "\s*<A34>.*?</A34>", "").Replace("</AYARLAR>", "<A34>2468</A34></AYARLAR>"))
             Ayar_Oku()
             Dim acilan As String = ""
             Using frm As New Frm_Main(), t As New Timer With {.Interval = 300}
