@@ -38,10 +38,11 @@ Public Class Frm_Tarihgir
     End Sub
 
     Private Sub Frm_Tarihgir_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' The S key asks for a code. Only the matching code enables the picker.
+        ' The S key asks for the settings password, A34 of Ayarlar.xml. Only the matching code
+        ' enables the picker.
         If e.KeyCode = Keys.S Then
             Dim USERSIFRE = InputBox("Program Ayarlarına erişebilmek için şifreyi girmelisiniz !", "Şifreyi Giriniz", "")
-            If USERSIFRE = "4412041" Then
+            If USERSIFRE <> "" AndAlso USERSIFRE = AyarSifresi Then
                 DateTimePicker1.Enabled = True
                 DateTimePicker1.Focus()
             Else
