@@ -86,7 +86,8 @@ Public Class EngineSendTests
             CType(f.Controls.Find("Button1", True)(0), Button).PerformClick()
         Next
         Dim sinir As Date = Now.AddSeconds(30)
-        While f.DialogResult <> DialogResult.OK AndAlso Now < sinir
+        ' The Genius form shows "Devam" once a run ends that leaves it open.
+        While f.DialogResult <> DialogResult.OK AndAlso CType(f.Controls.Find("Button1", True)(0), Button).Text <> "Devam" AndAlso Now < sinir
             Application.DoEvents()
         End While
         f.Close()
@@ -241,8 +242,9 @@ Public Class EngineSendTests
         Assert.Equal(bekleyen, Sorgu("SELECT group_concat(stokkod, ' ') FROM (SELECT stokkod FROM TBL_STOK WHERE kasaya_gonder = 1 ORDER BY stokkod)") & "")
     End Sub
 
-    ' Genius sent by hand ("Değişen Ürünler" from 2025): without degisenler.bat the transfer fails
-    ' and no stock is marked as sent; a batch file that writes more than a pipe holds is waited for.
+    ' Genius sent by hand ("Değişen Ürünler" from 2025): without degisenler.bat the transfer fails,
+    ' no stock is marked as sent and the form does not close with OK (the caller's sign of a send);
+    ' a batch file that writes more than a pipe holds is waited for.
     <Theory>
     <InlineData("", "S101 S102 S103 S104")>
     <InlineData("timeout 20 head -c 100000 /dev/zero && echo tamam >> AKTARIM.LOG", "S103")>
@@ -253,7 +255,9 @@ Public Class EngineSendTests
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "degisenler.bat"), Path.Combine(opa, "degisenler.bat"))
             File.WriteAllText(Path.Combine(opa, "degisenler.bat"), "#!/bin/sh" & vbLf & bat & vbLf)
         End If
-        ElleGonder(New Frm_Genius_Send(Db, Klasor_("genius"), "1", Path.Combine(opa, "geniusopa.exe")), "RadioButton2", "Dte_Start")
+        Dim f As New Frm_Genius_Send(Db, Klasor_("genius"), "1", Path.Combine(opa, "geniusopa.exe"))
+        ElleGonder(f, "RadioButton2", "Dte_Start")
+        Assert.Equal(bat <> "", f.DialogResult = DialogResult.OK)
         Assert.Equal(bekleyen, Sorgu("SELECT group_concat(stokkod, ' ') FROM (SELECT stokkod FROM TBL_STOK WHERE kasaya_gonder = 1 ORDER BY stokkod)") & "")
         If bat <> "" Then Assert.Contains("tamam", File.ReadAllText(Path.Combine(opa, "AKTARIM.LOG")))
     End Sub

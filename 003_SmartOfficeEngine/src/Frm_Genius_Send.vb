@@ -341,11 +341,15 @@ son:
                 Me.Close()
             Else
                 ' Products are marked as sent only when the form is used interactively, and only
-                ' after a run that was neither stopped nor failed and a transfer that worked. In
-                ' the Asenkron path the form closes without marking them.
-                If basarili AndAlso e.Error Is Nothing AndAlso Not BgWorker.CancellationPending Then Gonderildi()
-
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                ' after a run that was neither stopped nor failed and a transfer that worked; only
+                ' then does the form close with OK, which the caller logs as a send. In the
+                ' Asenkron path the form closes without marking them.
+                If basarili AndAlso e.Error Is Nothing AndAlso Not BgWorker.CancellationPending Then
+                    Gonderildi()
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                ElseIf basarili = False Then
+                    Me.Label1.Text = "Genius Kasa Aktarım Yapılamadı"
+                End If
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
