@@ -306,6 +306,23 @@ Public Class PosTests
         End Try
     End Sub
 
+    ' Kasaya Gönder as the button runs it: messages are closed and their titles returned; each register
+    ' window closes itself when its send is done.
+    Private Function KasayaGonder() As String
+        Dim metin As String = ""
+        Using f As New Frm_Main(), t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso Not TypeOf x Is SmartOfficeEngine.FrmInterSend).ToList()
+                                       metin &= w.Text & vbLf
+                                       w.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
+        End Using
+        Return metin
+    End Function
+
     ' The register send's log cannot reach head office: the user is told.
     <Fact>
     Public Sub KasayaGonder_WithoutTheService_ShowsTheError()
@@ -314,23 +331,35 @@ Public Class PosTests
         Servis_Url = "http://127.0.0.1:1/SmartOffice/Service.asmx"
         Local_Database_Name = Mdb
         Try
-            Dim metin As String = ""
-            Using f As New Frm_Main(), t As New Timer With {.Interval = 300}
-                ' Messages are closed; the register window closes itself when its send is done.
-                AddHandler t.Tick, Sub()
-                                       For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso Not TypeOf x Is SmartOfficeEngine.FrmInterSend).ToList()
-                                           metin &= w.Text & vbLf
-                                           w.Close()
-                                       Next
-                                   End Sub
-                t.Start()
-                GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
-            End Using
-            Assert.Contains("SmartOffice", metin)
+            Assert.Contains("SmartOffice", KasayaGonder())
         Finally
             Local_Database_Name = eskiDb
             Servis_Url = eskiServis
             UzakServis.Url = eskiUrl
+        End Try
+    End Sub
+
+    ' A register that cannot be sent (an Inter register numbered "K1") is shown; the next one, in the
+    ' same folder, still gets the stock file and the send is logged at head office.
+    <Fact>
+    Public Sub KasayaGonder_ARegisterThatFails_IsShownAndTheNextIsSentAndLogged()
+        Dim yol As String = Path.Combine(Dir, "kasa")
+        Kasalar(Inter("K1", yol), Inter("3", yol))
+        ProgramFolder.Hazirla()
+        Ayar_Oku()
+        Dim eskiDb As String = Local_Database_Name
+        Local_Database_Name = Mdb
+        Dim erp As String = "Data Source=" & Sql_Server & ";Initial Catalog=" & Database_Name & ";User ID=sa;Password=sa"
+        Dim kayitlar = Function() CInt(ReceiveTests.Merkez(erp, "SELECT COUNT(*) FROM SMARTOFFICE_AKTARIM_BILGISI WHERE islem_tipi = 1"))
+        Dim once As Integer = kayitlar()
+        Try
+            Assert.Equal("SmartOffice" & vbLf, KasayaGonder())
+            Assert.True(File.Exists(Path.Combine(yol, "POSGENEL", "URUN.DAT")))
+            Assert.True(File.Exists(Path.Combine(yol, "POSKON", "MESAJ.003")))
+            Assert.Equal(once + 1, kayitlar())
+        Finally
+            Local_Database_Name = eskiDb
+            Ayar_Oku()
         End Try
     End Sub
 End Class

@@ -41,7 +41,7 @@ Public Class ReceiveTests
         End Using
     End Function
 
-    Private Shared Function Merkez(connection As String, sql As String) As Object
+    Friend Shared Function Merkez(connection As String, sql As String) As Object
         Using cnn As New SqlClient.SqlConnection(connection)
             cnn.Open()
             Using cmd As New SqlClient.SqlCommand(sql, cnn)

@@ -441,8 +441,8 @@ Partial Public Class Frm_Main
         z = True
 
         If KayitliKasalar.Count > 0 Then
-            ' Any exception in the loop or the log insert is shown. The remaining registers are
-            ' skipped and nothing is logged.
+            ' An exception in a register's send is shown and the next register is sent; one in the
+            ' log insert is shown.
             Try
                 Dim toplamkayit As Integer = 0
                 Dim yeniyol As String = ""
@@ -463,8 +463,14 @@ Partial Public Class Frm_Main
                     End If
 
                     ' The returned counts are summed so that a single log row covers all
-                    ' registers.
-                    toplamkayit += KasayaBilgiGonder(KayitliKasalar.Item(i).YardimciProgram, z)
+                    ' registers. After a failed send the next register with this path writes the
+                    ' stock file again.
+                    Try
+                        toplamkayit += KasayaBilgiGonder(KayitliKasalar.Item(i).YardimciProgram, z)
+                    Catch ex As Exception
+                        MsgBox(ex.Message)
+                        yeniyol = ""
+                    End Try
 
 
                 Next
