@@ -215,18 +215,22 @@ son:
             cmd = Cls_Genius.KasaAktarim(cnn, "Count(*)", Depo_No, Nothing, 1, 2)
         End If
 
-        Dim dr As OleDbDataReader = cmd.ExecuteReader
-        dr.Read()
-        If dr(0) Is DBNull.Value Then
-            sayi = 1
-        Else
-            ' The count is raised by one so the progress bar's Maximum is never zero: no rows or a
-            ' NULL gives 1, and 250 rows give 251. GonderilenKayitSayisi keeps this raised value
-            ' until the worker sets it to the records written.
-            sayi = dr(0) + 1
-        End If
-        dr.Close()
-        cnn.Close()
+        Try
+            Dim dr As OleDbDataReader = cmd.ExecuteReader
+            dr.Read()
+            If dr(0) Is DBNull.Value Then
+                sayi = 1
+            Else
+                ' The count is raised by one so the progress bar's Maximum is never zero: no rows or a
+                ' NULL gives 1, and 250 rows give 251. GonderilenKayitSayisi keeps this raised value
+                ' until the worker sets it to the records written.
+                sayi = dr(0) + 1
+            End If
+            dr.Close()
+        Finally
+            ' Closing the connection also closes the reader when the query fails.
+            cnn.Close()
+        End Try
         GonderilenKayitSayisi = sayi
         Return sayi
     End Function
