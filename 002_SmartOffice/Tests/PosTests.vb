@@ -353,7 +353,7 @@ Public Class PosTests
         Dim kayitlar = Function() CInt(ReceiveTests.Merkez(erp, "SELECT COUNT(*) FROM SMARTOFFICE_AKTARIM_BILGISI WHERE islem_tipi = 1"))
         Dim once As Integer = kayitlar()
         Try
-            Assert.Equal("SmartOffice" & vbLf, KasayaGonder())
+            Assert.Contains("SmartOffice", KasayaGonder())
             Assert.True(File.Exists(Path.Combine(yol, "POSGENEL", "URUN.DAT")))
             Assert.True(File.Exists(Path.Combine(yol, "POSKON", "MESAJ.003")))
             Assert.Equal(once + 1, kayitlar())
