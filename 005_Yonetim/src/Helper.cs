@@ -1,12 +1,9 @@
 using System.Data.SqlClient;
-using DevExpress.XtraGrid.Columns;
 using Converter;
-using DevExpress.XtraBars;
 using System.Windows.Forms;
 using System.ComponentModel;
 using System.Data.Entity.Core.Objects;
 using System.Linq.Expressions;
-using DevExpress.XtraGrid;
 
 namespace Yonetim
 {
