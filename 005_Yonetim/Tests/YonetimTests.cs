@@ -11,7 +11,7 @@ using Yonetim.SessionMaganager;
 namespace Yonetim.Tests
 {
     /// <summary>
-    /// Yonetim's jobs on the central database "Yonetim" of the SQL Server stand-in at 127.0.0.1,1433
+    /// What Yonetim does on the central database "Yonetim" of the SQL Server stand-in at 127.0.0.1,1433
     /// (Session.ini shipped with the program, copied beside the tests).
     /// </summary>
     public class YonetimTests
