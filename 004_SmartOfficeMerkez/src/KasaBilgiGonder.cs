@@ -19,30 +19,28 @@ namespace SmartOfficeMerkez
         /// </summary>
         public string CreateChecksum(string EAN)
         {
-            int sumOdd = 0;
-            int sumEven = 0;
+            int sum = 0;
             // The loop walks from the last character back to the first, but the weight depends
             // only on the index, not on the direction of the walk.
-            sumOdd = EAN.Length - 1;
-            for (; sumOdd >= 0; sumOdd += -1)
+            for (int i = EAN.Length - 1; i >= 0; i--)
             {
-                if (sumOdd % 2 == 0)
+                if (i % 2 == 0)
                 {
-                    sumEven += (int.Parse(EAN.Substring(sumOdd, 1)));
+                    sum += (int.Parse(EAN.Substring(i, 1)));
                 }
                 else
                 {
-                    sumEven += 3 * (int.Parse(EAN.Substring(sumOdd, 1)));
+                    sum += 3 * (int.Parse(EAN.Substring(i, 1)));
                 }
             }
 
             //Sayının Birler Basamağını Bulalım
-            int Keynumber = 10 - sumEven % 10;
+            int checkDigit = 10 - sum % 10;
             // Turns a result of 10 into 0, so that a sum already divisible by 10 gets the check
             // digit 0 rather than two characters.
-            Keynumber %= 10;
+            checkDigit %= 10;
 
-            return EAN + Keynumber.ToString();
+            return EAN + checkDigit.ToString();
         }
         /// <summary>
         /// Multiplies the price by the cached rate for the given currency code. An unknown currency
