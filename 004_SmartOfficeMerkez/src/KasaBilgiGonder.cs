@@ -54,7 +54,7 @@ namespace SmartOfficeMerkez
             {
                 if (DovizListe.ContainsKey(DovizCinsi))
                 {
-                    return (decimal)(DovizListe[DovizCinsi] * Fiyat);
+                    return DovizListe[DovizCinsi] * Fiyat;
                 }
                 else
                 {
@@ -70,7 +70,7 @@ namespace SmartOfficeMerkez
                 {
                     if (DovizListe.ContainsKey(DovizCinsi))
                     {
-                        return (decimal)(DovizListe[DovizCinsi] * Fiyat);
+                        return DovizListe[DovizCinsi] * Fiyat;
                     }
                     else
                     {
@@ -189,6 +189,8 @@ namespace SmartOfficeMerkez
                 }
 
 
+                // The sales tax is passed through as the raw percentage, unlike the purchase tax
+                // above, which is mapped to a slot.
                 int KDV2 = 0;
                 if (object.ReferenceEquals(dbr[1], DBNull.Value) || dbr[1] == null || object.ReferenceEquals(dbr[1], string.Empty))
                 {
@@ -198,10 +200,6 @@ namespace SmartOfficeMerkez
                 {
                     KDV2 = Convert.ToInt32(dbr[1]);
                 }
-
-                // The sales tax is passed through as the raw percentage, unlike the purchase tax
-                // above, which is mapped to a slot.
-                int KDV2_ = KDV2;
 
                 int UrunTipi = 0;
                 if (object.ReferenceEquals(dbr[2], DBNull.Value) || dbr[2] == null || object.ReferenceEquals(dbr[2], string.Empty))
@@ -422,13 +420,13 @@ namespace SmartOfficeMerkez
 
                 // For price 2 the order is reversed: the general price (column 18) wins when it is
                 // positive, and the warehouse price (column 17) is the fallback.
-                if (Convert.ToDecimal(GenelFiyat2) > 0)
+                if (GenelFiyat2 > 0)
                 {
-                    Fiyat2_ = Convert.ToDecimal(GenelFiyat2).ToString("000000.00");
+                    Fiyat2_ = GenelFiyat2.ToString("000000.00");
                 }
                 else
                 {
-                    Fiyat2_ = Convert.ToDecimal(DepoFiyat2).ToString("000000.00");
+                    Fiyat2_ = DepoFiyat2.ToString("000000.00");
                 }
 
                 string Fiyat3 = "0";
@@ -493,7 +491,7 @@ namespace SmartOfficeMerkez
 
                 // The argument order must match the column order declared at the top of this
                 // method.
-                dt.Rows.Add(KDV1_, KDV2_, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, Barkod_Tipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2_, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
+                dt.Rows.Add(KDV1_, KDV2, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, Barkod_Tipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2_, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
             }
             return dt;
         }
@@ -767,8 +765,7 @@ namespace SmartOfficeMerkez
             {
                 string M1 = "01  0";
                 string M2 = "02  0";
-                DataTable dt = new DataTable();
-                dt = musteribilgi_alma();
+                DataTable dt = musteribilgi_alma();
                 string[] MKodu = new string[dt.Rows.Count];
                 string[] m_htdivno = new string[dt.Rows.Count];
                 string[] MAdi = new string[dt.Rows.Count];
