@@ -342,37 +342,37 @@ namespace SmartOfficeMerkez
                     StokAdi = Convert.ToString(dbr[10]);
                 }
 
-                string Fiyat1 = "0";
+                string DepoFiyat1 = "0";
                 if (object.ReferenceEquals(dbr[11], DBNull.Value) || dbr[11] == null || object.ReferenceEquals(dbr[11], string.Empty))
                 {
-                    Fiyat1 = "0.0";
+                    DepoFiyat1 = "0.0";
                 }
                 else
                 {
                     // Formats the price to six integer digits and two decimals, so 12.5 becomes
                     // "000012.50".
-                    Fiyat1 = Convert.ToDecimal(dbr[11]).ToString("000000.00");
+                    DepoFiyat1 = Convert.ToDecimal(dbr[11]).ToString("000000.00");
                 }
 
-                string Fiyat2 = "0";
+                string GenelFiyat1 = "0";
                 if (object.ReferenceEquals(dbr[12], DBNull.Value) || dbr[12] == null || object.ReferenceEquals(dbr[12], string.Empty))
                 {
-                    Fiyat2 = "0.0";
+                    GenelFiyat1 = "0.0";
                 }
                 else
                 {
-                    Fiyat2 = Convert.ToDecimal(dbr[12]).ToString("000000.00");
+                    GenelFiyat1 = Convert.ToDecimal(dbr[12]).ToString("000000.00");
                 }
                 string Fiyat = "0";
                 // The warehouse price (column 11) wins when it is positive. Otherwise the general
                 // price (column 12) is used, even when that is zero.
-                if (Convert.ToDecimal(Fiyat1) > 0)
+                if (Convert.ToDecimal(DepoFiyat1) > 0)
                 {
-                    Fiyat = Fiyat1;
+                    Fiyat = DepoFiyat1;
                 }
                 else
                 {
-                    Fiyat = Fiyat2;
+                    Fiyat = GenelFiyat1;
                 }
 
                 string Birim = null;
@@ -399,39 +399,39 @@ namespace SmartOfficeMerkez
                 decimal DepoFiyat2;
                 if (!object.ReferenceEquals(dbr[18], DBNull.Value) && dbr[18] != null && !object.ReferenceEquals(dbr[18], string.Empty))
                 {
-                    GenelFiyat2 = Convert.ToDecimal(dbr[18]);
-                }
-                else
-                {
-                    GenelFiyat2 = 0;
-                }
-
-                if (!object.ReferenceEquals(dbr[17], DBNull.Value) && dbr[17] != null && !object.ReferenceEquals(dbr[17], string.Empty))
-                {
-                    DepoFiyat2 = Convert.ToDecimal(dbr[17]);
+                    DepoFiyat2 = Convert.ToDecimal(dbr[18]);
                 }
                 else
                 {
                     DepoFiyat2 = 0;
                 }
 
-
-                string Fiyat2_ = "0";
-
-                // For price 2 the order is reversed: the general price (column 18) wins when it is
-                // positive, and the warehouse price (column 17) is the fallback.
-                if (GenelFiyat2 > 0)
+                if (!object.ReferenceEquals(dbr[17], DBNull.Value) && dbr[17] != null && !object.ReferenceEquals(dbr[17], string.Empty))
                 {
-                    Fiyat2_ = GenelFiyat2.ToString("000000.00");
+                    GenelFiyat2 = Convert.ToDecimal(dbr[17]);
                 }
                 else
                 {
-                    Fiyat2_ = DepoFiyat2.ToString("000000.00");
+                    GenelFiyat2 = 0;
+                }
+
+
+                string Fiyat2 = "0";
+
+                // For price 2 too, the warehouse price (column 18) wins when it is positive, and the
+                // general price (column 17) is the fallback.
+                if (DepoFiyat2 > 0)
+                {
+                    Fiyat2 = DepoFiyat2.ToString("000000.00");
+                }
+                else
+                {
+                    Fiyat2 = GenelFiyat2.ToString("000000.00");
                 }
 
                 string Fiyat3 = "0";
-                // For prices 3 to 5, the general price is used whenever it is not NULL, even when
-                // it is zero. The warehouse price is used only when the general price is NULL, and
+                // For prices 3 to 5, the warehouse price is used whenever it is not NULL, even when
+                // it is zero. The general price is used only when the warehouse price is NULL, and
                 // "000000.00" only when both are.
                 if (!object.ReferenceEquals(dbr[20], DBNull.Value) && dbr[20] != null && !object.ReferenceEquals(dbr[20], string.Empty))
                 {
@@ -491,7 +491,7 @@ namespace SmartOfficeMerkez
 
                 // The argument order must match the column order declared at the top of this
                 // method.
-                dt.Rows.Add(KDV1_, KDV2, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, Barkod_Tipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2_, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
+                dt.Rows.Add(KDV1_, KDV2, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, Barkod_Tipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
             }
             return dt;
         }
