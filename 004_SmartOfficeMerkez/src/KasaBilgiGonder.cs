@@ -800,14 +800,14 @@ namespace SmartOfficeMerkez
                     m__Password = m__Password.PadRight(10);
                 }
 
-                string[] M_CompanyFax = new string[dt.Rows.Count];
-                string[] M_CompanyTelephone = new string[dt.Rows.Count];
-                string[] m_SollCalManYZ = new string[dt.Rows.Count];
+                string[] MTel1 = new string[dt.Rows.Count];
+                string[] MTel2 = new string[dt.Rows.Count];
+                string[] MFax = new string[dt.Rows.Count];
                 string[] M_CompanyEmail = new string[dt.Rows.Count];
-                string[] M_LastStockControlTime = new string[dt.Rows.Count];
-                string[] M_CompanyWebsite = new string[dt.Rows.Count];
-                string[] MRegister_no = new string[dt.Rows.Count];
-                string[] M_Registrationpartidno = new string[dt.Rows.Count];
+                string[] MWeb = new string[dt.Rows.Count];
+                string[] MVergiDairesi = new string[dt.Rows.Count];
+                string[] MVergiNo = new string[dt.Rows.Count];
+                string[] MSicilNo = new string[dt.Rows.Count];
                 string[] M_CreditLimit = new string[dt.Rows.Count];
                 string[] M_DiscountRate = new string[dt.Rows.Count];
                 string M_MaximumCommunicationTime = "1";
@@ -824,12 +824,12 @@ namespace SmartOfficeMerkez
                     M_BankAuthorizationNumber = M_BankAuthorizationNumber.PadRight(14);
                 }
 
-                string[] M_StockControlTime = new string[dt.Rows.Count];
+                string[] MSozlesmeTarihi = new string[dt.Rows.Count];
                 string M_MaximumNightTime = "2";
-                string M_FOXyourfilepath = FPath + "\\GNDCSTMERS.GTF";
+                string dosyaYolu = FPath + "\\GNDCSTMERS.GTF";
                 // Encoding.Default is the machine's ANSI code page, so the bytes written for
                 // non-ASCII names depend on the system locale.
-                StreamWriter outfile = new StreamWriter(M_FOXyourfilepath, false, Encoding.Default);
+                StreamWriter outfile = new StreamWriter(dosyaYolu, false, Encoding.Default);
                 outfile.WriteLine("<SIGNATURE=GNDCSTMERS.GDF><VERSION=220001>");
 
                 // Each field's position in the record depends on the lengths of all the fields
@@ -914,15 +914,15 @@ namespace SmartOfficeMerkez
                     {
                         m_Adres[i] = m_Adres[i].PadRight(30);
                     }
-                    M_CompanyFax[i] = dt.Rows[i][11].ToString();
-                    M_CompanyFax[i] = M_CompanyFax[i].Trim();
-                    if (M_CompanyFax[i].Length > 25)
+                    MTel1[i] = dt.Rows[i][11].ToString();
+                    MTel1[i] = MTel1[i].Trim();
+                    if (MTel1[i].Length > 25)
                     {
-                        M_CompanyFax[i] = M_CompanyFax[i].Substring(0, 25);
+                        MTel1[i] = MTel1[i].Substring(0, 25);
                     }
                     else
                     {
-                        M_CompanyFax[i] = M_CompanyFax[i].PadRight(25);
+                        MTel1[i] = MTel1[i].PadRight(25);
                     }
                     M_CompanyCity[i] = dt.Rows[i][10].ToString();
                     M_CompanyCity[i] = M_CompanyCity[i].Trim();
@@ -934,25 +934,25 @@ namespace SmartOfficeMerkez
                     {
                         M_CompanyCity[i] = M_CompanyCity[i].PadRight(20);
                     }
-                    M_CompanyTelephone[i] = dt.Rows[i][12].ToString();
-                    M_CompanyTelephone[i] = M_CompanyTelephone[i].Trim();
-                    if (M_CompanyTelephone[i].Length > 25)
+                    MTel2[i] = dt.Rows[i][12].ToString();
+                    MTel2[i] = MTel2[i].Trim();
+                    if (MTel2[i].Length > 25)
                     {
-                        M_CompanyTelephone[i] = M_CompanyTelephone[i].Substring(0, 25);
+                        MTel2[i] = MTel2[i].Substring(0, 25);
                     }
                     else
                     {
-                        M_CompanyTelephone[i] = M_CompanyTelephone[i].PadRight(25);
+                        MTel2[i] = MTel2[i].PadRight(25);
                     }
-                    m_SollCalManYZ[i] = dt.Rows[i][13].ToString();
-                    m_SollCalManYZ[i] = m_SollCalManYZ[i].Trim();
-                    if (m_SollCalManYZ[i].Length > 25)
+                    MFax[i] = dt.Rows[i][13].ToString();
+                    MFax[i] = MFax[i].Trim();
+                    if (MFax[i].Length > 25)
                     {
-                        m_SollCalManYZ[i] = m_SollCalManYZ[i].Substring(0, 25);
+                        MFax[i] = MFax[i].Substring(0, 25);
                     }
                     else
                     {
-                        m_SollCalManYZ[i] = m_SollCalManYZ[i].PadRight(25);
+                        MFax[i] = MFax[i].PadRight(25);
                     }
                     M_CompanyEmail[i] = dt.Rows[i][5].ToString();
                     M_CompanyEmail[i] = M_CompanyEmail[i].Trim();
@@ -964,45 +964,45 @@ namespace SmartOfficeMerkez
                     {
                         M_CompanyEmail[i] = M_CompanyEmail[i].PadRight(25);
                     }
-                    M_LastStockControlTime[i] = dt.Rows[i][6].ToString();
-                    M_LastStockControlTime[i] = M_LastStockControlTime[i].Trim();
-                    if (M_LastStockControlTime[i].Length > 50)
+                    MWeb[i] = dt.Rows[i][6].ToString();
+                    MWeb[i] = MWeb[i].Trim();
+                    if (MWeb[i].Length > 50)
                     {
-                        M_LastStockControlTime[i] = M_LastStockControlTime[i].Substring(0, 50);
+                        MWeb[i] = MWeb[i].Substring(0, 50);
                     }
                     else
                     {
-                        M_LastStockControlTime[i] = M_LastStockControlTime[i].PadRight(50);
+                        MWeb[i] = MWeb[i].PadRight(50);
                     }
-                    M_CompanyWebsite[i] = dt.Rows[i][4].ToString();
-                    M_CompanyWebsite[i] = M_CompanyWebsite[i].Trim();
-                    if (M_CompanyWebsite[i].Length > 20)
+                    MVergiDairesi[i] = dt.Rows[i][4].ToString();
+                    MVergiDairesi[i] = MVergiDairesi[i].Trim();
+                    if (MVergiDairesi[i].Length > 20)
                     {
-                        M_CompanyWebsite[i] = M_CompanyWebsite[i].Substring(0, 20);
-                    }
-                    else
-                    {
-                        M_CompanyWebsite[i] = M_CompanyWebsite[i].PadRight(20);
-                    }
-                    MRegister_no[i] = dt.Rows[i][7].ToString();
-                    MRegister_no[i] = MRegister_no[i].Trim();
-                    if (MRegister_no[i].Length > 12)
-                    {
-                        MRegister_no[i] = MRegister_no[i].Substring(0, 12);
+                        MVergiDairesi[i] = MVergiDairesi[i].Substring(0, 20);
                     }
                     else
                     {
-                        MRegister_no[i] = MRegister_no[i].PadRight(12);
+                        MVergiDairesi[i] = MVergiDairesi[i].PadRight(20);
                     }
-                    M_Registrationpartidno[i] = dt.Rows[i][14].ToString();
-                    M_Registrationpartidno[i] = M_Registrationpartidno[i].Trim();
-                    if (M_Registrationpartidno[i].Length > 20)
+                    MVergiNo[i] = dt.Rows[i][7].ToString();
+                    MVergiNo[i] = MVergiNo[i].Trim();
+                    if (MVergiNo[i].Length > 12)
                     {
-                        M_Registrationpartidno[i] = M_Registrationpartidno[i].Substring(0, 20);
+                        MVergiNo[i] = MVergiNo[i].Substring(0, 12);
                     }
                     else
                     {
-                        M_Registrationpartidno[i] = M_Registrationpartidno[i].PadRight(20);
+                        MVergiNo[i] = MVergiNo[i].PadRight(12);
+                    }
+                    MSicilNo[i] = dt.Rows[i][14].ToString();
+                    MSicilNo[i] = MSicilNo[i].Trim();
+                    if (MSicilNo[i].Length > 20)
+                    {
+                        MSicilNo[i] = MSicilNo[i].Substring(0, 20);
+                    }
+                    else
+                    {
+                        MSicilNo[i] = MSicilNo[i].PadRight(20);
                     }
                     M_CreditLimit[i] = dt.Rows[i][15].ToString();
                     M_CreditLimit[i] = M_CreditLimit[i].Trim();
@@ -1071,15 +1071,15 @@ namespace SmartOfficeMerkez
                     {
                         M_CompanyName[i] = M_CompanyName[i].PadRight(30);
                     }
-                    M_StockControlTime[i] = (dt.Rows[i][8]).ToString();
-                    M_StockControlTime[i] = (M_StockControlTime[i]).Trim();
-                    if ((M_StockControlTime[i].Length > 14))
+                    MSozlesmeTarihi[i] = dt.Rows[i][8].ToString();
+                    MSozlesmeTarihi[i] = MSozlesmeTarihi[i].Trim();
+                    if (MSozlesmeTarihi[i].Length > 14)
                     {
-                        M_StockControlTime[i] = M_StockControlTime[i].Substring(0, 14);
+                        MSozlesmeTarihi[i] = MSozlesmeTarihi[i].Substring(0, 14);
                     }
                     else
                     {
-                        M_StockControlTime[i] = M_StockControlTime[i].PadRight(14);
+                        MSozlesmeTarihi[i] = MSozlesmeTarihi[i].PadRight(14);
                     }
 
                     // This is the "01" record. The order of concatenation is the field order of
@@ -1087,15 +1087,15 @@ namespace SmartOfficeMerkez
                     var M3 = M1 + m_htdivno[i] + MKodu[i] + MAdi[i] + MTipi + MSeviye + M_AgentName +
                             M_CreditOrPrepaid + M_MaximumPoint + M_ParentInstitutionCode[i] +
                             MVergilink[i] + MIllerLink[i] + m_Adres[i] + M_CompanyCity[i] + m__Password +
-                            M_CompanyFax[i] + M_CompanyTelephone[i] + m_SollCalManYZ[i] +
-                            M_CompanyEmail[i] + M_LastStockControlTime[i] + M_CompanyWebsite[i] +
-                            MRegister_no[i] + M_Registrationpartidno[i] + M_CreditLimit[i] + M_DiscountRate[i] +
+                            MTel1[i] + MTel2[i] + MFax[i] +
+                            M_CompanyEmail[i] + MWeb[i] + MVergiDairesi[i] +
+                            MVergiNo[i] + MSicilNo[i] + M_CreditLimit[i] + M_DiscountRate[i] +
                             M_MaximumCommunicationTime + M_MinimumCommunicationTime + M_MaximumDiscountPoint;
 
                     // This is the "02" record, written right after its "01" record for the same
                     // customer.
                     var M4 = M2 + m_Garanti[i] + MGrup[i] + MVergiDai[i] + M_CompanyName[i] + M_Status +
-                        M_BankAuthorizationNumber + M_StockControlTime[i] + M_MaximumNightTime;
+                        M_BankAuthorizationNumber + MSozlesmeTarihi[i] + M_MaximumNightTime;
 
                     outfile.WriteLine(M3);
                     outfile.WriteLine(M4);
