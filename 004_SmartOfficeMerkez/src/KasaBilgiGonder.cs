@@ -510,41 +510,41 @@ namespace SmartOfficeMerkez
                 using (var con = new SqlConnection(Settings.Instance.GetKasaSqlCon()))
                 {
                     con.Open();
-                    var w = new SqlCommand();
-                    w.Connection = con;
-                    w.CommandText = "SELECT ISNULL(COUNT(*),0) FROM AKTARIM WHERE (MagazaNo = @magaza)";
-                    w.Parameters.Add("@magaza", SqlDbType.NVarChar).Value = depono;
+                    var cmd = new SqlCommand();
+                    cmd.Connection = con;
+                    cmd.CommandText = "SELECT ISNULL(COUNT(*),0) FROM AKTARIM WHERE (MagazaNo = @magaza)";
+                    cmd.Parameters.Add("@magaza", SqlDbType.NVarChar).Value = depono;
 
-                    int vs = Convert.ToInt32(w.ExecuteScalar());
+                    int kayitSayisi = Convert.ToInt32(cmd.ExecuteScalar());
                     // Clears the parameters because the same command object is reused for the
                     // UPDATE or INSERT, which declares @magaza again.
-                    w.Parameters.Clear();
+                    cmd.Parameters.Clear();
 
                     // This count-then-write sequence is not atomic. Two concurrent runs for the
                     // same store can both see zero and both insert.
-                    if (vs > 0)
+                    if (kayitSayisi > 0)
                     {
-                        w.CommandText = @"UPDATE    AKTARIM SET  KasaBilgiGonder =0,TumBilgi=@tumbilgi,TeraziyeBilgiGonder=0,EtiketBasildi=0,Tarih=@tarih  WHERE   (MagazaNo = @magaza)";
-                        w.Parameters.Add("@tumbilgi", SqlDbType.Bit);
-                        w.Parameters.Add("@tarih", SqlDbType.DateTime);
-                        w.Parameters.Add("@magaza", SqlDbType.NVarChar, 10);
+                        cmd.CommandText = @"UPDATE    AKTARIM SET  KasaBilgiGonder =0,TumBilgi=@tumbilgi,TeraziyeBilgiGonder=0,EtiketBasildi=0,Tarih=@tarih  WHERE   (MagazaNo = @magaza)";
+                        cmd.Parameters.Add("@tumbilgi", SqlDbType.Bit);
+                        cmd.Parameters.Add("@tarih", SqlDbType.DateTime);
+                        cmd.Parameters.Add("@magaza", SqlDbType.NVarChar, 10);
 
-                        w.Parameters["@tumbilgi"].Value = tumBilgi;
-                        w.Parameters["@tarih"].Value = tarih;
-                        w.Parameters["@magaza"].Value = depono;
+                        cmd.Parameters["@tumbilgi"].Value = tumBilgi;
+                        cmd.Parameters["@tarih"].Value = tarih;
+                        cmd.Parameters["@magaza"].Value = depono;
 
-                        w.ExecuteNonQuery();
+                        cmd.ExecuteNonQuery();
                     }
                     else
                     {
-                        w.CommandText = @"INSERT INTO AKTARIM ( MagazaNo,KasaBilgiGonder, TeraziyeBilgiGonder,TumBilgi,EtiketBasildi,Tarih) VALUES     (@magaza,0,0,@tumbilgi,0,@tarih)";
-                        w.Parameters.Add("@tumbilgi", SqlDbType.Bit);
-                        w.Parameters.Add("@tarih", SqlDbType.DateTime);
-                        w.Parameters.Add("@magaza", SqlDbType.NVarChar, 10);
-                        w.Parameters["@tumbilgi"].Value = tumBilgi;
-                        w.Parameters["@tarih"].Value = tarih;
-                        w.Parameters["@magaza"].Value = depono;
-                        w.ExecuteNonQuery();
+                        cmd.CommandText = @"INSERT INTO AKTARIM ( MagazaNo,KasaBilgiGonder, TeraziyeBilgiGonder,TumBilgi,EtiketBasildi,Tarih) VALUES     (@magaza,0,0,@tumbilgi,0,@tarih)";
+                        cmd.Parameters.Add("@tumbilgi", SqlDbType.Bit);
+                        cmd.Parameters.Add("@tarih", SqlDbType.DateTime);
+                        cmd.Parameters.Add("@magaza", SqlDbType.NVarChar, 10);
+                        cmd.Parameters["@tumbilgi"].Value = tumBilgi;
+                        cmd.Parameters["@tarih"].Value = tarih;
+                        cmd.Parameters["@magaza"].Value = depono;
+                        cmd.ExecuteNonQuery();
                     }
                 }
             }
