@@ -160,32 +160,32 @@ namespace SmartOfficeMerkez
                     KDV1 = Convert.ToInt32(dbr[0]);
                 }
 
-                int KDV1_;
+                int AlisKdvNo;
                 // Maps the tax percentage to the till's tax slot: 0 goes to 1, 1 to 2, 8 to 3, 18
                 // to 4, 26 to 5, and any other rate to 0.
                 if (KDV1 == 0)
                 {
-                    KDV1_ = 1;
+                    AlisKdvNo = 1;
                 }
                 else if (KDV1 == 1)
                 {
-                    KDV1_ = 2;
+                    AlisKdvNo = 2;
                 }
                 else if (KDV1 == 8)
                 {
-                    KDV1_ = 3;
+                    AlisKdvNo = 3;
                 }
                 else if (KDV1 == 18)
                 {
-                    KDV1_ = 4;
+                    AlisKdvNo = 4;
                 }
                 else if (KDV1 == 26)
                 {
-                    KDV1_ = 5;
+                    AlisKdvNo = 5;
                 }
                 else
                 {
-                    KDV1_ = 0;
+                    AlisKdvNo = 0;
                 }
 
 
@@ -273,34 +273,34 @@ namespace SmartOfficeMerkez
 
                 // Maps the accounting barcode type to the till's code: 0 and 2 become 1, 1 becomes
                 // 2, 3 stays 3, 4 becomes 5, 5 becomes 6, and anything else becomes 0.
-                int Barkod_Tipi;
+                int KasaBarkodTipi;
                 if (BarkodTipi == 0)
                 {
-                    Barkod_Tipi = 1;
+                    KasaBarkodTipi = 1;
                 }
                 else if (BarkodTipi == 1)
                 {
-                    Barkod_Tipi = 2;
+                    KasaBarkodTipi = 2;
                 }
                 else if (BarkodTipi == 2)
                 {
-                    Barkod_Tipi = 1;
+                    KasaBarkodTipi = 1;
                 }
                 else if (BarkodTipi == 3)
                 {
-                    Barkod_Tipi = 3;
+                    KasaBarkodTipi = 3;
                 }
                 else if (BarkodTipi == 4)
                 {
-                    Barkod_Tipi = 5;
+                    KasaBarkodTipi = 5;
                 }
                 else if (BarkodTipi == 5)
                 {
-                    Barkod_Tipi = 6;
+                    KasaBarkodTipi = 6;
                 }
                 else
                 {
-                    Barkod_Tipi = 0;
+                    KasaBarkodTipi = 0;
                 }
 
                 string SatisDurdur = null;
@@ -491,7 +491,7 @@ namespace SmartOfficeMerkez
 
                 // The argument order must match the column order declared at the top of this
                 // method.
-                dt.Rows.Add(KDV1_, KDV2, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, Barkod_Tipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
+                dt.Rows.Add(AlisKdvNo, KDV2, UrunTipi, Anagrup, Altgrup, Puan, Barkod, Icerik, KasaBarkodTipi, StokKodu, StokAdi, Fiyat, Birim, BirimMiktar, Fiyat2, Fiyat3, Fiyat4, Fiyat5, temincikodu, SatisDurdur);
             }
             return dt;
         }
