@@ -29,15 +29,15 @@ public class KasaBilgiGonderTests
     public void GeniusOpa_Run_MarksTheStoreForTheUnattendedSend()
     {
         string kasa = Settings.Instance.GetKasaSqlCon();
-        Scalar(kasa, "DELETE FROM AKTARIM WHERE MagazaNo = @p0", "T15");
+        Scalar(kasa, "DELETE FROM AKTARIM WHERE MagazaNo = @p0", "TESTMAGAZA");
         var gonder = new KasaBilgiGonder();
-        gonder.GeniusOpa_Run("T15", 0, new DateTime(2026, 3, 4));
-        Scalar(kasa, "UPDATE AKTARIM SET KasaBilgiGonder = 1, TeraziyeBilgiGonder = 1 WHERE MagazaNo = @p0", "T15");
-        gonder.GeniusOpa_Run("T15", 1, new DateTime(2026, 3, 5));
+        gonder.GeniusOpa_Run("TESTMAGAZA", 0, new DateTime(2026, 3, 4));
+        Scalar(kasa, "UPDATE AKTARIM SET KasaBilgiGonder = 1, TeraziyeBilgiGonder = 1 WHERE MagazaNo = @p0", "TESTMAGAZA");
+        gonder.GeniusOpa_Run("TESTMAGAZA", 1, new DateTime(2026, 3, 5));
 
-        Assert.Equal(1, Convert.ToInt32(Scalar(kasa, "SELECT COUNT(*) FROM AKTARIM WHERE MagazaNo = @p0 AND KasaBilgiGonder = 0 AND TeraziyeBilgiGonder = 0 AND TumBilgi = 1", "T15")));
-        Assert.Equal(new DateTime(2026, 3, 5), Convert.ToDateTime(Scalar(kasa, "SELECT Tarih FROM AKTARIM WHERE MagazaNo = @p0", "T15")));
-        Scalar(kasa, "DELETE FROM AKTARIM WHERE MagazaNo = @p0", "T15");
+        Assert.Equal(1, Convert.ToInt32(Scalar(kasa, "SELECT COUNT(*) FROM AKTARIM WHERE MagazaNo = @p0 AND KasaBilgiGonder = 0 AND TeraziyeBilgiGonder = 0 AND TumBilgi = 1", "TESTMAGAZA")));
+        Assert.Equal(new DateTime(2026, 3, 5), Convert.ToDateTime(Scalar(kasa, "SELECT Tarih FROM AKTARIM WHERE MagazaNo = @p0", "TESTMAGAZA")));
+        Scalar(kasa, "DELETE FROM AKTARIM WHERE MagazaNo = @p0", "TESTMAGAZA");
     }
 
     [Fact]
@@ -53,18 +53,18 @@ public class KasaBilgiGonderTests
     [Fact]
     public void musteribilgi_alma_ReadsEveryCustomer_AndKeepsOneWithoutCreationDate()
     {
-        Scalar(Erp, "DELETE FROM CARI_HESAPLAR WHERE cari_kod = @p0", "T15-TARIHSIZ");
-        Scalar(Erp, "INSERT INTO CARI_HESAPLAR (cari_kod, cari_unvan1, cari_create_date) VALUES (@p0, @p1, NULL)", "T15-TARIHSIZ", "Tarihsiz Müşteri");
+        Scalar(Erp, "DELETE FROM CARI_HESAPLAR WHERE cari_kod = @p0", "TEST-TARIHSIZ");
+        Scalar(Erp, "INSERT INTO CARI_HESAPLAR (cari_kod, cari_unvan1, cari_create_date) VALUES (@p0, @p1, NULL)", "TEST-TARIHSIZ", "Tarihsiz Müşteri");
         try
         {
             DataTable dt = new KasaBilgiGonder().musteribilgi_alma();
             Assert.Equal(Convert.ToInt32(Scalar(Erp, "SELECT COUNT(*) FROM CARI_HESAPLAR")), dt.Rows.Count);
-            DataRow tarihsiz = dt.Select("[Musteri Kodu] = 'T15-TARIHSIZ'").Single();
+            DataRow tarihsiz = dt.Select("[Musteri Kodu] = 'TEST-TARIHSIZ'").Single();
             Assert.Equal(DBNull.Value, tarihsiz["Musteri Sozlesme Tarihi"]);
         }
         finally
         {
-            Scalar(Erp, "DELETE FROM CARI_HESAPLAR WHERE cari_kod = @p0", "T15-TARIHSIZ");
+            Scalar(Erp, "DELETE FROM CARI_HESAPLAR WHERE cari_kod = @p0", "TEST-TARIHSIZ");
         }
     }
 
@@ -72,7 +72,7 @@ public class KasaBilgiGonderTests
     [Fact]
     public void GetGeniusCariLines_WritesAFixedWidthCustomerFile()
     {
-        string klasor = Path.Combine(Path.GetTempPath(), "t15_gtf_" + Guid.NewGuid().ToString("N"));
+        string klasor = Path.Combine(Path.GetTempPath(), "gtf_" + Guid.NewGuid().ToString("N"));
         Directory.CreateDirectory(klasor);
         Assert.True(new KasaBilgiGonder().GetGeniusCariLines(klasor));
 
