@@ -19,7 +19,7 @@ Public Class Frm_Update
     Dim Doviz4Kur As Decimal
     Dim Doviz5Kur As Decimal
 
-    Dim _asenkon As Boolean
+    Dim _asenkron As Boolean
     ''' <summary>
     ''' Collects the ids of stock rows skipped in step 0.
     ''' </summary>
@@ -43,10 +43,10 @@ Public Class Frm_Update
     ''' </summary>
     Public Property Asenkron As String
         Get
-            Return _asenkon
+            Return _asenkron
         End Get
         Set(value As String)
-            _asenkon = value
+            _asenkron = value
         End Set
     End Property
 
@@ -197,10 +197,10 @@ Public Class Frm_Update
             Dim f2_fiyat As Decimal = 0
             Dim f4_fiyat As Decimal = 0
 
-            Dim StokId2 As String
+            Dim StokId As String
             Dim f1Doviz As Integer
             For s = 0 To WorkData.Tables("HISTORY").Rows.Count - 1
-                StokId2 = WorkData.Tables("HISTORY").Rows(s)("sto_RECno") 'merkez ile sube stok recno eşit olmak zorunda
+                StokId = WorkData.Tables("HISTORY").Rows(s)("sto_RECno") 'merkez ile sube stok recno eşit olmak zorunda
                 stokad = WorkData.Tables("HISTORY").Rows(s)("sto_isim")
                 If Not WorkData.Tables("HISTORY").Rows(s)("sto_lastup_date") Is DBNull.Value Then
                     tarih1 = WorkData.Tables("HISTORY").Rows(s)("sto_lastup_date")
@@ -242,12 +242,12 @@ Public Class Frm_Update
                 If Not masterIskontoFiyat = perakendeFiyat Then
                     ' A history row is written only when GetStokBilgi reports a difference. The
                     ' price stored is f1 after conversion, not the compared price.
-                    If GetStokBilgi(StokId2, stokad, f1, masterIskontoFiyat, f2_fiyat, f4_fiyat) Then
-                        Insert_Row(tarihOzel, StokId2, f1)
+                    If GetStokBilgi(StokId, stokad, f1, masterIskontoFiyat, f2_fiyat, f4_fiyat) Then
+                        Insert_Row(tarihOzel, StokId, f1)
                     End If
                 Else
-                    If GetStokBilgi(StokId2, stokad, f1, perakendeFiyat, f2_fiyat, f4_fiyat) Then
-                        Insert_Row(tarihOzel, StokId2, f1)
+                    If GetStokBilgi(StokId, stokad, f1, perakendeFiyat, f2_fiyat, f4_fiyat) Then
+                        Insert_Row(tarihOzel, StokId, f1)
                     End If
                 End If
 
@@ -282,7 +282,7 @@ Public Class Frm_Update
         Dim Stok_Fiyat4 As Decimal = 0
         Dim Stok_Fiyat5 As Decimal = 0
 
-        Dim Kayit_Yok As Boolean = False
+        Dim Farkli As Boolean = False
 
         ' Columns are read by position: 0 is the name, 1 the price, and 3, 4 and 5 further prices;
         ' column 2 is not compared. Only 3 to 5 may be null; a null in 0 or 1 throws.
@@ -307,24 +307,24 @@ Public Class Frm_Update
             End If
 
             If Not Stok_Ad = stokad Then
-                Kayit_Yok = True
+                Farkli = True
             End If
             If Not Stok_Fiyat = fiyat Then
-                Kayit_Yok = True
+                Farkli = True
             End If
             If Not Stok_Fiyat2 = depoFiyat Then
-                Kayit_Yok = True
+                Farkli = True
             End If
             If Not Stok_Fiyat4 = fiyat2 Then
-                Kayit_Yok = True
+                Farkli = True
             End If
             If Not Stok_Fiyat5 = depoFiyat2 Then
-                Kayit_Yok = True
+                Farkli = True
             End If
         Else
-            Kayit_Yok = True
+            Farkli = True
         End If
-        Return Kayit_Yok
+        Return Farkli
     End Function
 
     ''' <summary>
@@ -349,7 +349,7 @@ Public Class Frm_Update
     End Sub
 
     Private Shared NI As NumberFormatInfo = Nothing
-    Private Function FCnv(ByVal fiyat As Decimal) As Decimal
+    Private Function FiyatCevir(ByVal fiyat As Decimal) As Decimal
         Dim cult As CultureInfo = CultureInfo.InstalledUICulture
         NI = DirectCast(cult.NumberFormat.Clone(), NumberFormatInfo)
         Dim prc As String = fiyat
@@ -456,7 +456,7 @@ Public Class Frm_Update
                     Dim db_anagrupad As String
                     Dim db_altgrupad As String
                     Dim db_altgrupkod As String
-                    Dim db_refyonkod As String
+                    Dim db_reyonkod As String
                     Dim db_reyonad As String
                     Dim db_fiyat1Doviz As String
                     Dim db_fiyat2Doviz As String
@@ -490,7 +490,7 @@ Public Class Frm_Update
                     db_anagrupad = ""
                     db_altgrupad = ""
                     db_altgrupkod = ""
-                    db_refyonkod = ""
+                    db_reyonkod = ""
                     db_reyonad = ""
                     ' These String variables receive numbers, so they hold text such as "0" and
                     ' are passed through VarChar parameters as text.
@@ -568,7 +568,7 @@ Public Class Frm_Update
                         End If
 
                         If Not WorkData.Tables("STOK").Rows(s)("ryn_kod") Is DBNull.Value Then
-                            db_refyonkod = WorkData.Tables("STOK").Rows(s)("ryn_kod")
+                            db_reyonkod = WorkData.Tables("STOK").Rows(s)("ryn_kod")
                         End If
 
                         If Not WorkData.Tables("STOK").Rows(s)("ryn_ismi") Is DBNull.Value Then
@@ -767,7 +767,7 @@ Public Class Frm_Update
                             cmd.Parameters("@anagrupad").Value = db_anagrupad
                             cmd.Parameters("@altgrupad").Value = db_altgrupad
                             cmd.Parameters("@altgrupkod").Value = db_altgrupkod
-                            cmd.Parameters("@reyonkod").Value = db_refyonkod
+                            cmd.Parameters("@reyonkod").Value = db_reyonkod
                             cmd.Parameters("@reyonad").Value = db_reyonad
                             cmd.Parameters("@genelfiyat1").Value = db_Genelfiyat1
                             cmd.Parameters("@genelfiyat2").Value = db_Genelfiyat2
