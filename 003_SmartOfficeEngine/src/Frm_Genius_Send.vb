@@ -61,21 +61,20 @@ Partial Public Class Frm_Genius_Send
     End Sub
 
     Private Function Opa_Bul() As String
-        Dim s As String = "c:\genius\office\geniusopa.exe"
+        Dim opaYolu As String = "c:\genius\office\geniusopa.exe"
         Dim sonuc As String
 
-        If File.Exists(s) = False Then
+        If File.Exists(opaYolu) = False Then
             If System.IO.File.Exists("c:\genius\office\geniusopa.exe") = True Then
-                s = "c:\genius\office\geniusopa.exe"
+                opaYolu = "c:\genius\office\geniusopa.exe"
                 GoTo son
             End If
             sonuc = MsgBox("GenisOpa.exe Bulunamadı.Tüm Dizinlerde arama yapmak istermisiniz ?", MsgBoxStyle.YesNo)
 
             If sonuc = vbYes Then
                 Cursor.Current = Cursors.WaitCursor
-                Dim b As New Cls_File_Search
-                Dim Dt As DataTable = New DataTable
-                Dt = b.Dosya_Bul("geniusopa.exe", True)
+                Dim arama As New Cls_File_Search
+                Dim Dt As DataTable = arama.Dosya_Bul("geniusopa.exe", True)
                 Dim dosya As String = ""
                 If Dt.Rows.Count > 0 Then
                     dosya = Dt.Rows(0)(0)
@@ -85,14 +84,14 @@ Partial Public Class Frm_Genius_Send
 
                 sonuc = MsgBox(dosya & "  Bulundu.Kullanmak İstermisiniz ?", MsgBoxStyle.YesNo)
                 If sonuc = vbYes Then
-                    s = dosya
+                    opaYolu = dosya
                 End If
 
 
             End If
         End If
 son:
-        Return s
+        Return opaYolu
     End Function
 
     Public Function GeniusOpa_Run() As Boolean
@@ -178,8 +177,6 @@ son:
         p.StartInfo.RedirectStandardError = True
         p.StartInfo.RedirectStandardOutput = True
         p.StartInfo.UseShellExecute = False
-        p.StartInfo.UseShellExecute = False
-        p.StartInfo.RedirectStandardOutput = True
         p.StartInfo.WorkingDirectory = path
         ' Process.Start does not look in WorkingDirectory, so the batch file is named with its folder.
         p.StartInfo.FileName = path & "\degisenler.bat"
@@ -256,12 +253,9 @@ son:
         End If
 
 
-        Dim s As String
-
         If Opa_Path <> "" Then
             Dim dosyabilgis As New FileInfo(Opa_Path)
         End If
-        s = Kasa_Dosya
         If BgWorker.CancellationPending = True Then
             Exit Sub
         End If
@@ -279,18 +273,18 @@ son:
         End If
         Select Case Islem_Tipi
             Case 0
-                Gonderilenler = geniusurunaktar.Stok_Karti(s, tarih, Depo_No, 1, zaman, stok_tipi)
+                Gonderilenler = geniusurunaktar.Stok_Karti(Kasa_Dosya, tarih, Depo_No, 1, zaman, stok_tipi)
                 GonderilenKayitSayisi = Gonderilenler.Rows.Count
             Case 1
-                geniusurunaktar.musterikart(s, tarih, Depo_No, zaman)
+                geniusurunaktar.musterikart(Kasa_Dosya, tarih, Depo_No, zaman)
             Case 2
-                geniusurunaktar.anagrup_kart(s, tarih, Depo_No, zaman)
+                geniusurunaktar.anagrup_kart(Kasa_Dosya, tarih, Depo_No, zaman)
             Case 3
-                geniusurunaktar.altgrup_kart(s, tarih, Depo_No, zaman)
+                geniusurunaktar.altgrup_kart(Kasa_Dosya, tarih, Depo_No, zaman)
 
         End Select
     End Sub
-    Private Sub Frm_Genius_Export_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Frm_Genius_Send_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dte_Start.Value = Now
 
         ' Asenkron is a String property over a Boolean field, so this comparison goes through
