@@ -68,7 +68,6 @@ Public Class Frm_CashSend
 
     End Sub
     Public Sub dowork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker.DoWork
-        Dim args As String() = e.Argument
         Stock_Exports()
     End Sub
 
@@ -151,8 +150,8 @@ Public Class Frm_CashSend
             Dim SatFiyat As Decimal = 0
             Dim PeskFiyat2 As Decimal = 0
             Dim SatFiyat2 As Decimal = 0
-            Dim FiyatFark1 As Decimal = 0
-            Dim FiyatFark2 As Decimal = 0
+            Dim Fiyat1 As Decimal = 0
+            Dim Fiyat2 As Decimal = 0
             Dim barkodicerik As Integer = 0
             Dim BirimKatsayi As Integer = 1
             Dim StokGrup As String = ""
@@ -160,7 +159,7 @@ Public Class Frm_CashSend
             Dim FiyatString2 As String = ""
             Dim kisim1 As Integer = 0
             Dim kisim2 As Integer = 0
-            Dim SiraString As String = ""
+            Dim KatsayiString As String = ""
 
             Dim KdvOrani As Integer = 0
             Dim BirimAdString As String = "AD"
@@ -182,8 +181,8 @@ Public Class Frm_CashSend
                 If Not IsDBNull(Tbl.Rows(i)("genelfiyat2")) Then PeskFiyat2 = Tbl.Rows(i)("genelfiyat2") Else PeskFiyat2 = 0
                 If Not IsDBNull(Tbl.Rows(i)("depofiyat2")) Then SatFiyat2 = Tbl.Rows(i)("depofiyat2") Else SatFiyat2 = 0
                 ' A depot price of zero or less falls back to the general price.
-                If SatFiyat <= 0 Then FiyatFark1 = PeskFiyat Else FiyatFark1 = SatFiyat
-                If SatFiyat2 <= 0 Then FiyatFark2 = PeskFiyat2 Else FiyatFark2 = SatFiyat2
+                If SatFiyat <= 0 Then Fiyat1 = PeskFiyat Else Fiyat1 = SatFiyat
+                If SatFiyat2 <= 0 Then Fiyat2 = PeskFiyat2 Else Fiyat2 = SatFiyat2
 
                 If Not IsDBNull(Tbl.Rows(i)("barkodicerik")) Then barkodicerik = Tbl.Rows(i)("barkodicerik") Else barkodicerik = 0
                 If Not IsDBNull(Tbl.Rows(i)("birim1katsayi")) Then BirimKatsayi = Tbl.Rows(i)("birim1katsayi") Else BirimKatsayi = 1
@@ -214,17 +213,17 @@ Public Class Frm_CashSend
                 If BirimKatsayi <= 0 Then BirimKatsayi = 1
                 ' Example: 1 gives "001". Above 999 the text is four digits and the line fails the
                 ' length check.
-                SiraString = Format(BirimKatsayi, "000")
+                KatsayiString = Format(BirimKatsayi, "000")
 
                 If Stokad.Length < 20 Then Stokad = Stokad & Space(20 - Stokad.Length) Else : Stokad = Mid(Stokad, 1, 20)
                 ' Drops the decimal separator, whichever culture is current, and left-pads with
                 ' zeros. For example, 12.5 gives "012.50", then "01250", then "000001250".
-                FiyatString = Format(FiyatFark1, "0##.00")
+                FiyatString = Format(Fiyat1, "0##.00")
                 FiyatString = FiyatString.Replace(",", "")
                 FiyatString = FiyatString.Replace(".", "")
                 FiyatString = Sifir(9 - FiyatString.Length) + FiyatString
 
-                FiyatString2 = Format(FiyatFark2, "0##.00")
+                FiyatString2 = Format(Fiyat2, "0##.00")
                 FiyatString2 = FiyatString2.Replace(",", "")
                 FiyatString2 = FiyatString2.Replace(".", "")
                 FiyatString2 = Sifir(12 - FiyatString2.Length) + FiyatString2
@@ -233,7 +232,7 @@ Public Class Frm_CashSend
                 ' Field widths in order: 3 spaces, barcode 13, group 4, kisim1 and kisim2 1 each,
                 ' "0", rate, "00", unit 2, factor 3, "00000", name 20, second price 12, space,
                 ' first price 9.
-                Satir = "   " & barkod & StokGrup & kisim1 & kisim2 & "0" & KdvOrani & "00" & BirimAdString & SiraString & "00000" & Stokad & FiyatString2 & " " & FiyatString
+                Satir = "   " & barkod & StokGrup & kisim1 & kisim2 & "0" & KdvOrani & "00" & BirimAdString & KatsayiString & "00000" & Stokad & FiyatString2 & " " & FiyatString
                 ' Every field is fixed width except KdvOrani, so only a one-digit rate gives 78
                 ' characters. A rate such as 18 gives 79 and throws, which aborts the whole export
                 ' in the Catch below.

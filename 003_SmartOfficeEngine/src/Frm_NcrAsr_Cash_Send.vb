@@ -129,8 +129,6 @@ Public Class Frm_NcrAsr_Cash_Send
             Stoklar_C.Close()
 
             Dim barkod As String = ""
-            Dim bbarkod As String = ""
-            Dim Stoklar_S As Integer = 0
             Dim genelfiyat1 As Decimal = 0
             Dim depofiyat1 As Decimal = 0
             Dim genelfiyat2 As Decimal = 0
@@ -139,13 +137,12 @@ Public Class Frm_NcrAsr_Cash_Send
             Dim fiyat2 As Decimal = 0
             Dim barkodicerik As Integer = 0
             Dim katsayi As Integer = 1
-            Dim miktar As String = ""
             Dim birimad As String = "AD"
             Dim anagrupkod As String = ""
             Dim tartilabilir As Integer = 0
             Dim KdvKod As Integer = 0
             Dim K1 As Integer = 0
-            Dim K2 As String = ""
+            Dim katsayiString As String = ""
             Dim stokad As String = ""
             Dim f1 As String = ""
             Dim f2 As String = ""
@@ -266,7 +263,7 @@ Public Class Frm_NcrAsr_Cash_Send
 
 
                 ' The factor is written as 4 digits, e.g. 6 becomes "0006".
-                K2 = Format(katsayi, "0000")
+                katsayiString = Format(katsayi, "0000")
 
                 If stokad.Length < 20 Then
                     stokad = stokad & Space(20 - stokad.Length)
@@ -289,7 +286,7 @@ Public Class Frm_NcrAsr_Cash_Send
                 ' Fixed 78-character record: 3 spaces, barcode 13, group 4, weighable flag 1, K1
                 ' 1, "0", VAT code 1, "00", unit 2, factor 4, "0000", name 20, "00000", second
                 ' price 8, "3", first price 8.
-                Yazilan_Satir = "   " & barkod & anagrupkod & tartilabilir & K1 & "0" & KdvKod & "00" & birimad & K2 & "0000" & stokad & "00000" & f2 & "3" & f1
+                Yazilan_Satir = "   " & barkod & anagrupkod & tartilabilir & K1 & "0" & KdvKod & "00" & birimad & katsayiString & "0000" & stokad & "00000" & f2 & "3" & f1
 
                 ' Any field off its width breaks the length, e.g. a VAT code of 10 or more, a
                 ' factor above 9999 or a price of 1,000,000 or more. The export then stops at that
