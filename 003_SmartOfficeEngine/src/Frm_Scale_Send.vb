@@ -805,8 +805,8 @@ Public Class Frm_Scale_Send
             Dim stokad As String = ""
             Dim fiyatinttip As String = ""
             Dim fiyat As Decimal = 0
-            Dim depoicin As String = ""
-            Dim onekuzeyengeli As String = ""
+            Dim adAlani As String = ""
+            Dim anahtar As String = ""
             Dim fiyatstr As String = ""
 
             ' The surrounding Try covers the whole loop, so one bad row ends the export and the
@@ -821,11 +821,11 @@ Public Class Frm_Scale_Send
 
                 stokad = Tera("stokad")
                 If Not fiyatinttip = "" Then
-                    depoicin = fiyatinttip
+                    adAlani = fiyatinttip
                 Else
-                    depoicin = stokad
+                    adAlani = stokad
                 End If
-                onekuzeyengeli = Microsoft.VisualBasic.Right(barkod, 5)
+                anahtar = Microsoft.VisualBasic.Right(barkod, 5)
 
                 If Tera("depofiyat1") IsNot DBNull.Value Then
                     If Tera("depofiyat1") > 0 Then
@@ -858,15 +858,15 @@ Public Class Frm_Scale_Send
                         barkod = barkod + "0"
                     Next
                 End If
-                If onekuzeyengeli.Length < 5 Then
-                    For i As Integer = 1 To 5 - onekuzeyengeli.Length
-                        onekuzeyengeli = "0" & onekuzeyengeli
+                If anahtar.Length < 5 Then
+                    For i As Integer = 1 To 5 - anahtar.Length
+                        anahtar = "0" & anahtar
                     Next
                 End If
                 ' Each product gives two lines sharing the 5-character key. The first carries
                 ' price and barcode, the second the name.
-                str_Writer.WriteLine("WHFA" & onekuzeyengeli & vbTab & "B" & fiyatstr & vbTab & "C17" & vbTab & "E5" & vbTab & "F" & barkod & "1" & vbTab & "G997" & vbTab & "H000" & vbTab & "K000" & vbTab & "Q7400" & vbTab)
-                str_Writer.WriteLine("WHHA" & onekuzeyengeli & vbTab & "B1" & vbTab & "C7" & vbTab & "D" & depoicin & vbTab)
+                str_Writer.WriteLine("WHFA" & anahtar & vbTab & "B" & fiyatstr & vbTab & "C17" & vbTab & "E5" & vbTab & "F" & barkod & "1" & vbTab & "G997" & vbTab & "H000" & vbTab & "K000" & vbTab & "Q7400" & vbTab)
+                str_Writer.WriteLine("WHHA" & anahtar & vbTab & "B1" & vbTab & "C7" & vbTab & "D" & adAlani & vbTab)
 
                 bgworker.ReportProgress(Prg_Percent, 0)
                 Prg_Percent += 1
@@ -940,8 +940,7 @@ Public Class Frm_Scale_Send
             Dim stokad As String = ""
             Dim fiyat As Decimal = 0
             Dim fiyatstr As String = ""
-            Dim adim As String = ""
-            Dim depoicin As String = ""
+            Dim adAlani As String = ""
 
             While Tera.Read
                 If bgworker.CancellationPending = True Then
@@ -950,13 +949,13 @@ Public Class Frm_Scale_Send
                 barkod = Mid(Tera("barkod"), 1, 7)
 
                 stokad = Tera("stokad")
-                depoicin = stokad
+                adAlani = stokad
 
                 ' The name is cut or space-padded to exactly 18 characters.
-                If depoicin.Length > 18 Then
-                    depoicin = depoicin.Substring(0, 18)
+                If adAlani.Length > 18 Then
+                    adAlani = adAlani.Substring(0, 18)
                 Else
-                    depoicin = depoicin.PadRight(18, " "c)
+                    adAlani = adAlani.PadRight(18, " "c)
                 End If
 
                 If Tera("depofiyat1") IsNot DBNull.Value Then
@@ -979,7 +978,7 @@ Public Class Frm_Scale_Send
                 fiyatstr = fiyatstr.Replace(",", "")
                 fiyatstr = fiyatstr.Trim
 
-                str_Writer.WriteLine("00000000" & barkod & "00000000" & "003" & fiyatstr.PadLeft(10, "0"c) & depoicin & "0010103000000000")
+                str_Writer.WriteLine("00000000" & barkod & "00000000" & "003" & fiyatstr.PadLeft(10, "0"c) & adAlani & "0010103000000000")
 
                 bgworker.ReportProgress(Prg_Percent, 0)
                 Prg_Percent += 1
