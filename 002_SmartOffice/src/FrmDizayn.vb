@@ -4,8 +4,6 @@ Imports FastReport.Data
 Imports FastReport.Design
 Imports System.Windows.Forms
 Imports System.IO
-Imports SmartOfficeEngine.BLL.IsYeri
-Imports SmartOfficeEngine.DTO.IsYeri
 
 ''' <summary>
 ''' Designer window for one document type's print layout, chosen through FormType before the form is

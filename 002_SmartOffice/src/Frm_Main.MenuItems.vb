@@ -1,12 +1,9 @@
-Imports DevExpress.Utils.Menu
 Imports System
 Imports SmartOfficeEngine
-Imports SmartOfficeEngine.Database_Engine
 Imports System.Data.SqlClient
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraEditors.Controls
 Imports System.Data.OleDb
-Imports SmartOfficeEngine.SmartSharedDatabase
 Imports System.Data.Odbc
 Imports System.Collections.Generic
 Imports System.Threading

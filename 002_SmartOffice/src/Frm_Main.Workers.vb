@@ -1,6 +1,5 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid.Columns
-Imports DevExpress.Data
 Imports SmartOfficeEngine
 Imports System.IO
 Imports DevExpress.XtraBars

@@ -2,13 +2,9 @@ Imports System.IO
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports DevExpress.XtraEditors
-Imports DevExpress.Utils.Menu
 Imports DevExpress.XtraBars
-Imports DevExpress.XtraLayout
 Imports DevExpress.XtraGrid
-Imports DevExpress.Persistent
 Imports DevExpress.Utils
-Imports DevExpress.Skins
 Imports DevExpress.LookAndFeel
 Imports DevExpress.XtraEditors.Controls
 
