@@ -318,7 +318,7 @@ Public Class PosTests
                                    Next
                                End Sub
             t.Start()
-            GetType(Frm_Main).GetMethod("BarButtonItem14_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
+            GetType(Frm_Main).GetMethod("btnKasayaBilgiGonder_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
         End Using
         Return metin
     End Function

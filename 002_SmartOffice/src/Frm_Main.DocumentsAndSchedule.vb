@@ -100,7 +100,7 @@ Partial Public Class Frm_Main
         devamEt = False
         BilgiAl(True)
         If devamEt Then
-            BarButtonItem14_ItemClick(Nothing, Nothing)
+            btnKasayaBilgiGonder_ItemClick(Nothing, Nothing)
             KasaTeraziDurumGuncelle(1, 0, "")
             AsenkronTeraziyeBilgiGonder(tumBilgi, tarih)
         End If

@@ -75,7 +75,7 @@ Partial Public Class Frm_Main
 
 #Region "Bilgileri Main Programdan Aliyoruz (DataSetten)"
 
-    Private Sub BarButtonItem2_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMerkezdenBilgiAlimi.ItemClick
+    Private Sub btnMerkezdenBilgiAlimi_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnMerkezdenBilgiAlimi.ItemClick
         BilgiAl()
     End Sub
 
@@ -276,9 +276,9 @@ Partial Public Class Frm_Main
 
 #Region "Bilgileri Kasa Programina Gonder"
 
-    Private Sub BarButtonItem3_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnKasalaraBilgiGonderimi.ItemClick
-        ' Register sending is handled by the BarButtonItem14 handler.
-        BarButtonItem14_ItemClick(sender, e)
+    Private Sub btnKasalaraBilgiGonderimi_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnKasalaraBilgiGonderimi.ItemClick
+        ' Register sending is handled by the btnKasayaBilgiGonder handler.
+        btnKasayaBilgiGonder_ItemClick(sender, e)
     End Sub
 
     ''' <summary>
@@ -440,7 +440,7 @@ Partial Public Class Frm_Main
 #End Region
 
 #Region "Bilgileri Teraziye Gonder"
-    Private Sub BarButtonItem4_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnTeraziyeBilgiGonderimi.ItemClick
+    Private Sub btnTeraziyeBilgiGonderimi_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnTeraziyeBilgiGonderimi.ItemClick
         Dim newf As List(Of SerializeParmss.TeraziTanim)
 
         BinarySerialization.DosyaAdi = "Terazi.bin"

@@ -183,7 +183,7 @@ Partial Public Class Frm_Main
         End If
     End Sub
 
-    Private Sub BarButtonItem5_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnEtiketBasimi.ItemClick
+    Private Sub btnEtiketBasimi_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnEtiketBasimi.ItemClick
         EtiketBasim()
     End Sub
     Private Sub EtiketBasim()
@@ -205,7 +205,7 @@ Partial Public Class Frm_Main
 
     End Sub
 
-    Private Sub BarButtonItem7_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisGonderimi.ItemClick
+    Private Sub btnSatisGonderimi_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisGonderimi.ItemClick
         SatisGonder()
 
     End Sub
@@ -358,7 +358,7 @@ Partial Public Class Frm_Main
         End Using
     End Sub
 
-    Private Sub BarButtonItem8_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnGenelTanimlar.ItemClick
+    Private Sub btnGenelTanimlar_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnGenelTanimlar.ItemClick
         Ayarlar()
     End Sub
     Private Sub Ayarlar()
@@ -398,7 +398,7 @@ Partial Public Class Frm_Main
         End If
     End Sub
 
-    Private Sub BarButtonItem11_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisRaporu.ItemClick
+    Private Sub btnSatisRaporu_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisRaporu.ItemClick
         SatisRaporu()
     End Sub
     Private Sub SatisRaporu()
@@ -408,7 +408,7 @@ Partial Public Class Frm_Main
             _frm.WindowState = FormWindowState.Normal
             _frm.ShowDialog(Me)
     End Sub
-    Private Sub BarButtonItem12_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSiparisTahminRaporu.ItemClick
+    Private Sub btnSiparisTahminRaporu_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSiparisTahminRaporu.ItemClick
         Dim _frm As New frmSiparisTahmin
         _frm.StartPosition = FormStartPosition.CenterScreen
         _frm.WindowState = FormWindowState.Normal
@@ -416,17 +416,17 @@ Partial Public Class Frm_Main
 
     End Sub
 
-    Private Sub BarButtonItem9_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnBilgiAl.ItemClick
+    Private Sub btnBilgiAl_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnBilgiAl.ItemClick
 
         BilgiAl()
     End Sub
 
-    Private Sub BarButtonItem13_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisGonder.ItemClick
+    Private Sub btnSatisGonder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnSatisGonder.ItemClick
 
         SatisGonder()
     End Sub
 
-    Private Sub BarButtonItem14_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnKasayaBilgiGonder.ItemClick
+    Private Sub btnKasayaBilgiGonder_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnKasayaBilgiGonder.ItemClick
         ' Deserialize reads whichever file DosyaAdi names, so this must be set right before the
         ' call. Scales use "Terazi.bin".
         BinarySerialization.DosyaAdi = "Kasa.bin"
@@ -492,12 +492,12 @@ Partial Public Class Frm_Main
 
     End Sub
 
-    Private Sub BarButtonItem15_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnTeraziyeBilgiGonder.ItemClick
-        ' The scale button reuses the BarButtonItem4 handler.
-        BarButtonItem4_ItemClick(sender, e)
+    Private Sub btnTeraziyeBilgiGonder_ItemClick(sender As System.Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnTeraziyeBilgiGonder.ItemClick
+        ' The scale button reuses the btnTeraziyeBilgiGonderimi handler.
+        btnTeraziyeBilgiGonderimi_ItemClick(sender, e)
     End Sub
 
-    Private Sub BarButtonItem16_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnEtiketBasAnaEkran.ItemClick
+    Private Sub btnEtiketBasAnaEkran_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnEtiketBasAnaEkran.ItemClick
         EtiketBasim()
     End Sub
 
@@ -509,7 +509,7 @@ Partial Public Class Frm_Main
         Ayarlar()
     End Sub
 
-    Private Sub BarButtonItem19_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnAlisIrsaliyeListesi.ItemClick
+    Private Sub btnAlisIrsaliyeListesi_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnAlisIrsaliyeListesi.ItemClick
         Dim Frmrapor As New Frm_Rapor1
         Frmrapor.StartPosition = FormStartPosition.CenterScreen
         Frmrapor.WindowState = FormWindowState.Normal

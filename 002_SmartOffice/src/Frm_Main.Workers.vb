@@ -9,13 +9,13 @@ Imports System.ComponentModel
 Partial Public Class Frm_Main
     Inherits DevExpress.XtraEditors.XtraForm
 
-	Private Sub dowrok(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker.DoWork
+	Private Sub bgworker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker.DoWork
 		Mdl_Main.CompactDB()
 	End Sub
-	Private Sub complete(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker.RunWorkerCompleted
+	Private Sub bgworker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker.RunWorkerCompleted
 		BarStaticItem1.Caption = "İşlem Tamamlandı"
 	End Sub
-	Private Sub report2(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgworker2.ProgressChanged
+	Private Sub bgworker2_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgworker2.ProgressChanged
 		Select Case e.ProgressPercentage
 			Case 1
 				BarStaticItem1.Caption = "Günlük Kur Bilgilerini Aktarıyor Lütfen Bekleyiniz..."
@@ -29,7 +29,7 @@ Partial Public Class Frm_Main
 				BarStaticItem1.Caption = "Stok Barkod Kayıtlarını Aktarıyor Lütfen Bekleyiniz..."
 		End Select
 	End Sub
-	Private Sub dowrok2(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker2.DoWork
+	Private Sub bgworker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgworker2.DoWork
 		Try
 			' Every exception is caught here and shown; the run is then marked cancelled, so the
 			' completed handler opens no update dialog after a failed read.
@@ -69,7 +69,7 @@ Partial Public Class Frm_Main
 
 			If Mdl_Main.CalismaSekli = Mdl_Main.CalismaTipi.Dosya Then
 
-				' Progress 50 and 100 have no case in report2, so the status caption stays as it
+				' Progress 50 and 100 have no case in bgworker2_ProgressChanged, so the status caption stays as it
 				' was.
 				bgworker2.ReportProgress(50)
 				Dim tar As DataTable()
@@ -165,7 +165,7 @@ Partial Public Class Frm_Main
 		End Try
 	End Sub
 
-	Private Sub complete2(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker2.RunWorkerCompleted
+	Private Sub bgworker2_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgworker2.RunWorkerCompleted
 		If e.Cancelled Then
 			BarStaticItem1.Caption = "İşlem Tamamlandı"
 			Return
