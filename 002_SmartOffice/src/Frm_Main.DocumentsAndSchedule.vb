@@ -151,26 +151,26 @@ Partial Public Class Frm_Main
         Dim CariGonder = New KasaCariSend()
         ' DosyaAdi must be set before Deserialize, because it chooses which file is read.
         BinarySerialization.DosyaAdi = "Kasa.bin"
-        Dim arr As List(Of SerializeParms.KasaTanim) = DirectCast(BinarySerialization.Deserialize(), List(Of SerializeParms.KasaTanim))
+        Dim KayitliKasalar As List(Of SerializeParms.KasaTanim) = DirectCast(BinarySerialization.Deserialize(), List(Of SerializeParms.KasaTanim))
         ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
-        If arr Is Nothing Then arr = New List(Of SerializeParms.KasaTanim)
+        If KayitliKasalar Is Nothing Then KayitliKasalar = New List(Of SerializeParms.KasaTanim)
         Dim msText As String = ""
-        If arr.Count > 0 Then
+        If KayitliKasalar.Count > 0 Then
             Try
                 Me.Cursor = Cursors.WaitCursor
-                For i As Integer = 0 To arr.Count - 1
+                For i As Integer = 0 To KayitliKasalar.Count - 1
                     Dim PCount As Integer
                     ' Kasa_Tipi, Kasa_yolu and Kasa_Kod are shared fields. Each pass overwrites
                     ' them, so they keep the last till's values afterwards.
-                    Kasa_Tipi = arr(i).KasaTipi
+                    Kasa_Tipi = KayitliKasalar(i).KasaTipi
                     ' Only Inter tills get customer records. Other till types are skipped without
                     ' a message.
                     Select Case Kasa_Tipi
                         Case KasaTipi.Inter
-                            Kasa_yolu = arr(i).StokYolu
-                            Kasa_Kod = arr(i).KasaNo
+                            Kasa_yolu = KayitliKasalar(i).StokYolu
+                            Kasa_Kod = KayitliKasalar(i).KasaNo
                             CariGonder.Cnn_String = Local_Database_Name
-                            CariGonder.Path = Kasa_yolu : CariGonder.Poskon = arr(i).SatisYolu
+                            CariGonder.Path = Kasa_yolu : CariGonder.Poskon = KayitliKasalar(i).SatisYolu
                             PCount = CariGonder.Cari_Exports()
                             If PCount > 0 Then msText &= $"{Kasa_Kod} No'lu Kasaya Gönderilen Cari Kayıt Sayısı {PCount} {Environment.NewLine}"
                     End Select

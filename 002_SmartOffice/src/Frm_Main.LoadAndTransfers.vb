@@ -113,26 +113,26 @@ Partial Public Class Frm_Main
             If CalismaSekli = CalismaTipi.Dosya Then
                 bgworker2.WorkerReportsProgress = True
                 bgworker2.ReportProgress(50)
-                Dim Array As DataTable() = Bilgi.GeniusRead
+                Dim tablolar As DataTable() = Bilgi.GeniusRead
                 ' All four slots are Nothing when there is no import file; otherwise indexes 0 to
                 ' 3 are renamed.
-                If Array(0) IsNot Nothing Then
-                    Array(0).TableName = "STOK"
-                    Array(1).TableName = "HISTORY"
-                    Array(2).TableName = "BARKOD"
-                    Array(3).TableName = "CARI"
-                    dsx.Tables.AddRange(Array)
+                If tablolar(0) IsNot Nothing Then
+                    tablolar(0).TableName = "STOK"
+                    tablolar(1).TableName = "HISTORY"
+                    tablolar(2).TableName = "BARKOD"
+                    tablolar(3).TableName = "CARI"
+                    dsx.Tables.AddRange(tablolar)
                 End If
 
             ElseIf CalismaSekli = CalismaTipi.GeniusOpen Then
-                Dim Array As DataTable() = Bilgi.SurePos5000
-                ' Array(3) is renamed and added too, so it must not be Nothing either.
-                If Array(0) IsNot Nothing And Array(1) IsNot Nothing And Array(2) IsNot Nothing Then
-                    Array(0).TableName = "STOK"
-                    Array(1).TableName = "HISTORY"
-                    Array(2).TableName = "BARKOD"
-                    Array(3).TableName = "CARI"
-                    dsx.Tables.AddRange(Array)
+                Dim tablolar As DataTable() = Bilgi.SurePos5000
+                ' tablolar(3) is renamed and added too, so it must not be Nothing either.
+                If tablolar(0) IsNot Nothing And tablolar(1) IsNot Nothing And tablolar(2) IsNot Nothing Then
+                    tablolar(0).TableName = "STOK"
+                    tablolar(1).TableName = "HISTORY"
+                    tablolar(2).TableName = "BARKOD"
+                    tablolar(3).TableName = "CARI"
+                    dsx.Tables.AddRange(tablolar)
                 End If
             Else
 
@@ -441,24 +441,24 @@ Partial Public Class Frm_Main
 
 #Region "Bilgileri Teraziye Gonder"
     Private Sub btnTeraziyeBilgiGonderimi_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles btnTeraziyeBilgiGonderimi.ItemClick
-        Dim newf As List(Of SerializeParmss.TeraziTanim)
+        Dim KayitliTeraziler As List(Of SerializeParmss.TeraziTanim)
 
         BinarySerialization.DosyaAdi = "Terazi.bin"
-        newf = BinarySerialization.Deserialize
+        KayitliTeraziler = BinarySerialization.Deserialize
         ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
-        If newf Is Nothing Then newf = New List(Of SerializeParmss.TeraziTanim)
+        If KayitliTeraziler Is Nothing Then KayitliTeraziler = New List(Of SerializeParmss.TeraziTanim)
 
         ' Each scale in Terazi.bin is sent in turn, with TeraziTipi and Terazi_Yolu overwritten
         ' before each call. With no saved scales, the current module settings are used once.
-        If newf.Count > 0 Then
-            For i As Integer = 0 To newf.Count - 1
-                Mdl_Main.TeraziTipi = CType(newf(i).Tip, Mdl_Main.TeraziTip)
-                Mdl_Main.Terazi_Yolu = newf(i).DosyaYolu
+        If KayitliTeraziler.Count > 0 Then
+            For i As Integer = 0 To KayitliTeraziler.Count - 1
+                Mdl_Main.TeraziTipi = CType(KayitliTeraziler(i).Tip, Mdl_Main.TeraziTip)
+                Mdl_Main.Terazi_Yolu = KayitliTeraziler(i).DosyaYolu
                 TeraziyeBilgiGonder()
                 ' Each scale's helper program is started right after that scale's send, before the
                 ' next scale.
-                If File.Exists(newf(i).YardimciProgram) Then
-                    Process.Start(newf(i).YardimciProgram)
+                If File.Exists(KayitliTeraziler(i).YardimciProgram) Then
+                    Process.Start(KayitliTeraziler(i).YardimciProgram)
                 End If
             Next
         Else

@@ -232,8 +232,8 @@ Partial Public Class Frm_Main
                 cmd.CommandText = "SELECT ISNULL( COUNT(*),0) FROM AKTARIM WHERE  (MagazaNo = @depo) and (TeraziyeBilgiGonder=0)"
                 cmd.Connection = sqlConnection1
                 cmd.Parameters.AddWithValue("@depo", Depo_Kod)
-                Dim v As Integer = CInt(cmd.ExecuteScalar)
-                If v > 0 Then
+                Dim bekleyenSayisi As Integer = CInt(cmd.ExecuteScalar)
+                If bekleyenSayisi > 0 Then
                     If KayitliTeraziler.Count > 0 Then
                         Dim hata As Boolean
                         Try
@@ -434,8 +434,8 @@ Partial Public Class Frm_Main
         ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
         If KayitliKasalar Is Nothing Then KayitliKasalar = New List(Of SerializeParms.KasaTanim)
 
-        Dim z
-        z = True
+        Dim isCreateUrunDat
+        isCreateUrunDat = True
 
         If KayitliKasalar.Count > 0 Then
             ' An exception in a register's send is shown and the next register is sent; one in the
@@ -447,23 +447,23 @@ Partial Public Class Frm_Main
                     Kasa_Tipi = CInt(KayitliKasalar.Item(i).KasaTipi)
                     Kasa_yolu = KayitliKasalar.Item(i).StokYolu
                     Kasa_Kod = KayitliKasalar.Item(i).KasaNo
-                    ' z is True only when this register's stock path differs from the previous
+                    ' isCreateUrunDat is True only when this register's stock path differs from the previous
                     ' one's. For example, paths A, A, B give True, False, True, while A, B, A give
                     ' True each time, so list order matters.
                     If Kasa_yolu <> yeniyol Then
 
 
                         yeniyol = Kasa_yolu
-                        z = True
+                        isCreateUrunDat = True
                     Else
-                        z = False
+                        isCreateUrunDat = False
                     End If
 
                     ' The returned counts are summed so that a single log row covers all
                     ' registers. After a failed send the next register with this path writes the
                     ' stock file again.
                     Try
-                        toplamkayit += KasayaBilgiGonder(KayitliKasalar.Item(i).YardimciProgram, z)
+                        toplamkayit += KasayaBilgiGonder(KayitliKasalar.Item(i).YardimciProgram, isCreateUrunDat)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                         yeniyol = ""
@@ -483,9 +483,9 @@ Partial Public Class Frm_Main
             End Try
 
         Else
-            ' With no saved registers, one send runs with an empty helper program and z True, and
+            ' With no saved registers, one send runs with an empty helper program and isCreateUrunDat True, and
             ' no log row is written.
-            KasayaBilgiGonder("", z)
+            KasayaBilgiGonder("", isCreateUrunDat)
 
         End If
 

@@ -72,30 +72,30 @@ Partial Public Class Frm_Main
 				' Progress 50 and 100 have no case in bgworker2_ProgressChanged, so the status caption stays as it
 				' was.
 				bgworker2.ReportProgress(50)
-				Dim tar As DataTable()
-				tar = Database.GeniusRead()
+				Dim tablolar As DataTable()
+				tablolar = Database.GeniusRead()
 				' All four slots are Nothing when there is no import file. Index 0 to 3 are
 				' otherwise taken as stock, history, barcode and customer tables, in that order.
-				If tar(0) IsNot Nothing Then
-					tar(0).TableName = "STOK"
-					tar(1).TableName = "HISTORY"
-					tar(2).TableName = "BARKOD"
-					tar(3).TableName = "CARI"
-					dsx.Tables.AddRange(tar)
+				If tablolar(0) IsNot Nothing Then
+					tablolar(0).TableName = "STOK"
+					tablolar(1).TableName = "HISTORY"
+					tablolar(2).TableName = "BARKOD"
+					tablolar(3).TableName = "CARI"
+					dsx.Tables.AddRange(tablolar)
 				End If
 				bgworker2.ReportProgress(100)
 
 			ElseIf Mdl_Main.CalismaSekli = Mdl_Main.CalismaTipi.GeniusOpen Then
 
 				bgworker2.ReportProgress(50)
-				Dim tar As DataTable()
-				tar = Database.SurePos5000()
-				If tar(0) IsNot Nothing And tar(1) IsNot Nothing And tar(2) IsNot Nothing Then
-					tar(0).TableName = "STOK"
-					tar(1).TableName = "HISTORY"
-					tar(2).TableName = "BARKOD"
-					tar(3).TableName = "CARI"
-					dsx.Tables.AddRange(tar)
+				Dim tablolar As DataTable()
+				tablolar = Database.SurePos5000()
+				If tablolar(0) IsNot Nothing And tablolar(1) IsNot Nothing And tablolar(2) IsNot Nothing Then
+					tablolar(0).TableName = "STOK"
+					tablolar(1).TableName = "HISTORY"
+					tablolar(2).TableName = "BARKOD"
+					tablolar(3).TableName = "CARI"
+					dsx.Tables.AddRange(tablolar)
 				End If
 				bgworker2.ReportProgress(100)
 			Else
