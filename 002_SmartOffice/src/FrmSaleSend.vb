@@ -94,8 +94,7 @@ Public Class FrmSaleSend
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim fileName As String = "Kasa.bin"
-        BinarySerialization.DosyaAdi = fileName
+        BinarySerialization.DosyaAdi = "Kasa.bin"
         Dim KasaList As List(Of SerializeParms.KasaTanim) = BinarySerialization.Deserialize()
         ' A Nothing result (no file saved yet) starts an empty list, as the settings forms do.
         If KasaList Is Nothing Then KasaList = New List(Of SerializeParms.KasaTanim)

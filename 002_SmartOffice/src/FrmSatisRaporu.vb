@@ -14,12 +14,8 @@ Public Class FrmSatisRaporu
 
         Dim StokAdi As String = TextBox1.Text
 
-        Dim str() As String = {DateTimePicker1.Value.Year, "-", DateTimePicker1.Value.Month, "-", DateTimePicker1.Value.Day, " 00:00:00"}
-
-        Dim BaslangıcTarih As String = String.Concat(str)
-        Dim str1() As String = {DateTimePicker2.Value.Year, "-", DateTimePicker2.Value.Month, "-", DateTimePicker2.Value.Day, " 23:59:59"}
-
-        Dim BitisTarih As String = String.Concat(str1)
+        Dim BaslangıcTarih As String = DateTimePicker1.Value.Year & "-" & DateTimePicker1.Value.Month & "-" & DateTimePicker1.Value.Day & " 00:00:00"
+        Dim BitisTarih As String = DateTimePicker2.Value.Year & "-" & DateTimePicker2.Value.Month & "-" & DateTimePicker2.Value.Day & " 23:59:59"
 
 
         Dim sb As New StringBuilder(5000)
@@ -73,13 +69,9 @@ Public Class FrmSatisRaporu
 
         Dim StokAdi As String = TextBox1.Text
 
-        Dim str() As String = {dteAna1.Value.Year, "-", dteAna1.Value.Month, "-", dteAna1.Value.Day, " 00:00:00"}
+        Dim BaslangıcTarih As String = dteAna1.Value.Year & "-" & dteAna1.Value.Month & "-" & dteAna1.Value.Day & " 00:00:00"
 
-        Dim BaslangıcTarih As String = String.Concat(str)
-
-        Dim str1() As String = {dteAna2.Value.Year, "-", dteAna2.Value.Month, "-", dteAna2.Value.Day, " 23:59:59"}
-
-        Dim BitisTarih As String = String.Concat(str1)
+        Dim BitisTarih As String = dteAna2.Value.Year & "-" & dteAna2.Value.Month & "-" & dteAna2.Value.Day & " 23:59:59"
 
 
         Dim Stringbuild As New StringBuilder
@@ -130,12 +122,9 @@ Public Class FrmSatisRaporu
 
 
 
-        Dim str() As String = {dteEncok1.Value.Year, "-", dteEncok1.Value.Month, "-", dteEncok1.Value.Day, " 00:00:00"}
-        Dim BaslangıcTarih As String = String.Concat(str)
+        Dim BaslangıcTarih As String = dteEncok1.Value.Year & "-" & dteEncok1.Value.Month & "-" & dteEncok1.Value.Day & " 00:00:00"
 
-        Dim str1() As String = {dteEncok2.Value.Year, "-", dteEncok2.Value.Month, "-", dteEncok2.Value.Day, " 23:59:59"}
-
-        Dim BitisTarih As String = String.Concat(str1)
+        Dim BitisTarih As String = dteEncok2.Value.Year & "-" & dteEncok2.Value.Month & "-" & dteEncok2.Value.Day & " 23:59:59"
 
         Dim Limit As Integer
         If Not Integer.TryParse(txtLimit.Text, Limit) Then
@@ -195,12 +184,9 @@ Public Class FrmSatisRaporu
 
     Private Sub btnDuranMallar_Click(sender As Object, e As EventArgs) Handles btnDuranMallar.Click
 
-        Dim str() As String = {dteDuran1.Value.Year, "-", dteDuran1.Value.Month, "-", dteDuran1.Value.Day, " 00:00:00"}
-        Dim BaslangıcTarih As String = String.Concat(str)
+        Dim BaslangıcTarih As String = dteDuran1.Value.Year & "-" & dteDuran1.Value.Month & "-" & dteDuran1.Value.Day & " 00:00:00"
 
-        Dim str1() As String = {dteDuran2.Value.Year, "-", dteDuran2.Value.Month, "-", dteDuran2.Value.Day, " 23:59:59"}
-
-        Dim BitisTarih As String = String.Concat(str1)
+        Dim BitisTarih As String = dteDuran2.Value.Year & "-" & dteDuran2.Value.Month & "-" & dteDuran2.Value.Day & " 23:59:59"
 
 
         Dim Stringbuild As New StringBuilder
