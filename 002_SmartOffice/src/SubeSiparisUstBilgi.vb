@@ -252,7 +252,7 @@ Public Class SubeSiparisUstBilgi
         Dim Frm As New FrmListe
 
         Try
-            Frm.ListeTipi = 2
+            Frm.ListeTipi = FrmListe.ListeTipleri.SorumlulukMerkezi
             If Frm.ShowDialog = Windows.Forms.DialogResult.Yes Then
                 If Not Frm.Tag = Nothing Then
                     ' Frm.Tag is expected to hold the code and the name separated by "æ".
