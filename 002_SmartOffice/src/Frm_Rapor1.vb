@@ -31,8 +31,8 @@ Public Class Frm_Rapor1
             Dim dep_list As DataTable
             dep_list = New DataTable
 
-            Dim temp As DataTable
-            temp = New DataTable
+            Dim siparisSatirlari As DataTable
+            siparisSatirlari = New DataTable
 
             db._Bilgi = Cls_Database.Tip.DepoListe
             dep_list = db.GetData()
@@ -41,8 +41,8 @@ Public Class Frm_Rapor1
             ' Midnight of the picked day, so the time part of the picker never narrows the match.
             db.Zaman = New DateTime(DateTimePicker1.Value.Year, DateTimePicker1.Value.Month, DateTimePicker1.Value.Day, 0, 0, 0)
             db._Bilgi = Cls_Database.Tip.SiparisHareket
-            temp = db.GetData()
-            temp.TableName = "RAPOR"
+            siparisSatirlari = db.GetData()
+            siparisSatirlari.TableName = "RAPOR"
 
             Dim veri_tablosu As DataTable
             veri_tablosu = New DataTable
@@ -59,16 +59,16 @@ Public Class Frm_Rapor1
             Dim j As Integer
             Dim k As Integer
             Dim vr As Boolean
-            Dim sto_no As Integer
+            Dim sutunNo As Integer
 
-            For j = 0 To temp.Rows.Count - 1
+            For j = 0 To siparisSatirlari.Rows.Count - 1
                 vr = False
 
                 For k = 0 To veri_tablosu.Rows.Count - 1
                     ' Linear search, first match wins. A repeated stock code and depot pair
                     ' overwrites the earlier quantity, so the last one is kept.
-                    If temp.Rows(j).Item("sto_kod") = veri_tablosu.Rows(k).Item(0) Then
-                        veri_tablosu.Rows(k).Item(temp.Rows(j).Item("dep_adi")) = temp.Rows(j).Item("miktar")
+                    If siparisSatirlari.Rows(j).Item("sto_kod") = veri_tablosu.Rows(k).Item(0) Then
+                        veri_tablosu.Rows(k).Item(siparisSatirlari.Rows(j).Item("dep_adi")) = siparisSatirlari.Rows(j).Item("miktar")
                         vr = True
                         Exit For
                     End If
@@ -77,10 +77,10 @@ Public Class Frm_Rapor1
                 If vr = False Then
                     ' New rows start with only code and name. Every depot cell stays DBNull until
                     ' a quantity is written.
-                    veri_tablosu.Rows.Add(temp.Rows(j).Item("sto_kod"), temp.Rows(j).Item("sto_isim"))
-                    For sto_no = 0 To veri_tablosu.Columns.Count - 1
-                        If temp.Rows(j).Item("dep_adi") = veri_tablosu.Columns(sto_no).Caption Then
-                            veri_tablosu.Rows(veri_tablosu.Rows.Count - 1).Item(sto_no) = temp.Rows(j).Item("miktar")
+                    veri_tablosu.Rows.Add(siparisSatirlari.Rows(j).Item("sto_kod"), siparisSatirlari.Rows(j).Item("sto_isim"))
+                    For sutunNo = 0 To veri_tablosu.Columns.Count - 1
+                        If siparisSatirlari.Rows(j).Item("dep_adi") = veri_tablosu.Columns(sutunNo).Caption Then
+                            veri_tablosu.Rows(veri_tablosu.Rows.Count - 1).Item(sutunNo) = siparisSatirlari.Rows(j).Item("miktar")
                             Exit For
                         End If
                     Next
@@ -90,11 +90,11 @@ Public Class Frm_Rapor1
 
             DataGridView1.DataSource = veri_tablosu
             DataGridView1.Font = New Font("Arial", 6.5, FontStyle.Regular)
-            Dim sto As Integer
+            Dim sutun As Integer
             ' Starts at 2 to skip the code and name columns. Only depot columns get the narrow
             ' width.
-            For sto = 2 To DataGridView1.Columns.Count - 1
-                DataGridView1.Columns(sto).Width = 30
+            For sutun = 2 To DataGridView1.Columns.Count - 1
+                DataGridView1.Columns(sutun).Width = 30
             Next
 
 

@@ -70,7 +70,7 @@ Public Class KasaCariSend
                 Dim IdxNo As New StreamWriter(Path & "\POSGENEL\CARINO.IDX", False, System.Text.Encoding.GetEncoding("ibm857"))
 
                 Dim sw As New StreamWriter(Path & "\POSGENEL\CARI.DAT", False, System.Text.Encoding.GetEncoding("ibm857"))
-                Dim x As String
+                Dim Satir As String
                 Dim index As String = 1
                 Dim DsIndex As New DataSet
                 DsIndex.Tables.Add("CARI")
@@ -91,15 +91,14 @@ Public Class KasaCariSend
                     End If
 
 
-                    Dim x2 As String = TurkceReplace(Rd.Item(2).ToString)
-                    Dim x3 As String
+                    Dim Unvan As String = TurkceReplace(Rd.Item(2).ToString)
 
                     If Not Rd.Item(3) Is DBNull.Value Then
-                        x3 = Rd.Item(3)
+                        Adres = Rd.Item(3)
                     Else
-                        x3 = ""
+                        Adres = ""
                     End If
-                    Adi = x2 & " " & x3
+                    Adi = Unvan & " " & Adres
 
                     If Len(Adi) < 80 Then
                         Adi = Adi & Space(80 - Len(Adi))
@@ -120,12 +119,12 @@ Public Class KasaCariSend
                     Iskonto = Format(Val(Rd.Item(6).ToString), "00")
 
                     DsIndex.Tables("CARI").Rows.Add(Kod, Format(Val(index), "000000"))
-                    x = "1" & CariKodu & Kod & Adi & VerginoVD & VerginoID & Iskonto & SatisFiyat & Space(20)
+                    Satir = "1" & CariKodu & Kod & Adi & VerginoVD & VerginoID & Iskonto & SatisFiyat & Space(20)
 
-                    x = x.Replace(vbCr, " ")
-                    x = x.Replace(vbLf, " ")
+                    Satir = Satir.Replace(vbCr, " ")
+                    Satir = Satir.Replace(vbLf, " ")
 
-                    sw.WriteLine(x)
+                    sw.WriteLine(Satir)
 
                     IdxNo.WriteLine(CariKodu & Format(Val(index), "000000"))
                     index += 1

@@ -83,7 +83,7 @@ Public Class frmSiparisTahmin
         DataGridView1.AutoResizeColumns()
     End Sub
 
-    Private Sub FrmSatisRaporu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSiparisTahmin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DateTimePicker1.Value = DateAdd(DateInterval.Day, -15, Now)
         DateTimePicker2.Value = Now
     End Sub
