@@ -505,7 +505,7 @@ Partial Public Class Frm_Main
         SatisRaporu()
     End Sub
 
-    Private Sub BarButtonItem17_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarLargeButtonItem17.ItemClick
+    Private Sub BarLargeButtonItem17_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarLargeButtonItem17.ItemClick
         Ayarlar()
     End Sub
 
