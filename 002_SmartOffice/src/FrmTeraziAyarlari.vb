@@ -13,7 +13,6 @@ Public Class FrmTeraziAyarlari
         yeniTeraziTanim.Tip = cmbTeraziTipi.SelectedIndex
         yeniTeraziTanim.DosyaYolu = txtDosyaYolu.Text
         yeniTeraziTanim.YardimciProgram = txtYardimciProgram.Text
-        yeniTeraziTanim.YardimciProgram = txtYardimciProgram.Text
         yeniTeraziTanim.IP = txtIp.Text
 
 
