@@ -244,6 +244,13 @@ namespace Yonetim.Tests
         }
 
         [Fact]
+        public void EvrakSil_RaporYokkenSonrakiKayitlariEngellemez()
+        {
+            Assert.True(new Tanim().EvrakSil(-1));
+            MagazaEkle();
+        }
+
+        [Fact]
         public void KasaRaporu_SatirlarsizKaydedilemezVeGeriAlinir()
         {
             MagazaInfo mgz = MagazaEkle();

@@ -25,7 +25,7 @@ class Engine
     readonly SqliteConnection db;
     readonly Dictionary<string, Routine> routines = new(StringComparer.OrdinalIgnoreCase);
     long lastCount, tranSeq;
-    bool inTran, quiet;
+    bool inTran, tranPending, quiet;
 
     public Engine(string name)
     {
@@ -81,9 +81,11 @@ class Engine
     }
 
     public void Close() { if (inTran) Exec("ROLLBACK"); db.Close(); }
-    public void Reset() { if (inTran) { Exec("ROLLBACK"); inTran = false; } }
-    public byte[] Begin() { Exec("BEGIN IMMEDIATE"); inTran = true; return BitConverter.GetBytes(++tranSeq); }
-    public byte[] End(bool commit) { if (inTran) Exec(commit ? "COMMIT" : "ROLLBACK"); inTran = false; return BitConverter.GetBytes(tranSeq); }
+    public void Reset() { if (inTran) { Exec("ROLLBACK"); inTran = false; } tranPending = false; }
+    /// <summary>As on SQL Server (READ COMMITTED), a transaction that has only read holds no lock: SQLite's
+    /// write lock is taken at its first statement that may write (Statement).</summary>
+    public byte[] Begin() { tranPending = true; return BitConverter.GetBytes(++tranSeq); }
+    public byte[] End(bool commit) { if (inTran) Exec(commit ? "COMMIT" : "ROLLBACK"); inTran = tranPending = false; return BitConverter.GetBytes(tranSeq); }
 
     // ---------------------------------------------------------------- lexing and splitting
 
@@ -202,6 +204,8 @@ class Engine
     {
         var k = st[0].T.ToUpperInvariant();
         if (Program.Verbose) Console.WriteLine("> " + string.Join(" ", st.Select(x => x.Src)));
+        if (tranPending && !(k is "SELECT" or "SET" or "USE" or "DECLARE" or "BEGIN" or "COMMIT" or "ROLLBACK"))
+        { Exec("BEGIN IMMEDIATE"); inTran = true; tranPending = false; }
         switch (k)
         {
             case "SET": case "USE": case "DECLARE": return true;
