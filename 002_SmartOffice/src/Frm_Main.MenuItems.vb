@@ -363,9 +363,7 @@ Partial Public Class Frm_Main
     End Sub
     Private Sub Ayarlar()
         Dim sifre As String = InputBox("Program Ayarlarına erişebilmek için şifreyi girmelisiniz !", "Şifreyi Giriniz")
-        ' The text must match the password A34 of Ayarlar.xml exactly, case included. Cancelling
-        ' the InputBox gives an empty string, which fails the check, as does a missing A34.
-        If sifre <> "" AndAlso sifre = AyarSifresi Then
+        If AyarSifresiDogru(sifre) Then
             Dim frmParam As New Frm_Parametre
             frmParam.StartPosition = FormStartPosition.CenterScreen
             frmParam.WindowState = FormWindowState.Normal

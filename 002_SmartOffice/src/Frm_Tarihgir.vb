@@ -42,7 +42,7 @@ Public Class Frm_Tarihgir
         ' enables the picker.
         If e.KeyCode = Keys.S Then
             Dim USERSIFRE = InputBox("Program Ayarlarına erişebilmek için şifreyi girmelisiniz !", "Şifreyi Giriniz", "")
-            If USERSIFRE <> "" AndAlso USERSIFRE = AyarSifresi Then
+            If AyarSifresiDogru(USERSIFRE) Then
                 DateTimePicker1.Enabled = True
                 DateTimePicker1.Focus()
             Else

@@ -132,6 +132,13 @@ Module Mdl_Main
     ''' </summary>
     Public AyarSifresi As String
 
+    ''' <summary>
+    ''' True when the typed text matches the settings password A34 exactly, case included. An empty
+    ''' text, which a cancelled InputBox gives, never matches, so an empty or missing A34 opens nothing.
+    ''' </summary>
+    Function AyarSifresiDogru(ByVal sifre As String) As Boolean
+        Return sifre <> "" AndAlso sifre = AyarSifresi
+    End Function
 
     ''' <summary>
     ''' Returns the local day's name spelled exactly as BugunNo and HalkGunu expect.
