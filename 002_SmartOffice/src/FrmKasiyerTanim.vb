@@ -153,7 +153,6 @@ Public Class FrmKasiyerTanim
                     ErrMessageIret &= ex.Message
                 Finally
                     MessageBox.Show(If(ErrMessageIret = "", "İşlem Tamamlandı", ErrMessageIret))
-                    Me.Cursor = Cursors.Default
                 End Try
             Else
                 MessageBox.Show("Tanımlı Kasa Bulunamadı")
