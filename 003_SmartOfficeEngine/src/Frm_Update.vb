@@ -27,7 +27,7 @@ Public Class Frm_Update
     ''' <summary>
     ''' Collects the ids of stock rows written in step 0, whose depot rows step 2 always imports.
     ''' </summary>
-    Private yazilanStokIdList As New List(Of Integer)
+    Private yazilanStokIdleri As New HashSet(Of Integer)
 
     ''' <summary>
     ''' One counter for the whole run, shared by the history step and all four import steps. Only
@@ -800,7 +800,7 @@ Public Class Frm_Update
                             cmd.Parameters("@rafOmru").Value = db_RafOmru
 
                             cmd.ExecuteNonQuery()
-                            yazilanStokIdList.Add(stokid)
+                            yazilanStokIdleri.Add(stokid)
 
                         Catch ex As Exception
                             Dim fs As New StreamWriter("hatalikayitlar.txt", True)
@@ -912,9 +912,10 @@ Public Class Frm_Update
                     For s = 0 To WorkData.Tables("STOKDEPO").Rows.Count - 1
                         ' Skips depot rows for stocks that were already stored locally under
                         ' anaGrupKodu before this import, as step 0 skips their stock rows; a
-                        ' skipped row still reports progress. The raw sto_RECno is passed before
-                        ' its DBNull check, so a null here throws.
-                        If Not anaGrupKodu = "" AndAlso AnaGrupKontrol(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno"), anaGrupKodu) AndAlso Not yazilanStokIdList.Contains(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno")) Then
+                        ' skipped row still reports progress. The list of stocks written in step 0
+                        ' is looked at before the local table is queried. The raw sto_RECno is
+                        ' used before its DBNull check, so a null here throws.
+                        If Not anaGrupKodu = "" AndAlso Not yazilanStokIdleri.Contains(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno")) AndAlso AnaGrupKontrol(WorkData.Tables("STOKDEPO").Rows(s)("sto_RECno"), anaGrupKodu) Then
                             prgpercent += 1
                             bgworker.ReportProgress(prgpercent)
                             Continue For
