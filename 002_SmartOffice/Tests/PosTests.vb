@@ -309,18 +309,10 @@ Public Class PosTests
     ' Kasaya Gönder as the button runs it: messages are closed and their titles returned; each register
     ' window closes itself when its send is done.
     Private Function KasayaGonder() As String
-        Dim metin As String = ""
-        Using f As New Frm_Main(), t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each w As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso Not TypeOf x Is SmartOfficeEngine.FrmInterSend).ToList()
-                                       metin &= w.Text & vbLf
-                                       w.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            GetType(Frm_Main).GetMethod("btnKasayaBilgiGonder_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing})
+        Using f As New Frm_Main()
+            Return Pencereler(f, Sub() GetType(Frm_Main).GetMethod("btnKasayaBilgiGonder_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {Nothing, Nothing}),
+                              birak:=Function(x) TypeOf x Is SmartOfficeEngine.FrmInterSend)
         End Using
-        Return metin
     End Function
 
     ' The register send's log cannot reach head office: the user is told.

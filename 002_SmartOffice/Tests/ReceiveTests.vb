@@ -156,15 +156,7 @@ Public Class ReceiveTests
     Public Sub Unattended_ReadsAMikroV15Centre()
         ProgramTipi = ProgramTipleri.MikroV15
         ' Messages are closed; the update window closes itself when its import is done.
-        Using t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is SmartOfficeEngine.Frm_Update).ToList()
-                                       f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            BilgiAl()
-        End Using
+        Pencereler(Nothing, AddressOf BilgiAl, birak:=Function(x) TypeOf x Is SmartOfficeEngine.Frm_Update)
         Dim erp = "Data Source=" & Sql_Server & ";Initial Catalog=" & Database_Name & ";User ID=sa;Password=sa"
         Assert.Equal(CLng(Merkez(erp, "SELECT COUNT(*) FROM STOKLAR")), CLng(Yerel("SELECT COUNT(*) FROM TBL_STOK")))
     End Sub
